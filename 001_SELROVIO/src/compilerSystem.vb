@@ -1,0 +1,330 @@
+Imports System.Linq
+Imports TORVEREX
+Imports TORVEREX.Funzioni
+Imports compilerLIB = SELROVIO.compilerLIB
+
+
+Module compilerSYSTEM
+    ''' <summary>
+    ''' Shared module state read by _compile_manual_msg and convAUTH, so SetPlant must run before
+    ''' either of them.
+    ''' </summary>
+    Dim _plant As plant.tPLANT
+
+    Sub SetPlant(plant As plant.tPLANT)
+        _plant = plant
+    End Sub
+
+    ''' <summary>
+    ''' Copies the MZAB gpi settings and zone messages onto every zac.tZAC in the plant's slu slots
+    ''' and in every ECU's slots, and sets the slu mzonegpi flags to match. The results are written
+    ''' back through ProjMan.update_slu_proj and _plant.UpdateEcu.
+    ''' </summary>
+    Sub _compile_manual_msg(ByVal _mmEV6ZGPI0 As Types.gpiconf, ByVal _mmEV6ZGPI1 As Types.gpiconf, ByVal _mmMZABGPI0 As Types.gpiconf, ByVal _mmMZABGPI1 As Types.gpiconf, ByVal _zone0_filemsg As Types.msg, ByVal _zone1_filemsg As Types.msg)
+        Try
+
+
+            Dim tempSLU As slu.tSLU = _plant.slu
+            Dim tempZAC As zac.tZAC = New zac.tZAC()
+            Dim tempSLU2 = New slu.tSLU()
+            Dim tempECU As ecu.tECU = New ecu.tECU()
+
+
+            Dim EV6ZGPI0Enabled As Boolean = _mmEV6ZGPI0.ENABLE = 1
+            Dim EV6ZGPI1Enabled As Boolean = _mmEV6ZGPI1.ENABLE = 1
+
+            Dim MZABGPI0Enabled As Boolean = _mmMZABGPI0.ENABLE = 1
+            Dim MZABGPI1Enabled As Boolean = _mmMZABGPI1.ENABLE = 1
+
+
+            ' Replacements go into the clone held by tempSLU2 while the loop enumerates
+            ' _plant.slu.slot, so the enumerated collection is not modified during the loop.
+            tempSLU2.slot = tempSLU.slot.Clone()
+
+            For Each tempZAC In _plant.slu.slot.Values.OfType(Of zac.tZAC)
+                ' The slot key is the third colon-separated field of bus. For example, bus "0:1:5"
+                ' gives key 5. A bus with fewer than three fields throws, and the outer Catch
+                ' reports it.
+                Dim i As Integer = CInt(tempZAC.bus.Split(":")(2))
+
+                ' When enabled, the zone's gpi configuration and message are taken as given. When
+                ' disabled, only the enable flags are cleared, and the other stored settings stay
+                ' in place.
+                If MZABGPI0Enabled Then
+                    tempSLU.mzonegpi1.ENABLE = 1
+                    tempZAC.mgpi_0 = _mmMZABGPI0
+                    tempZAC.mmsg_0 = _zone0_filemsg
+                    tempZAC.mmsg_0 = _zone0_filemsg
+                Else
+                    tempSLU.mzonegpi1.ENABLE = 0
+                    tempZAC.mgpi_0.ENABLE = 0
+                    tempZAC.mmsg_0.enable = False
+                End If
+
+                If MZABGPI1Enabled Then
+                    tempSLU.mzonegpi2.ENABLE = 1
+                    tempZAC.mgpi_1 = _mmMZABGPI1
+                    tempZAC.mmsg_1 = _zone1_filemsg
+                    tempZAC.mmsg_1 = _zone1_filemsg
+                Else
+                    tempSLU.mzonegpi2.ENABLE = 0
+                    tempZAC.mgpi_1.ENABLE = 0
+                    tempZAC.mmsg_1.enable = False
+                End If
+
+                ' Remove comes before Add so that key i ends up holding the updated zac.tZAC
+                ' exactly once.
+                tempSLU2.slot.Remove(i)
+                tempSLU2.slot.Add(i, tempZAC)
+            Next
+            tempSLU.slot = tempSLU2.slot.Clone()
+            ProjMan.update_slu_proj(tempSLU, _plant)
+
+
+            ' Each ECU gets the same treatment. tempECU is reused across ECUs, and its slot is
+            ' reset from a clone of the current ECU on each pass.
+            For i = 0 To _plant.lista_ecu.Count - 1
+                If _plant.lista_ecu.Count <> 0 Then
+
+                    Dim currentECU As ecu.tECU = _plant.lista_ecu.Item(i)
+
+                    tempECU.slot = currentECU.slot.Clone()
+                    For Each tempZAC In currentECU.slot.Values.OfType(Of zac.tZAC)
+                        Dim j As Integer = CInt(tempZAC.bus.Split(":")(2))
+
+                        If MZABGPI0Enabled Then
+                            tempSLU.mzonegpi1.ENABLE = 1
+                            tempZAC.mgpi_0 = _mmMZABGPI0
+                            tempZAC.mmsg_0 = _zone0_filemsg
+                            tempZAC.mmsg_0 = _zone0_filemsg
+                        Else
+                            tempSLU.mzonegpi1.ENABLE = 0
+                            tempZAC.mgpi_0.ENABLE = 0
+                            tempZAC.mmsg_0.enable = False
+                        End If
+
+                        If MZABGPI1Enabled Then
+                            tempSLU.mzonegpi2.ENABLE = 1
+                            tempZAC.mgpi_1 = _mmMZABGPI1
+                            tempZAC.mmsg_1 = _zone1_filemsg
+                            tempZAC.mmsg_1 = _zone1_filemsg
+                        Else
+                            tempSLU.mzonegpi2.ENABLE = 0
+                            tempZAC.mgpi_1.ENABLE = 0
+                            tempZAC.mmsg_1.enable = False
+                        End If
+
+                        tempECU.slot.Remove(j)
+                        tempECU.slot.Add(j, tempZAC)
+
+                    Next
+                    currentECU.slot = tempECU.slot.Clone()
+
+
+                    ' Changes reach the plant through UpdateEcu rather than by writing back into
+                    ' the list element.
+                    _plant.UpdateEcu(currentECU)
+
+
+                End If
+
+
+            Next
+
+
+
+        Catch ex As Exception
+            ' The error is shown as a flyout and not rethrown, so callers return normally.
+            FlyoutMessageHelper.Show("Error", "An error occurred while _compile_manual_msg :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Passes the slu's mgpi1 and mgpi2 as the EV6Z inputs, mzonegpi1 and mzonegpi2 as the MZAB
+    ''' inputs, and the zone1 and zone2 messages. Errors inside _compile_manual_msg are reported
+    ''' there, so this Catch covers only errors raised before that call completes.
+    ''' </summary>
+    Function analyzeMANUALMSG(ByVal slu As slu.tSLU, ByVal bIMP As Byte) As Boolean
+
+        Try
+            _compile_manual_msg(slu.mgpi1, slu.mgpi2, slu.mzonegpi1, slu.mzonegpi2, slu.mmsg_zone1,
+                                slu.mmsg_zone2)
+            Return True
+        Catch ex As Exception
+            FlyoutMessageHelper.Show("Error", "An error occurred while analyzeMANUALMSG :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+            Return False
+        End Try
+    End Function
+
+    Function convCheckLPSV(ByVal check As Boolean) As Byte
+        If check = True Then
+            Return 1
+        Else
+            Return 0
+        End If
+    End Function
+    ''' <summary>
+    ''' Returns 0 when spare is False, 1 for spare alone, and 3 for spare with share.
+    ''' </summary>
+    Function convSPARE(ByVal spare As Boolean, ByVal share As Boolean) As Byte
+        If spare = False Then
+            Return &H0
+        ElseIf spare = True AndAlso share = False Then
+            Return &H1
+        ElseIf spare = True AndAlso share = True Then
+            Return &H3
+        Else
+            Return &H1
+        End If
+    End Function
+
+    Function convCheckGPI(ByVal check As Boolean) As Byte
+        If check = True Then
+            Return 1
+        Else
+            Return 0
+        End If
+    End Function
+
+    ''' <summary>
+    ''' The Integer narrows to Byte, so a value outside 0 to 255 throws an OverflowException.
+    ''' convMANUALMSG behaves the same way.
+    ''' </summary>
+    Function convTERM(ByVal term As Integer) As Byte
+        Return term
+    End Function
+
+    Function convMANUALMSG(ByVal mmsg As Integer) As Byte
+        Return mmsg
+    End Function
+
+    ''' <summary>
+    ''' Builds a 16-byte block with Pwd2 in bytes 0–1 and Pwd3 in bytes 2–3, in BitConverter byte
+    ''' order, and zeros elsewhere. For example, "1234" is 0x04D2 and is stored as D2 04. An empty
+    ''' or null password gives 0, and a non-numeric value or one over 65535 makes CUShort throw.
+    ''' </summary>
+    Function convAUTH() As Byte()
+
+        Dim AUT As Byte() = New Byte(15) {} '16 bytes
+
+        Dim pwd2 As UInt16 = If(Not (String.IsNullOrEmpty(_plant.Pwd2)), CUShort(_plant.Pwd2), 0US)
+        Dim pwd3 As UInt16 = If(Not (String.IsNullOrEmpty(_plant.Pwd3)), CUShort(_plant.Pwd3), 0US)
+
+        Array.Copy(BitConverter.GetBytes(pwd2), 0, AUT, 0, 2)
+        Array.Copy(BitConverter.GetBytes(pwd3), 0, AUT, 2, 2)
+        Return AUT
+    End Function
+
+    ''' <summary>
+    ''' Both overloads return a new 28-byte array of zeros.
+    ''' </summary>
+    Function convEXP() As Byte()
+        Dim EXP As Byte() = New Byte(27) {} '28 bytes
+
+        Return EXP
+    End Function
+
+    Function convEXP(ByVal n As Integer) As Byte()
+        Dim EXP As Byte() = New Byte(27) {} '28 bytes
+
+        Return EXP
+    End Function
+
+
+    ''' <summary>
+    ''' For each ECU, passes a 2-byte status to PackBytes at index into a 26-byte buffer. The first
+    ''' status byte stays 0, and the second is 1 when hasBCK is set.
+    ''' </summary>
+    Public Function convECUS(ByVal e As List(Of ecu.tECU)) As Byte()
+        Dim ECUn As Byte() = New Byte(25) {} '26 bytes
+        Dim status As Byte() = New Byte(1) {} '2 bytes
+
+        Dim index As Integer = 0
+        For i = 0 To e.Count - 1
+            If e(i).hasBCK Then
+                status(1) = &H1
+                compilerLIB.PackBytes(ECUn, status, index)
+            Else
+                status(1) = &H0
+                compilerLIB.PackBytes(ECUn, status, index)
+            End If
+        Next
+
+        Return ECUn
+
+    End Function
+
+    ''' <summary>
+    ''' Returns two zero bytes for any ECU.
+    ''' </summary>
+    Function convECU(ByVal t As ecu.tECU) As Byte()
+
+        Dim ecu_stat As Byte() = New Byte() {0, 0}
+
+        Return ecu_stat
+
+    End Function
+
+    ''' <summary>
+    ''' Appends to compilerLIB.tableDAB a header row, then one row for each id from 1 to 999, giving
+    ''' 1000 rows per call without clearing earlier rows. Each row is two xRFUx bytes followed by a
+    ''' 2-byte address, or FF FF when the id has no usable entry.
+    ''' </summary>
+    Function analyzeDAB(ByVal myDAB As List(Of sel.tDABENTRY), ByVal plant As plant.tPLANT, ByVal isMaster As Boolean) As Boolean
+        Try
+
+            Dim div As Byte() = {&HFF, &HFF}
+            compilerLIB.tableDAB.Add(compilerLIB.ArrayConcat(compilerLIB.xRFUx(2), div))
+
+            For i = 1 To 999
+
+                ' When several used entries share an id, First picks the earliest one in the list.
+                If myDAB.Any(Function(s) s.id = i AndAlso s.isUsed) Then
+                    Dim tmp As sel.tDABENTRY = myDAB.First(Function(s) s.id = i AndAlso s.isUsed)
+
+                    Dim groups = Funzioni.GetUserGroupsByPlantId(plant.Id)
+
+                    If tmp.oid.StartsWith("G") Then
+
+                        ' On a master, oids starting with GL are written as {0, 0, FF, FF}. Other
+                        ' group oids must match a key among the plant's user groups, or they get
+                        ' the same row.
+                        If isMaster And tmp.oid.StartsWith("GL") Then
+                            compilerLIB.tableDAB.Add({0, 0, &HFF, &HFF})
+                            Continue For
+                        End If
+
+                        If Not groups.Any(Function(g) g.key = tmp.oid) Then
+                            compilerLIB.tableDAB.Add({0, 0, &HFF, &HFF})
+                            Continue For
+                        End If
+
+                        div = compilerLIB.setDT_ID(compilerLIB.convADDR(tmp.addr, tmp.oid))
+
+                    Else
+                        ' A non-group oid gets an address only when its first colon-separated
+                        ' field equals plant.Id. For example, oid "7:3" matches a plant whose Id
+                        ' is "7".
+                        If plant.Id = tmp.oid.Split(":")(0).ToString() Then
+                            div = compilerLIB.setDT_ID(compilerLIB.convADDR(tmp.addr, tmp.oid))
+                        Else
+                            div = {&HFF, &HFF}
+                        End If
+                    End If
+                Else
+
+                    div = {&HFF, &HFF}
+                End If
+                compilerLIB.tableDAB.Add(compilerLIB.ArrayConcat(compilerLIB.xRFUx(2), div))
+            Next
+
+            Return True
+        Catch ex As Exception
+            FlyoutMessageHelper.Show("Error", "An error occurred while analyze dab :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+            Return False
+        End Try
+    End Function
+
+
+End Module

@@ -1,0 +1,6 @@
+''' <summary>
+''' Implemented by types that can update their own localized text.
+''' </summary>
+Public Interface ILocalizable
+    Sub Localize()
+End Interface
