@@ -178,7 +178,7 @@ Public Module AlertHelper
     End Function
 
     Private Sub OpenLogFile()
-        Dim logFilePath As String = Logging.LoggerHelper.GetLogFilePath()
+        Dim logFilePath As String = LoggerHelper.GetLogFilePath()
         If File.Exists(logFilePath) Then
 
             Process.Start("notepad.exe", logFilePath)

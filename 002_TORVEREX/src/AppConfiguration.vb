@@ -9,6 +9,28 @@ Public Module AppConfiguration
         Blueprint
         Notifier
     End Enum
+    ''' <summary>
+    ''' Other names of the SoftwareTypeEnum ordinals, compared with the text of LoadSoftwareType.
+    ''' </summary>
+    Public Enum SoftwareType
+        Bravotro = SoftwareTypeEnum.Bravotro
+        SelroVio = SoftwareTypeEnum.Blueprint
+        Notifier = SoftwareTypeEnum.Notifier
+        Max = Bravotro
+        MaxMini = SelroVio
+        MaxMiniLoop = Notifier
+        OnlyEsserbus = Bravotro
+        OnlyNotifier = Notifier
+    End Enum
+    Public Enum SoftwareProductType
+        VOICE_MGR = SoftwareTypeEnum.Bravotro
+        SAFESOUNDS_MGR = SoftwareTypeEnum.Blueprint
+        NOTISOUND_MGR = SoftwareTypeEnum.Notifier
+    End Enum
+    Public Enum SOFTWARE
+        ZONE_CONTROLLER = SoftwareTypeEnum.Blueprint
+        WA = SoftwareTypeEnum.Notifier
+    End Enum
     Public Property CurrentSoftwareType As SoftwareTypeEnum
 
 

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports System.Security.Cryptography
 
-Module DesCipher
+Public Module DesCipher
 
     Const kLen As Integer = 9
 

@@ -211,7 +211,7 @@ Public Module EcuModule
         ''' must be convertible by CInt.
         ''' </summary>
         Public Function get_zacObj(slotINT As String, impianto As plant.tPLANT) As ZacModule.ZacZone
-            Return impianto.slu.get_zac(CInt(slotINT))
+            Return impianto.get_slu().get_zac(CInt(slotINT))
         End Function
 
         Public Function get_zac(slotINT As Integer) As ZacModule.ZacZone

@@ -35,6 +35,7 @@ Public Module EnumUtils
         Return values.Contains(value)
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function GetDescription(Of T)(enumValue As T) As String
         Dim enumType As Type = GetType(T)
 

@@ -263,7 +263,7 @@ Public Module Funzioni
         For Each kb As Keyboards.Keyboard In plant.get_tastiere
             For i = 0 To kb.get_keys.Count - 1
                 Dim key As Keyboards.tKey = kb.get_keys(i)
-                If key.get_key_type <> header.KeyType.EMPTY_KEY Then
+                If key.get_key_type <> header.KeyType.NONE Then
                     res.Add("K:" & kb.get_bus & "." & kb.get_id & "." & i.ToString, key.exPACK)
                 End If
             Next
@@ -295,7 +295,7 @@ Public Module Funzioni
         Dim count As Integer = 1
         Dim plantZones = ProjMan.UpdatedZones()(ProjMan.get_plant(plant_id).GetName)
         If plantZones IsNot Nothing AndAlso plantZones.Count > 0 Then
-            For Each val In plantZones
+            For Each val As Object In plantZones
                 count += 1
             Next
         End If
@@ -478,7 +478,7 @@ Public Module Funzioni
         For Each kb As Keyboards.Keyboard In ProjMan.get_plant(plantId).get_tastiere
             For i = 0 To kb.get_keys.Count - 1
                 Dim key As Keyboards.tKey = kb.get_keys(i)
-                If key.get_key_type <> header.KeyType.EMPTY_KEY Then
+                If key.get_key_type <> header.KeyType.NONE Then
                     res.Add("K:" & kb.get_bus & "." & kb.get_id & "." & i.ToString, key.exPACK)
                 End If
             Next
@@ -1159,7 +1159,7 @@ Public Module Funzioni
         For Each kb As Keyboards.Keyboard In ProjMan.get_plant(plantId).get_tastiere
             For i = 0 To kb.get_keys.Count - 1
                 Dim key As Keyboards.tKey = kb.get_keys(i)
-                If key.get_key_type <> header.KeyType.EMPTY_KEY Then
+                If key.get_key_type <> header.KeyType.NONE Then
                     listOfKbd.Add(kb)
                 End If
             Next
@@ -1334,14 +1334,14 @@ Public Module Funzioni
                     cellsTitle.Append(My.Resources.HTML_TABLE_ELEMENT)
                     cellsTitle.Replace("$COL1", "1")
                     If AppConfiguration.LoadSoftwareType() = SoftwareType.Max Then
-                        If plant.get_lista_ecu()(i).get_zacs().Count = 4 Then
+                        If plant.get_lista_ecu()(i).zacs.Count = 4 Then
                             cellsTitle.Replace("$COL2", "49SM1000.2.4")
-                        ElseIf plant.get_lista_ecu()(i).get_zacs().Count = 8 Then
+                        ElseIf plant.get_lista_ecu()(i).zacs.Count = 8 Then
                             cellsTitle.Replace("$COL2", "49SM1000.2.8")
-                        ElseIf plant.get_lista_ecu()(i).get_zacs().Count = 2 AndAlso
-                     plant.get_lista_ecu()(i).get_miusCount.Count = 1 Then
+                        ElseIf plant.get_lista_ecu()(i).zacs.Count = 2 AndAlso
+                     plant.get_lista_ecu()(i).miusCount.Count = 1 Then
                             cellsTitle.Replace("$COL2", "49SMIO1000.2.2")
-                        ElseIf plant.get_lista_ecu()(i).get_zacs().Count = 2 Then
+                        ElseIf plant.get_lista_ecu()(i).zacs.Count = 2 Then
                             cellsTitle.Replace("$COL2", "49SM1000.2.2")
 
                         End If
@@ -1352,12 +1352,12 @@ Public Module Funzioni
 
                     cellsTitle.Replace("$COL3", ForConfECU.get_description())
                     cellsTitle.Append(My.Resources.HTML_TABLE_ELEMENT)
-                    cellsTitle.Replace("$COL1", plant.get_lista_ecu()(i).get_zacs().Count.ToString())
+                    cellsTitle.Replace("$COL1", plant.get_lista_ecu()(i).zacs.Count.ToString())
                     cellsTitle.Replace("$COL2", "Zone module")
                     cellsTitle.Replace("$COL3", "")
 
 
-                    For Each slotZAC As ZacModule.ZacZone In plant.get_lista_ecu()(i).get_zacs()
+                    For Each slotZAC As ZacModule.ZacZone In plant.get_lista_ecu()(i).zacs
                         If slotZAC.tipo_zac = "A" Then
                             cellsTitle.Append(My.Resources.HTML_TABLE_ELEMENT)
                             cellsTitle.Replace("$COL1", "")
@@ -1373,12 +1373,12 @@ Public Module Funzioni
                         End If
 
                     Next
-                    If plant.get_lista_ecu()(i).get_mmls().Count > 0 Then
+                    If plant.get_lista_ecu()(i).mmls.Count > 0 Then
                         cellsTitle.Append(My.Resources.HTML_TABLE_ELEMENT)
-                        cellsTitle.Replace("$COL1", plant.get_lista_ecu()(i).get_mmls().Count.ToString())
+                        cellsTitle.Replace("$COL1", plant.get_lista_ecu()(i).mmls.Count.ToString())
                         cellsTitle.Replace("$COL2", "Music Control Modules")
                         cellsTitle.Replace("$COL3", "")
-                        For Each slotMml As MmlModule.MmlBus In plant.get_lista_ecu()(i).get_mmls()
+                        For Each slotMml As MmlModule.MmlBus In plant.get_lista_ecu()(i).mmls
                             cellsTitle.Append(My.Resources.HTML_TABLE_ELEMENT)
                             cellsTitle.Replace("$COL1", "")
                             If AppConfiguration.LoadSoftwareType() = SoftwareType.Max Then
@@ -1674,7 +1674,7 @@ Public Module Funzioni
                 res.Add(new_bi)
             Next
             For Each ec As EcuModule.Ecu In p.get_lista_ecu
-                For Each z As ZacModule.ZacZone In ec.get_zacs
+                For Each z As ZacModule.ZacZone In ec.zacs
                     Dim new_bi As New Types.BusItem
                     new_bi.key = z.Oid
                     new_bi.description = z.Oid & " - " & z.name

@@ -38,7 +38,7 @@ Public Class ProjectRepository
             mius = New List(Of MiuModule.MiuBus)
             IsImported = False
 
-            If Funzioni.ProjMan.get_project_info().projectType = Types.projectType.SELROVIO Then
+            If Funzioni.ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.EV1000 Then
                 DefaultPwd2 = "0000"
                 DefaultPwd3 = "0000"
             Else
@@ -1271,7 +1271,7 @@ Public Class ProjectRepository
 
                 ' Percorso in cui controllare
                 Dim percorso As String = plant.GetPathName & "\\"
-                Dim tmpPath As String = loopFullName.Substring(0, loopFullName.LastIndexOf("\"))
+                Dim tmpPath As String = IO.Path.GetDirectoryName(loopFullName)
 
                 ' Verifica se il percorso esiste
                 If Not Directory.Exists(percorso) Then
@@ -1493,7 +1493,7 @@ Public Class ProjectRepository
                     defaultGroup.add_member(currentEcu.name)
                 End If
 
-                populateZacMessagges(currentEcu.get_zacs(), plant)
+                populateZacMessagges(currentEcu.zacs, plant)
             Next
         End Sub
 

@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Module SacModule
+Public Module SacModule
     Structure SacBusData
         Dim id As String
         Dim name As String

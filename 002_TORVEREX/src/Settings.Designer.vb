@@ -33,4 +33,29 @@ Friend NotInheritable Class Settings
             Me("DEFAULT_STORE_PATH") = value
         End Set
     End Property
+    
+    <Global.System.Configuration.UserScopedSettingAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("Blueprint")>  _
+    Public Property SoftwareType() As String
+        Get
+            Return CType(Me("SoftwareType"),String)
+        End Get
+        Set
+            Me("SoftwareType") = value
+        End Set
+    End Property
 End Class
+
+Namespace My
+    
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module MySettingsProperty
+        
+        Friend ReadOnly Property Settings() As Global.TORVEREX.Settings
+            Get
+                Return Global.TORVEREX.Settings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

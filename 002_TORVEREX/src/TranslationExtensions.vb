@@ -34,6 +34,7 @@ Public Module TranslationExtensions
     ''' Device model names resolve through the map. Any other text goes to Translator.GetString,
     ''' which returns the input itself when no resource entry exists.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function Localize(originalValue As String) As String
         Dim trimmedValue As String = originalValue.Trim()
         If DeviceNameMap.ContainsKey(trimmedValue) Then

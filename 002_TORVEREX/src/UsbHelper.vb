@@ -8,6 +8,24 @@ Imports USB_LIB
 Public Module UsbHelper
 
     ''' <summary>
+    ''' Commands of the reboot, clock and SD-card writing routines below, as USB_COMMAND_ID codes.
+    ''' </summary>
+    Public Enum UsbCommand
+        REBOOT_CMD = USB_IO.USB_COMMAND_ID.ID_SW_RESET
+        SET_TIME = USB_IO.USB_COMMAND_ID.ID_SET_TIME
+        NEW_ERASEDISK_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_ERASE_SDCARD
+        NEW_MAKEDIR_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_CREATE_DIRECTORY
+        NEW_MAKEDIR_NACK_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_DIRECTORY_DIMENSION
+        NEW_MAKEDIR_CONT_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_TEMP_DIRECTORY
+        NEW_MAKEFILE_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_CREATE_FILE
+        NEW_MAKEFILE_NACK_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_FILENAME_DIMENSION
+        NEW_MAKEFILE_CONT_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_TEMP_FILE
+        NEW_WRITEFILE_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_APPEND_FILE
+        NEW_FREEFILE_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_FREE_FILE
+        NEW_SETSIZE_CMD_DORRELIXS = USB_IO.USB_COMMAND_ID.ID_BLOCK_FILE_DIMENSION
+    End Enum
+
+    ''' <summary>
     ''' Chooses between the success alert and the error message at the end of WriteRemoteSD. The
     ''' description below is localized into those error messages.
     ''' </summary>

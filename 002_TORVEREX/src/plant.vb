@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Module plant
+Public Module plant
     ''' <summary>
     ''' tPLANT is a Structure, so a copy shares the same lists, hashtable and ECU references as the
     ''' original. Scalar fields such as Id, paths and passwords change only on the copy they are set
@@ -96,7 +96,7 @@ Module plant
 
             ' The default passwords depend on the current project type. Pwd2 and Pwd3 start equal
             ' to them, so the getters return the defaults until SetPwd2 or SetPwd3 is called.
-            If Funzioni.ProjMan.get_project_info.projectType = Funzioni.ProjMan.tPROJECT_TYPE.ecm Then
+            If Funzioni.ProjMan.get_project_info.projectType = ProjectInfoModule.ProjectType.EV1000 Then
                 DefaultPwd2 = "0000"
                 DefaultPwd3 = "0000"
             Else

@@ -338,7 +338,7 @@ Public Class project
             Return Nothing
         End If
         Dim plainText As String = ""
-        plainText = DesCipher.Decripta("00-00-00-00-00-00-00-00", IO.File.ReadAllBytes(filename))
+        plainText = DesCipher.Decripta(CRIPTO_KEY, IO.File.ReadAllBytes(filename))
         Dim bytes() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes(plainText)
         Dim stream As New IO.MemoryStream()
         stream.Write(bytes, 0, bytes.Count)
@@ -428,7 +428,7 @@ Public Class project
         xmlTxtWriter.Close()
         Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
         'Creazione del file EV6Z_*.BLP
-        IO.File.WriteAllBytes(filename, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+        IO.File.WriteAllBytes(filename, DesCipher.Cripta(CRIPTO_KEY, plainText))
     End Sub
 
     Sub save_master_settings()
@@ -492,7 +492,7 @@ Public Class project
 
                             Next
                         End If
-                        If key_list(s).get_key_type = header.KeyType.NONE_KEY Then
+                        If key_list(s).get_key_type = header.KeyType.NONE Then
                             For k = 0 To evenodel("Keyboards").ChildNodes.Count - 1
                                 Dim keyboxnode As XmlNode = evenodel("Keyboards").ChildNodes.Item(k)
                                 If CLng(keyboxnode.Name.Substring(1).Replace("-", "")) = key_box_addr Then
@@ -565,7 +565,7 @@ Public Class project
                 Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
                 xmlDocEv6z.Save(xmlTxtWritert)
                 Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-                IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+                IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
             End If
         Next
     End Sub
@@ -605,7 +605,7 @@ Public Class project
             Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
             xmlDocEv6z.Save(xmlTxtWritert)
             Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
         End If
     End Sub
 
@@ -690,7 +690,7 @@ Public Class project
                                         Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
                                         xmlDocEv6z.Save(xmlTxtWritert)
                                         Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-                                        IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+                                        IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
                                         Exit For
                                     End If
                                 Next
@@ -717,7 +717,7 @@ Public Class project
                                             Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
                                             xmlDocEv6z.Save(xmlTxtWritert)
                                             Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-                                            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+                                            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
                                             Exit For
                                         End If
                                     Next
@@ -770,7 +770,7 @@ Public Class project
             Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
             xmlDocEv6z.Save(xmlTxtWritert)
             Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
         End If
     End Sub
 
@@ -791,7 +791,7 @@ Public Class project
             Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
             xmlDocEv6z.Save(xmlTxtWritert)
             Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+            IO.File.WriteAllBytes(percorso_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
         End If
     End Sub
 
@@ -1145,7 +1145,7 @@ Public Class project
             Dim xmlTxtWritert As New XmlTextWriter(stream, System.Text.UTF8Encoding.ASCII)
             xmlDocEv6z.Save(xmlTxtWritert)
             Dim plainText = System.Text.UTF8Encoding.ASCII.GetString(stream.ToArray)
-            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("00-00-00-00-00-00-00-00", plainText))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta(CRIPTO_KEY, plainText))
         End If
     End Sub
 
@@ -1380,7 +1380,7 @@ Public Class project
     End Sub
 
     Public Sub copy_optional_components()
-        IO.File.WriteAllBytes(IO.Path.Combine(ProjMan.optDIR.FullName, "CMD6_CMDD.dot"), My.Resources.Finestre_CM6Z_SA_CMD_SA)
+        IO.File.WriteAllBytes(IO.Path.Combine(optDIR.FullName, "CMD6_CMDD.dot"), My.Resources.Finestre_CM6Z_SA_CMD_SA)
     End Sub
 
     Public Sub get_project_info(ByRef _info As ProjectInfoModule.tINFO)
@@ -1700,7 +1700,7 @@ Public Class project
     End Sub
 
     Public Sub remove_repo_entry(_repotype As header.RepoType, _entryKey As String, plant As plant.tPLANT)
-        If _repotype = header.RepoType.SLU_WAVE_REPO Then
+        If _repotype = header.RepoType.SLU_REPO Then
             plant.Sd.SLU_WAVE_REPO.remove_by_name(_entryKey)
         End If
         If _repotype = header.RepoType.ZAC_REPO Then
@@ -1746,8 +1746,8 @@ Public Class project
         End If
 
         For Each e In pl.get_lista_ecu()
-            If e.get_zacs IsNot Nothing Then
-                If e.get_zacs.Count > 0 Then
+            If e.zacs IsNot Nothing Then
+                If e.zacs.Count > 0 Then
                     Return True
                 End If
             End If
@@ -1759,14 +1759,14 @@ Public Class project
         Dim pl = ProjMan.get_plant(plantId)
 
         ' First, check if the contact inputs are enabled in slu
-        If pl.get_slu.ContactInput1.ENABLE <> EnableYesNO.no OrElse pl.get_slu.ContactInput2.ENABLE <> EnableYesNO.no Then
+        If pl.get_slu.ContactInput1.ENABLE <> GPIEN.DISABLED OrElse pl.get_slu.ContactInput2.ENABLE <> GPIEN.DISABLED Then
             Return True
         End If
 
         ' Then, check if the contact inputs are enabled in zacs
         If pl.get_slu.get_zacs IsNot Nothing Then
             For Each zac In pl.get_slu.get_zacs()
-                If zac.ContactInput1.ENABLE <> EnableYesNO.no OrElse zac.ContactInput2.ENABLE <> EnableYesNO.no Then
+                If zac.ContactInput1.ENABLE <> GPIEN.DISABLED OrElse zac.ContactInput2.ENABLE <> GPIEN.DISABLED Then
                     Return True
                 End If
             Next
@@ -1774,9 +1774,9 @@ Public Class project
 
         ' Then, check if the contact inputs are enabled in ecu's zacs
         For Each ecu In pl.get_lista_ecu()
-            If ecu.get_zacs IsNot Nothing Then
-                For Each zac In ecu.get_zacs()
-                    If zac.ContactInput1.ENABLE <> EnableYesNO.no OrElse zac.ContactInput2.ENABLE <> EnableYesNO.no Then
+            If ecu.zacs IsNot Nothing Then
+                For Each zac In ecu.zacs
+                    If zac.ContactInput1.ENABLE <> GPIEN.DISABLED OrElse zac.ContactInput2.ENABLE <> GPIEN.DISABLED Then
                         Return True
                     End If
                 Next
@@ -1787,7 +1787,7 @@ Public Class project
         If pl.get_tastiere IsNot Nothing Then
             For Each kbd In pl.get_tastiere()
                 For Each key In kbd.get_keys()
-                    If key.ENABLE <> EnableYesNO.no Then
+                    If key.ENABLE <> KEYEN.DISABLED Then
                         Return True
                     End If
                 Next
@@ -1807,13 +1807,13 @@ Public Class project
             Next
 
             For Each ecu In plant.get_lista_ecu()
-                For Each zac In ecu.get_zacs
+                For Each zac In ecu.zacs
                     ZAC_INDEX_OID.Add(zac.Oid, zac.bus & "-" & zac.name)
                 Next
             Next
 
             ZONES.Add(plant.GetName, ZAC_INDEX_OID)
-            myAudio.get_plant(plant.Id()).set_zone(ZONES)
+            myAudio.get_plant(plant.Id).set_zone(ZONES)
         Next
         Return ZONES
     End Function

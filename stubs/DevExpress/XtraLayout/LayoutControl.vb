@@ -1,0 +1,987 @@
+' Stand-in for DevExpress.XtraLayout and DevExpress.XtraLayout.Utils of the DevExpress WinForms suite:
+' a LayoutControl that places the controls of its item tree and lays them out again on every change.
+Imports System.Collections.ObjectModel
+Imports System.ComponentModel
+Imports DevExpress.XtraEditors.ButtonPanel
+
+Namespace DevExpress.XtraLayout.Utils
+
+    Public Enum LayoutVisibility
+        Always
+        Never
+        OnlyInCustomization
+        OnlyInRuntime
+    End Enum
+
+    Public Enum LayoutMode
+        Regular
+        Flow
+        Table
+    End Enum
+
+    ''' <summary>Layout padding; converts both ways to the Windows Forms Padding.</summary>
+    Public Structure Padding
+        Public Property Left As Integer
+        Public Property Right As Integer
+        Public Property Top As Integer
+        Public Property Bottom As Integer
+
+        Public Sub New(all As Integer)
+            Me.New(all, all, all, all)
+        End Sub
+
+        Public Sub New(left As Integer, right As Integer, top As Integer, bottom As Integer)
+            Me.Left = left
+            Me.Right = right
+            Me.Top = top
+            Me.Bottom = bottom
+        End Sub
+
+        Public Shared Widening Operator CType(p As System.Windows.Forms.Padding) As Padding
+            Return New Padding(p.Left, p.Right, p.Top, p.Bottom)
+        End Operator
+
+        Public Shared Widening Operator CType(p As Padding) As System.Windows.Forms.Padding
+            Return New System.Windows.Forms.Padding(p.Left, p.Top, p.Right, p.Bottom)
+        End Operator
+    End Structure
+
+End Namespace
+
+Namespace DevExpress.XtraLayout
+
+    Public Enum SizeConstraintsType
+        [Default]
+        SupportHorzAlignment
+        [Custom]
+    End Enum
+
+    Public Enum TextAlignModeItem
+        UseParentOptions
+        AutoSize
+        CustomSize
+        AutoSizeInGroups
+    End Enum
+
+    Public Enum ItemDragDropMode
+        [Default]
+        Allow
+        Disable
+    End Enum
+
+    ''' <summary>
+    ''' Hosts the controls of the item tree under Root. The designer's item rectangles are the
+    ''' starting point: each pass gives hidden items and collapsed groups no room, moves what lies
+    ''' below up (or down when a group grows), spreads a width change over the items that may
+    ''' stretch, puts table-group items in their cells and stacks items added at run time below the
+    ''' rest of their group; spare height below the items goes to empty space or container items.
+    ''' A control keeps its place inside its item and its own height, unless it is a container.
+    ''' </summary>
+    Public Class LayoutControl
+        Inherits ContainerControl
+        Implements ISupportInitialize, DevExpress.XtraEditors.IStyleController
+
+        Private _root As LayoutControlGroup
+        Private _updating As Integer
+        Private _busy As Boolean
+        Private _rootHeight As Integer
+        Friend ScaleFactor As New SizeF(1, 1)
+        Friend ReadOnly Frames As New List(Of LayoutGroup)
+
+        Public Sub New()
+            AutoScroll = True
+            _root = New LayoutControlGroup With {.Owner = Me}
+        End Sub
+
+        Public Property Root As LayoutControlGroup
+            Get
+                Return _root
+            End Get
+            Set(value As LayoutControlGroup)
+                If _root IsNot Nothing Then _root.Owner = Nothing
+                _root = value
+                If value IsNot Nothing Then value.Owner = Me
+                UpdateLayout()
+            End Set
+        End Property
+
+        Public Property AllowCustomization As Boolean = True
+        Public ReadOnly Property HiddenItems As New HiddenItemCollection
+        Public ReadOnly Property LookAndFeel As New DevExpress.LookAndFeel.UserLookAndFeel
+        Public ReadOnly Property OptionsCustomizationForm As New OptionsCustomizationForm
+        Public ReadOnly Property OptionsFocus As New OptionsFocus
+        Public ReadOnly Property OptionsView As New LayoutOptionsView
+
+        Public Event GroupExpandChanged As EventHandler(Of LayoutGroupEventArgs)
+
+        Public Sub BeginUpdate()
+            _updating += 1
+        End Sub
+
+        Public Sub EndUpdate()
+            _updating = Math.Max(0, _updating - 1)
+            UpdateLayout()
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            BeginUpdate()
+        End Sub
+
+        ''' <summary>The designer is done: note where each control sits in its item, then lay out.</summary>
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            If _root IsNot Nothing Then _root.Calibrate(Point.Empty)
+            EndUpdate()
+        End Sub
+
+        Friend ReadOnly Property Busy As Boolean
+            Get
+                Return _busy
+            End Get
+        End Property
+
+        Friend Sub OnGroupExpandChanged(group As LayoutGroup)
+            RaiseEvent GroupExpandChanged(Me, New LayoutGroupEventArgs(group))
+        End Sub
+
+        Friend Sub UpdateLayout()
+            If _updating > 0 OrElse _busy OrElse _root Is Nothing OrElse IsDisposed Then Return
+            _busy = True
+            Dim oldHeight = _rootHeight
+            SuspendLayout()
+            Try
+                Frames.Clear()
+                Dim width = CInt(ClientSize.Width / ScaleFactor.Width)
+                _root.Rect = New Rectangle(0, 0, width, _root.Measure(width))
+                Dim extra = CInt(ClientSize.Height / ScaleFactor.Height) - _root.Rect.Height
+                If Not AutoSize AndAlso extra > 0 AndAlso _root.Expanded Then _root.Stretch(extra)
+                _rootHeight = CInt(_root.Rect.Height * ScaleFactor.Height)
+                _root.Place(Me, Point.Empty, _root.IsShown)
+                For Each item In HiddenItems.OfType(Of LayoutControlItem)()
+                    If item.Control IsNot Nothing Then item.Control.Visible = False
+                Next
+                If AutoSize Then Height = _rootHeight
+            Finally
+                ResumeLayout(False)
+                _busy = False
+            End Try
+            Invalidate()
+            If _rootHeight <> oldHeight AndAlso Parent IsNot Nothing AndAlso Parent.AutoSize Then Parent.PerformLayout()
+        End Sub
+
+        ''' <summary>The height the items need, so that an auto-sized parent can fit them.</summary>
+        Public Overrides Function GetPreferredSize(proposedSize As Size) As Size
+            If _rootHeight = 0 Then UpdateLayout()
+            Return New Size(Width, _rootHeight)
+        End Function
+
+        Public Overrides Sub Refresh()
+            UpdateLayout()
+            MyBase.Refresh()
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            UpdateLayout()
+        End Sub
+
+        ''' <summary>
+        ''' Auto-scaling resizes the children; the items stay in designer units, and the pass after
+        ''' it (once the handle exists) multiplies them by the factor.
+        ''' </summary>
+        Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
+            MyBase.ScaleControl(factor, specified)
+            If (specified And BoundsSpecified.Size) = 0 Then Return
+            ScaleFactor = New SizeF(ScaleFactor.Width * factor.Width, ScaleFactor.Height * factor.Height)
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf UpdateLayout))
+        End Sub
+
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            UpdateLayout()
+        End Sub
+
+        ''' <summary>Designer units to pixels of the client area.</summary>
+        Friend Function Px(r As Rectangle) As Rectangle
+            Return New Rectangle(CInt(r.X * ScaleFactor.Width) + AutoScrollPosition.X, CInt(r.Y * ScaleFactor.Height) + AutoScrollPosition.Y,
+                                 CInt(r.Width * ScaleFactor.Width), CInt(r.Height * ScaleFactor.Height))
+        End Function
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            For Each g In Frames
+                Dim r = Px(g.Abs)
+                e.Graphics.DrawRectangle(SystemPens.ControlDark, r.X, r.Y, r.Width - 1, r.Height - 1)
+            Next
+        End Sub
+    End Class
+
+    Public Class HiddenItemCollection
+        Inherits Collection(Of BaseLayoutItem)
+
+        Public Sub AddRange(items As BaseLayoutItem())
+            For Each i In items
+                Add(i)
+            Next
+        End Sub
+    End Class
+
+    Public Class OptionsCustomizationForm
+        Public Property DesignTimeCustomizationFormPositionAndSize As Rectangle?
+    End Class
+
+    Public Class OptionsFocus
+        Public Property EnableAutoTabOrder As Boolean = True
+    End Class
+
+    Public Class LayoutOptionsView
+        Public Property AlwaysScrollActiveControlIntoView As Boolean = True
+        Public Property EnableIndentsInGroupsWithoutBorders As Boolean
+        Public Property EnableTransparentBackColor As Boolean = True
+        Public Property ShareLookAndFeelWithChildren As Boolean = True
+    End Class
+
+    ''' <summary>
+    ''' Node of the layout tree. Location and Size are the designer's rectangle inside the parent
+    ''' group; Rect is where the last layout pass put the item, Abs the same from the LayoutControl's
+    ''' corner, both in designer units (LayoutControl.Px turns them into pixels).
+    ''' </summary>
+    Public Class BaseLayoutItem
+        Inherits Component
+        Implements ISupportInitialize
+
+        Private _text As String = ""
+        Private _textVisible As Boolean = True
+        Private _visibility As Utils.LayoutVisibility
+        Private _width As Integer
+        Friend Parent As LayoutGroup
+        Friend Owner As LayoutControl
+        Friend Rect As Rectangle
+        Friend Abs As Rectangle
+
+        Public Property Name As String
+        Public Property TextSize As Size
+        Public Property TextLocation As DevExpress.Utils.Locations
+        Public Property Location As Point
+        Public Property Size As Size
+        Public Property Padding As Utils.Padding = New Utils.Padding(2)
+        Public Property Spacing As Utils.Padding
+        Public Property AllowHide As Boolean = True
+        Public Property AllowHotTrack As Boolean = True
+        Public Property CustomizationFormText As String
+        Public Property ShowInCustomizationForm As Boolean = True
+        Public ReadOnly Property AppearanceItemCaption As New DevExpress.Utils.AppearanceObject
+        Public ReadOnly Property OptionsToolTip As New BaseLayoutItemOptionsToolTip
+
+        Public Property Text As String
+            Get
+                Return _text
+            End Get
+            Set(value As String)
+                _text = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property TextVisible As Boolean
+            Get
+                Return _textVisible
+            End Get
+            Set(value As Boolean)
+                _textVisible = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Setting a width pins the item to it.</summary>
+        Public Property Width As Integer
+            Get
+                Return If(_width > 0, _width, Size.Width)
+            End Get
+            Set(value As Integer)
+                _width = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property Visibility As Utils.LayoutVisibility
+            Get
+                Return _visibility
+            End Get
+            Set(value As Utils.LayoutVisibility)
+                If _visibility = value Then Return
+                Dim was = IsShown
+                _visibility = value
+                Changed()
+                If was <> IsShown Then OnShownChanged()
+            End Set
+        End Property
+
+        Friend ReadOnly Property IsShown As Boolean
+            Get
+                Return _visibility = Utils.LayoutVisibility.Always OrElse _visibility = Utils.LayoutVisibility.OnlyInRuntime
+            End Get
+        End Property
+
+        Friend ReadOnly Property Host As LayoutControl
+            Get
+                Return If(Parent IsNot Nothing, Parent.Host, Owner)
+            End Get
+        End Property
+
+        Friend Sub Changed()
+            Host?.UpdateLayout()
+        End Sub
+
+        Friend Overridable Sub OnShownChanged()
+        End Sub
+
+        ''' <summary>Width to keep when the group is stretched; 0 when the item may stretch.</summary>
+        Friend Overridable Function FixedWidth() As Integer
+            Return _width
+        End Function
+
+        ''' <summary>Height the item wants for the given width.</summary>
+        Friend Overridable Function Measure(width As Integer) As Integer
+            Return Size.Height
+        End Function
+
+        Friend Overridable Sub Calibrate(origin As Point)
+        End Sub
+
+        ''' <summary>Puts the item at Rect inside a parent whose top-left is at origin.</summary>
+        Friend Overridable Sub Place(lc As LayoutControl, origin As Point, shown As Boolean)
+            Abs = New Rectangle(origin.X + Rect.X, origin.Y + Rect.Y, Rect.Width, Rect.Height)
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class BaseLayoutItemOptionsToolTip
+        Public Property ToolTip As String
+        Public Property ToolTipTitle As String
+        Public Property IconToolTip As String
+        Public Property IconToolTipTitle As String
+        Public Property ImmediateToolTip As Boolean
+        Public Property IconImmediateToolTip As Boolean
+    End Class
+
+    ''' <summary>
+    ''' Binds one control into the layout. Where the designer placed the control inside the item is
+    ''' kept (offset and the room left around it); the caption goes in the widest part of that room.
+    ''' </summary>
+    Public Class LayoutControlItem
+        Inherits BaseLayoutItem
+
+        Private _control As Control
+        Private _natural As Integer
+        Private _minSize As Size
+        Private _maxSize As Size
+        Private _offset As Point?
+        Private _room As Size
+        Private _caption As Label
+        Private _lastShown As Boolean?
+
+        Public Sub New()
+            OptionsTableLayoutItem = New OptionsTableLayoutItem(Me)
+        End Sub
+
+        Public Property ContentHorzAlignment As DevExpress.Utils.HorzAlignment
+        Public Property ContentVertAlignment As DevExpress.Utils.VertAlignment
+        Public Property ControlAlignment As ContentAlignment
+        Public Property SizeConstraintsType As SizeConstraintsType
+        Public Property TextAlignMode As TextAlignModeItem
+        Public Property TextToControlDistance As Integer
+        Public ReadOnly Property ImageOptions As New LayoutItemImageOptions
+        Public ReadOnly Property OptionsCustomization As New LayoutItemOptionsCustomization
+        Public ReadOnly Property OptionsPrint As New LayoutItemOptionsPrint
+        Public ReadOnly Property OptionsTableLayoutItem As OptionsTableLayoutItem
+
+        Public Property Control As Control
+            Get
+                Return _control
+            End Get
+            Set(value As Control)
+                If _control IsNot Nothing Then RemoveHandler _control.SizeChanged, AddressOf ControlSizeChanged
+                _control = value
+                _lastShown = Nothing
+                If value IsNot Nothing Then
+                    _natural = value.Height
+                    AddHandler value.SizeChanged, AddressOf ControlSizeChanged
+                End If
+                Changed()
+            End Set
+        End Property
+
+        Public Property MinSize As Size
+            Get
+                Return _minSize
+            End Get
+            Set(value As Size)
+                _minSize = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property MaxSize As Size
+            Get
+                Return _maxSize
+            End Get
+            Set(value As Size)
+                _maxSize = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>A height set from outside the layout is the control's own; the layout only stretches container controls.</summary>
+        Private Sub ControlSizeChanged(sender As Object, e As EventArgs)
+            If Host Is Nothing OrElse Not Host.Busy Then _natural = _control.Height
+            Changed()
+        End Sub
+
+        Friend Overrides Function FixedWidth() As Integer
+            If SizeConstraintsType = SizeConstraintsType.Custom AndAlso _maxSize.Width > 0 Then Return If(_minSize.Width = _maxSize.Width, _maxSize.Width, Math.Min(Size.Width, _maxSize.Width))
+            If MyBase.FixedWidth() > 0 Then Return MyBase.FixedWidth()
+            Return If(_control IsNot Nothing AndAlso _control.MaximumSize.Width > 0, Size.Width, 0)
+        End Function
+
+        Friend Overrides Function Measure(width As Integer) As Integer
+            If _control Is Nothing Then Return Size.Height
+            Return CInt(_natural / Host.ScaleFactor.Height) + Room().Height
+        End Function
+
+        Friend Overrides Sub Calibrate(origin As Point)
+            If _control Is Nothing Then Return
+            Dim b = _control.Bounds
+            Dim r As New Rectangle(origin + New Size(Location), Size)
+            _offset = New Point(Math.Max(0, Math.Min(b.X - r.X, r.Width - b.Width)), Math.Max(0, Math.Min(b.Y - r.Y, r.Height - b.Height)))
+            _room = New Size(Math.Max(0, r.Width - b.Width), Math.Max(0, r.Height - b.Height))
+        End Sub
+
+        ''' <summary>Offset of the control in the item; for items the designer did not place, padding and caption.</summary>
+        Private Function Offset() As Point
+            If _offset.HasValue Then Return _offset.Value
+            Return New Point(Padding.Left + CaptionWidth(), Padding.Top)
+        End Function
+
+        Private Function Room() As Size
+            If _offset.HasValue Then Return _room
+            Return New Size(Padding.Left + Padding.Right + CaptionWidth(), Padding.Top + Padding.Bottom)
+        End Function
+
+        Private Function CaptionWidth() As Integer
+            If Not TextVisible OrElse String.IsNullOrEmpty(Text) Then Return 0
+            Return If(TextSize.Width > 0, TextSize.Width, TextRenderer.MeasureText(Text, System.Windows.Forms.Control.DefaultFont).Width) + 5
+        End Function
+
+        Friend Overrides Sub Place(lc As LayoutControl, origin As Point, shown As Boolean)
+            MyBase.Place(lc, origin, shown)
+            shown = shown AndAlso IsShown
+            If _control IsNot Nothing Then
+                If _control.Parent IsNot lc Then lc.Controls.Add(_control)
+                Dim o = Offset()
+                Dim r = lc.Px(New Rectangle(Abs.X + o.X, Abs.Y + o.Y, Math.Max(0, Abs.Width - Room().Width), Math.Max(0, Abs.Height - Room().Height)))
+                If shown Then _control.SetBounds(r.X, r.Y, r.Width, r.Height, If(TypeOf _control Is ScrollableControl, BoundsSpecified.All, BoundsSpecified.Location Or BoundsSpecified.Width))
+                If Not _lastShown.HasValue OrElse _lastShown.Value <> shown Then _control.Visible = shown
+                _lastShown = shown
+            End If
+            PlaceCaption(lc, shown AndAlso TextVisible AndAlso Not String.IsNullOrEmpty(Text) AndAlso _control IsNot Nothing)
+        End Sub
+
+        Private Sub PlaceCaption(lc As LayoutControl, shown As Boolean)
+            If _caption Is Nothing Then
+                If Not shown Then Return
+                _caption = New Label With {.AutoEllipsis = True}
+                lc.Controls.Add(_caption)
+            End If
+            _caption.Visible = shown
+            If Not shown Then Return
+            _caption.Text = Text
+            ' The caption takes the widest margin left around the control: left, top, right or bottom.
+            Dim c = _control.Bounds, box = lc.Px(Abs)
+            Dim sides = {c.Left - box.Left, c.Top - box.Top, box.Right - c.Right, box.Bottom - c.Bottom}
+            Select Case Array.IndexOf(sides, sides.Max())
+                Case 0
+                    _caption.SetBounds(box.X, c.Y, sides(0), c.Height)
+                    _caption.TextAlign = ContentAlignment.MiddleLeft
+                Case 1
+                    _caption.SetBounds(c.X, box.Y, c.Width, sides(1))
+                    _caption.TextAlign = ContentAlignment.BottomLeft
+                Case 2
+                    _caption.SetBounds(c.Right + 3, c.Y, sides(2) - 3, c.Height)
+                    _caption.TextAlign = ContentAlignment.MiddleLeft
+                Case Else
+                    _caption.SetBounds(c.X, c.Bottom, c.Width, sides(3))
+                    _caption.TextAlign = ContentAlignment.TopLeft
+            End Select
+        End Sub
+    End Class
+
+    Public Class LayoutItemImageOptions
+        Public Property SvgImage As DevExpress.Utils.Svg.SvgImage
+        Public Property SvgImageSize As Size
+        Public Property ImageToTextDistance As Integer
+    End Class
+
+    Public Class LayoutItemOptionsCustomization
+        Public Property AllowDrag As ItemDragDropMode
+    End Class
+
+    Public Class LayoutItemOptionsPrint
+        Public ReadOnly Property AppearanceItemControl As New DevExpress.Utils.AppearanceObject
+    End Class
+
+    ''' <summary>Cell of the item when its group's LayoutMode is Table.</summary>
+    Public Class OptionsTableLayoutItem
+        Private ReadOnly _item As BaseLayoutItem
+        Private _column As Integer
+        Private _row As Integer
+
+        Friend Sub New(item As BaseLayoutItem)
+            _item = item
+        End Sub
+
+        Public Property ColumnIndex As Integer
+            Get
+                Return _column
+            End Get
+            Set(value As Integer)
+                _column = value
+                _item.Changed()
+            End Set
+        End Property
+
+        Public Property RowIndex As Integer
+            Get
+                Return _row
+            End Get
+            Set(value As Integer)
+                _row = value
+                _item.Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class EmptySpaceItem
+        Inherits LayoutControlItem
+    End Class
+
+    Public Class SplitterItem
+        Inherits EmptySpaceItem
+
+        Friend Overrides Function FixedWidth() As Integer
+            Return Size.Width
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Group of items with an optional header (caption, expand button, header buttons) drawn as
+    ''' real controls of the LayoutControl, so they can be clicked.
+    ''' </summary>
+    Public Class LayoutGroup
+        Inherits BaseLayoutItem
+
+        Private Const HeaderHeight As Integer = 30
+        Private _expanded As Boolean = True
+        Private _expandButtonVisible As Boolean
+        Private _bordersVisible As Boolean = True
+        Private _layoutMode As Utils.LayoutMode
+        Private _caption As Label
+        Private _expander As Button
+        Private ReadOnly _buttons As New List(Of Button)
+
+        Public Sub New()
+            Padding = New Utils.Padding(10)
+            Items = New LayoutGroupItemCollection(Me)
+            CustomHeaderButtons = New BaseButtonCollection(Me)
+            OptionsTableLayoutGroup = New OptionsTableLayoutGroup(Me)
+        End Sub
+
+        Public ReadOnly Property Items As LayoutGroupItemCollection
+        Public ReadOnly Property CustomHeaderButtons As BaseButtonCollection
+        Public ReadOnly Property OptionsTableLayoutGroup As OptionsTableLayoutGroup
+        Public Property EnableIndentsWithoutBorders As DevExpress.Utils.DefaultBoolean = DevExpress.Utils.DefaultBoolean.Default
+        Public Property GroupStyle As DevExpress.Utils.GroupStyle
+        Public Property AllowCustomizeChildren As Boolean = True
+        Public ReadOnly Property AppearanceGroup As New DevExpress.Utils.AppearanceObject
+        Public ReadOnly Property CaptionImageOptions As New GroupCaptionImageOptions
+        Public Property HeaderButtonsLocation As DevExpress.Utils.GroupElementLocation
+        Public ReadOnly Property OptionsItemText As New OptionsItemText
+
+        Public Event CustomButtonChecked As EventHandler(Of DevExpress.XtraBars.Docking2010.BaseButtonEventArgs)
+        Public Event CustomButtonUnchecked As EventHandler(Of DevExpress.XtraBars.Docking2010.BaseButtonEventArgs)
+        Public Event Shown As EventHandler
+        Public Event Hidden As EventHandler
+        Public Event Click As EventHandler
+
+        Public Property Expanded As Boolean
+            Get
+                Return _expanded
+            End Get
+            Set(value As Boolean)
+                If _expanded = value Then Return
+                _expanded = value
+                Changed()
+                OnShownChanged()
+                Host?.OnGroupExpandChanged(Me)
+            End Set
+        End Property
+
+        Public Property ExpandButtonVisible As Boolean
+            Get
+                Return _expandButtonVisible
+            End Get
+            Set(value As Boolean)
+                _expandButtonVisible = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property GroupBordersVisible As Boolean
+            Get
+                Return _bordersVisible
+            End Get
+            Set(value As Boolean)
+                _bordersVisible = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property LayoutMode As Utils.LayoutMode
+            Get
+                Return _layoutMode
+            End Get
+            Set(value As Utils.LayoutMode)
+                _layoutMode = value
+                Changed()
+            End Set
+        End Property
+
+        Public Function AddItem(item As BaseLayoutItem) As BaseLayoutItem
+            Items.Add(item)
+            Return item
+        End Function
+
+        Public Sub Add(item As BaseLayoutItem)
+            Items.Add(item)
+        End Sub
+
+        Friend Overrides Sub OnShownChanged()
+            If IsShown AndAlso _expanded Then RaiseEvent Shown(Me, EventArgs.Empty) Else RaiseEvent Hidden(Me, EventArgs.Empty)
+        End Sub
+
+        Private ReadOnly Property HasHeader As Boolean
+            Get
+                Return _bordersVisible AndAlso TextVisible
+            End Get
+        End Property
+
+        ''' <summary>Room between the group's edge and its items.</summary>
+        Private Function Insets() As System.Windows.Forms.Padding
+            If _bordersVisible Then Return New System.Windows.Forms.Padding(Padding.Left + 2, Padding.Top + 2 + If(HasHeader, HeaderHeight, 0), Padding.Right + 2, Padding.Bottom + 2)
+            If Parent Is Nothing OrElse EnableIndentsWithoutBorders = DevExpress.Utils.DefaultBoolean.True Then Return Padding
+            Return System.Windows.Forms.Padding.Empty
+        End Function
+
+        Friend Overrides Sub Calibrate(origin As Point)
+            Dim ins = Insets()
+            For Each item In Items
+                item.Calibrate(origin + New Size(Location) + New Size(ins.Left, ins.Top))
+            Next
+        End Sub
+
+        Friend Overrides Function Measure(width As Integer) As Integer
+            If Not _expanded Then Return HeaderHeight + 8
+            Dim ins = Insets()
+            Dim content = Math.Max(0, width - ins.Horizontal)
+            Dim used = If(_layoutMode = Utils.LayoutMode.Table, ArrangeTable(content), ArrangeRegular(content))
+            For Each item In Items
+                item.Rect.Offset(ins.Left, ins.Top)
+            Next
+            Return used + ins.Vertical
+        End Function
+
+        ''' <summary>
+        ''' Maps the designer's column edges onto the new width: spans that no shown item covers
+        ''' close, spans covered by a fixed-width item keep their size, the rest share what is
+        ''' left. Then each item goes right below the items that touched its top in the designer.
+        ''' Returns the height used.
+        ''' </summary>
+        Private Function ArrangeRegular(width As Integer) As Integer
+            Dim placed = Items.Where(Function(i) Not i.Size.IsEmpty).ToList()
+            Dim edges = placed.SelectMany(Function(i) {i.Location.X, i.Location.X + i.Size.Width}).Concat({0}).Distinct().OrderBy(Function(e) e).ToList()
+            Dim lengths(edges.Count - 1) As Double
+            Dim flexible(edges.Count - 1) As Boolean
+            For k = 0 To edges.Count - 2
+                Dim a = edges(k), b = edges(k + 1)
+                Dim cover = placed.Where(Function(i) i.IsShown AndAlso i.Location.X <= a AndAlso i.Location.X + i.Size.Width >= b).ToList()
+                Dim fixedItem = cover.FirstOrDefault(Function(i) i.FixedWidth() > 0)
+                If fixedItem IsNot Nothing Then
+                    lengths(k) = (b - a) * fixedItem.FixedWidth() / Math.Max(1, fixedItem.Size.Width)
+                ElseIf cover.Count > 0 Then
+                    lengths(k) = b - a
+                    flexible(k) = True
+                End If
+            Next
+            Dim flex = Enumerable.Range(0, edges.Count).Where(Function(k) flexible(k)).Sum(Function(k) lengths(k))
+            Dim extra = width - lengths.Sum()
+            Dim newEdge As New Dictionary(Of Integer, Integer)
+            Dim x As Double = 0
+            For k = 0 To edges.Count - 1
+                newEdge(edges(k)) = CInt(x)
+                If flexible(k) AndAlso flex > 0 Then lengths(k) = Math.Max(0, lengths(k) + extra * lengths(k) / flex)
+                x += lengths(k)
+            Next
+
+            Dim used = 0
+            For Each item In placed.OrderBy(Function(i) i.Location.Y)
+                Dim top = item.Location.Y
+                Dim above = placed.Where(Function(d) d IsNot item AndAlso d.Location.Y + d.Size.Height <= top AndAlso
+                    d.Location.X < item.Location.X + item.Size.Width AndAlso item.Location.X < d.Location.X + d.Size.Width).ToList()
+                If above.Count > 0 Then
+                    Dim nearest = above.Max(Function(d) d.Location.Y + d.Size.Height)
+                    top = above.Where(Function(d) d.Location.Y + d.Size.Height = nearest).Max(Function(d) d.Rect.Bottom) + top - nearest
+                End If
+                Dim left = newEdge(item.Location.X), w = newEdge(item.Location.X + item.Size.Width) - left
+                item.Rect = New Rectangle(left, top, w, If(item.IsShown, item.Measure(w), 0))
+                used = Math.Max(used, item.Rect.Bottom)
+            Next
+            For Each item In Items.Where(Function(i) i.Size.IsEmpty)
+                item.Rect = New Rectangle(0, used, width, If(item.IsShown, item.Measure(width), 0))
+                used = item.Rect.Bottom
+            Next
+            Return used
+        End Function
+
+        ''' <summary>
+        ''' Spreads extra height over the rows where only empty space items lie or, if there are
+        ''' none, only empty space and items holding a container control; what lies below moves down.
+        ''' </summary>
+        Friend Sub Stretch(extra As Integer)
+            Dim shown = Items.Where(Function(i) i.IsShown AndAlso i.Rect.Height > 0).ToList()
+            Dim edges = shown.SelectMany(Function(i) {i.Rect.Top, i.Rect.Bottom}).Distinct().OrderBy(Function(e) e).ToList()
+            For Each containers In {False, True}
+                Dim flexible = Enumerable.Range(0, Math.Max(0, edges.Count - 1)).Where(Function(k) shown.All(Function(i) i.Rect.Bottom <= edges(k) OrElse i.Rect.Top >= edges(k + 1) OrElse
+                    (TypeOf i Is EmptySpaceItem AndAlso Not TypeOf i Is SplitterItem) OrElse (containers AndAlso TypeOf TryCast(i, LayoutControlItem)?.Control Is ScrollableControl))).ToList()
+                Dim total = flexible.Sum(Function(k) edges(k + 1) - edges(k))
+                If total = 0 Then Continue For
+                Dim moved As New Dictionary(Of Integer, Integer)
+                Dim shift = 0.0
+                For k = 0 To edges.Count - 1
+                    moved(edges(k)) = edges(k) + CInt(shift)
+                    If flexible.Contains(k) Then shift += extra * (edges(k + 1) - edges(k)) / total
+                Next
+                For Each i In shown
+                    i.Rect = New Rectangle(i.Rect.X, moved(i.Rect.Top), i.Rect.Width, moved(i.Rect.Bottom) - moved(i.Rect.Top))
+                Next
+                Rect.Height += extra
+                Return
+            Next
+        End Sub
+
+        ''' <summary>Table mode: percent columns share the width left by absolute ones; rows are as tall as their tallest item or their absolute height.</summary>
+        Private Function ArrangeTable(width As Integer) As Integer
+            Dim cols = OptionsTableLayoutGroup.ColumnDefinitions, rows = OptionsTableLayoutGroup.RowDefinitions
+            Dim cells = Items.Select(Function(i) If(TryCast(i, LayoutControlItem)?.OptionsTableLayoutItem, New OptionsTableLayoutItem(i))).ToList()
+            Dim nc = Math.Max(cols.Count, If(cells.Count > 0, cells.Max(Function(c) c.ColumnIndex) + 1, 0))
+            Dim nr = Math.Max(rows.Count, If(cells.Count > 0, cells.Max(Function(c) c.RowIndex) + 1, 0))
+            Dim widths(nc) As Double, heights(nr) As Integer
+            Dim absolute = Enumerable.Range(0, cols.Count).Where(Function(c) cols(c).SizeType = SizeType.Absolute).Sum(Function(c) cols(c).Width)
+            Dim percent = Enumerable.Range(0, nc).Sum(Function(c) If(c >= cols.Count, 100, If(cols(c).SizeType = SizeType.Absolute, 0, cols(c).Width)))
+            For c = 0 To nc - 1
+                If c < cols.Count AndAlso cols(c).SizeType = SizeType.Absolute Then
+                    widths(c) = cols(c).Width
+                ElseIf percent > 0 Then
+                    widths(c) = Math.Max(0, width - absolute) * If(c < cols.Count, cols(c).Width, 100) / percent
+                End If
+            Next
+            For r = 0 To rows.Count - 1
+                If rows(r).SizeType = SizeType.Absolute Then heights(r) = CInt(rows(r).Height)
+            Next
+            For i = 0 To cells.Count - 1
+                If Items(i).IsShown Then heights(cells(i).RowIndex) = Math.Max(heights(cells(i).RowIndex), Items(i).Measure(CInt(widths(cells(i).ColumnIndex))))
+            Next
+            For i = 0 To cells.Count - 1
+                Dim c = cells(i).ColumnIndex, r = cells(i).RowIndex
+                Dim left = CInt(widths.Take(c).Sum())
+                Items(i).Rect = New Rectangle(left, heights.Take(r).Sum(), CInt(widths.Take(c + 1).Sum()) - left, If(Items(i).IsShown, heights(r), 0))
+            Next
+            Return heights.Sum()
+        End Function
+
+        Friend Overrides Sub Place(lc As LayoutControl, origin As Point, shown As Boolean)
+            MyBase.Place(lc, origin, shown)
+            shown = shown AndAlso IsShown
+            If shown AndAlso _bordersVisible Then lc.Frames.Add(Me)
+            PlaceHeader(lc, shown AndAlso HasHeader)
+            For Each item In Items
+                item.Place(lc, Abs.Location, shown AndAlso _expanded)
+            Next
+        End Sub
+
+        Private Sub PlaceHeader(lc As LayoutControl, shown As Boolean)
+            If _caption Is Nothing Then
+                If Not shown Then Return
+                _caption = New Label With {.AutoEllipsis = True, .TextAlign = ContentAlignment.MiddleLeft}
+                _expander = New Button With {.FlatStyle = FlatStyle.Flat, .Size = New Size(24, 23)}
+                AddHandler _caption.Click, Sub() RaiseEvent Click(Me, EventArgs.Empty)
+                AddHandler _expander.Click, Sub() Expanded = Not _expanded
+                lc.Controls.AddRange({_caption, _expander})
+            End If
+            Dim box = lc.Px(Abs), x = box.X + 6, y = box.Y + 3
+            _expander.Visible = shown AndAlso _expandButtonVisible
+            _expander.Text = If(_expanded, "-", "+")
+            _expander.SetBounds(x, y, 24, 23)
+            If _expander.Visible Then x += 28
+            _caption.Visible = shown
+            _caption.Text = Text
+            _caption.SetBounds(x, y, Math.Min(TextRenderer.MeasureText(Text, _caption.Font).Width + 10, Math.Max(0, box.Right - x - 6)), 23)
+            x = _caption.Right + 4
+            For i = 0 To Math.Max(_buttons.Count, CustomHeaderButtons.Count) - 1
+                If i = _buttons.Count Then
+                    _buttons.Add(New Button With {.FlatStyle = FlatStyle.Flat, .Height = 23})
+                    AddHandler _buttons(i).Click, AddressOf HeaderButtonClick
+                    lc.Controls.Add(_buttons(i))
+                End If
+                Dim b = If(i < CustomHeaderButtons.Count, CustomHeaderButtons(i), Nothing)
+                Dim gb = TryCast(b, DevExpress.XtraEditors.ButtonsPanelControl.GroupBoxButton)
+                _buttons(i).Tag = b
+                _buttons(i).Visible = shown AndAlso b IsNot Nothing AndAlso (gb Is Nothing OrElse gb.Visible)
+                If b Is Nothing Then Continue For
+                _buttons(i).Text = If(b.Properties.Checked, ChrW(&H2713) & " ", "") & If(gb IsNot Nothing AndAlso gb.UseCaption, gb.Caption, "")
+                _buttons(i).SetBounds(x, y, TextRenderer.MeasureText(_buttons(i).Text, _buttons(i).Font).Width + 16, 23)
+                If _buttons(i).Visible Then x = _buttons(i).Right + 4
+            Next
+        End Sub
+
+        ''' <summary>A check button toggles Checked and raises CustomButtonChecked or CustomButtonUnchecked.</summary>
+        Private Sub HeaderButtonClick(sender As Object, e As EventArgs)
+            Dim b = TryCast(CType(sender, Button).Tag, IBaseButton)
+            Dim gb = TryCast(b, DevExpress.XtraEditors.ButtonsPanelControl.GroupBoxButton)
+            If b Is Nothing OrElse (gb IsNot Nothing AndAlso gb.Style <> DevExpress.XtraBars.Docking2010.ButtonStyle.CheckButton) Then Return
+            b.Properties.Checked = Not b.Properties.Checked
+            Dim args As New DevExpress.XtraBars.Docking2010.BaseButtonEventArgs(b)
+            If b.Properties.Checked Then RaiseEvent CustomButtonChecked(Me, args) Else RaiseEvent CustomButtonUnchecked(Me, args)
+            Changed()
+        End Sub
+    End Class
+
+    Public Class LayoutControlGroup
+        Inherits LayoutGroup
+    End Class
+
+    ''' <summary>List owned by a layout group: every change lays the group's LayoutControl out again.</summary>
+    Public Class LayoutGroupCollection(Of T)
+        Inherits Collection(Of T)
+
+        Friend ReadOnly Group As LayoutGroup
+
+        Friend Sub New(group As LayoutGroup)
+            Me.Group = group
+        End Sub
+
+        Public Sub AddRange(items As T())
+            For Each i In items
+                Add(i)
+            Next
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
+            MyBase.InsertItem(index, item)
+            Group.Changed()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            Group.Changed()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            Group.Changed()
+        End Sub
+    End Class
+
+    Public Class LayoutGroupItemCollection
+        Inherits LayoutGroupCollection(Of BaseLayoutItem)
+
+        Friend Sub New(group As LayoutGroup)
+            MyBase.New(group)
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As BaseLayoutItem)
+            If item.Parent IsNot Nothing Then item.Parent.Items.Remove(item)
+            item.Parent = Group
+            MyBase.InsertItem(Math.Min(index, Count), item)
+        End Sub
+    End Class
+
+    Public Class BaseButtonCollection
+        Inherits LayoutGroupCollection(Of IBaseButton)
+
+        Friend Sub New(group As LayoutGroup)
+            MyBase.New(group)
+        End Sub
+    End Class
+
+    Public Class GroupCaptionImageOptions
+        Public Property SvgImage As DevExpress.Utils.Svg.SvgImage
+        Public Property Location As DevExpress.Utils.GroupElementLocation
+    End Class
+
+    Public Class OptionsItemText
+        Public Property TextToControlDistance As Integer
+    End Class
+
+    Public Class OptionsTableLayoutGroup
+        Friend Sub New(group As LayoutGroup)
+            ColumnDefinitions = New ColumnDefinitions(group)
+            RowDefinitions = New RowDefinitions(group)
+        End Sub
+
+        Public ReadOnly Property ColumnDefinitions As ColumnDefinitions
+        Public ReadOnly Property RowDefinitions As RowDefinitions
+        Public Property AutoSizeDefaultDefinitionLength As Integer
+        Public Property ShrinkEmptyAutoSizeDefinition As DevExpress.Utils.DefaultBoolean
+    End Class
+
+    Public Class ColumnDefinitions
+        Inherits LayoutGroupCollection(Of ColumnDefinition)
+
+        Friend Sub New(group As LayoutGroup)
+            MyBase.New(group)
+        End Sub
+    End Class
+
+    Public Class RowDefinitions
+        Inherits LayoutGroupCollection(Of RowDefinition)
+
+        Friend Sub New(group As LayoutGroup)
+            MyBase.New(group)
+        End Sub
+    End Class
+
+    Public Class ColumnDefinition
+        Public Property SizeType As SizeType = SizeType.Percent
+        Public Property Width As Double = 100
+    End Class
+
+    Public Class RowDefinition
+        Public Property SizeType As SizeType = SizeType.AutoSize
+        Public Property Height As Double
+    End Class
+
+    Public Class LayoutGroupEventArgs
+        Inherits EventArgs
+
+        Public Sub New(group As LayoutGroup)
+            Me.Group = group
+        End Sub
+
+        Public ReadOnly Property Group As LayoutGroup
+    End Class
+
+End Namespace
