@@ -24,9 +24,9 @@ Partial Public Class AudioConfiguration
     ''' Replaced by the SD repository passed to Setup; the new instance only covers calls made
     ''' before Setup runs.
     ''' </summary>
-    Dim _meSluRepo As TORVEREX.sd.tREPO = New TORVEREX.sd.tREPO
-    Dim _meZacRepo As TORVEREX.sd.tREPO = New TORVEREX.sd.tREPO
-    Dim _meOtherRepo As TORVEREX.sd.tREPO
+    Dim _meSluRepo As TORVEREX.SdCard.tREPO = New TORVEREX.SdCard.tREPO
+    Dim _meZacRepo As TORVEREX.SdCard.tREPO = New TORVEREX.SdCard.tREPO
+    Dim _meOtherRepo As TORVEREX.SdCard.tREPO
     Dim audioPlaying As Boolean
     ''' <summary>
     ''' Player shared by the whole control, so one player instance serves every row.
@@ -67,7 +67,6 @@ Partial Public Class AudioConfiguration
     Dim affectedRows As New List(Of DataRow)()
     Dim _pendingDeletions As New List(Of String)
     Dim _pendingAdditions As New Dictionary(Of String, String)
-    Dim audioWorker As New BackgroundWorker()
 
 #End Region
 
@@ -146,7 +145,7 @@ Partial Public Class AudioConfiguration
     ''' Chains to the parameterless constructor first, so controls and the table exist before Setup
     ''' loads the repositories.
     ''' </summary>
-    Public Sub New(slurepoCFG As TORVEREX.sd.tREPO, zacRepo As TORVEREX.sd.tREPO, plant As TORVEREX.plant.tPLANT)
+    Public Sub New(slurepoCFG As TORVEREX.SdCard.tREPO, zacRepo As TORVEREX.SdCard.tREPO, plant As TORVEREX.plant.tPLANT)
         Me.New()
 
         Setup(slurepoCFG, zacRepo, plant)
@@ -158,7 +157,7 @@ Partial Public Class AudioConfiguration
     ''' fileTABLE or FileTABLE2 is Nothing counts as not empty, so Setup still calls loadSave for
     ''' it.
     ''' </summary>
-    Private Function IsEmptyRepo(repo As TORVEREX.sd.tREPO) As Boolean
+    Private Function IsEmptyRepo(repo As TORVEREX.SdCard.tREPO) As Boolean
         Return repo.fileTABLE IsNot Nothing AndAlso repo.fileTABLE.Count = 0 AndAlso
            repo.lenTotal = 0 AndAlso
            ((repo.FileTABLE2 IsNot Nothing AndAlso repo.FileTABLE2.Count = 0))
@@ -189,7 +188,7 @@ Partial Public Class AudioConfiguration
 
                         ' Create and populate the audio structure
                         Dim audioFileInfo = New FileInfo(audioFile)
-                        Dim newAudioStructure As TORVEREX.sd.AudioStructure = Nothing
+                        Dim newAudioStructure As TORVEREX.SdCard.AudioStructure = Nothing
                         newAudioStructure.FileName = audioFileInfo.Name
                         ' Uses floating division, then two decimals in the current culture. For
                         ' example, a file of 1536 bytes gives "1.50", or "1,50" under a
@@ -237,7 +236,7 @@ Partial Public Class AudioConfiguration
     ''' The order matters: store the plant and repositories, run loadSave if either repository holds
     ''' anything, build the grid, then warn about empty storage and adjust the layout.
     ''' </summary>
-    Public Sub Setup(slurepoCFG As TORVEREX.sd.tREPO, zacRepo As TORVEREX.sd.tREPO, plant As TORVEREX.plant.tPLANT)
+    Public Sub Setup(slurepoCFG As TORVEREX.SdCard.tREPO, zacRepo As TORVEREX.SdCard.tREPO, plant As TORVEREX.plant.tPLANT)
         _plant = plant
 
         _meSluRepo = slurepoCFG
@@ -270,7 +269,7 @@ Partial Public Class AudioConfiguration
         End If
 
         ' ComeliTracking projects never show the frequency selector.
-        If ProjMan.project_info.projectType = Info.ProjectType.ComeliTracking Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.ComeliTracking Then
             LayoutControlItemHz.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
         End If
     End Sub

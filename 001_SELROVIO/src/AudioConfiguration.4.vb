@@ -175,7 +175,7 @@ Partial Public Class AudioConfiguration
         dt.Columns.Add("Id", GetType(String))
         dt.Columns.Add("ZoneName", GetType(String))
 
-        For Each zone As TORVEREX.zac.tZAC In _plant.all_zacs
+        For Each zone As TORVEREX.ZacModule.ZacZone In _plant.all_zacs
             dt.Rows.Add(zone.Oid, zone.name)
         Next
 
@@ -545,7 +545,7 @@ Partial Public Class AudioConfiguration
     ''' path. An id recorded in _oldSluIds is reused unless mustReindex is set, so a message rebuilt
     ''' with the same name keeps its earlier id.
     ''' </summary>
-    Public Sub addNewSDFile(filename As String, audio As TORVEREX.sd.AudioStructure)
+    Public Sub addNewSDFile(filename As String, audio As TORVEREX.SdCard.AudioStructure)
         Try
             Dim filenameNoExt As String = audio.FileName
             Dim oid As Integer
@@ -598,7 +598,7 @@ Partial Public Class AudioConfiguration
     ''' Registers a message in the ZAC repository with length 0 and queues its path, reusing an id
     ''' from _oldZacIds by the same rule as addNewSDFile. An empty name is ignored.
     ''' </summary>
-    Public Sub addNewZACFile(filename As String, isMp3 As Boolean, audio As TORVEREX.sd.AudioStructure)
+    Public Sub addNewZACFile(filename As String, isMp3 As Boolean, audio As TORVEREX.SdCard.AudioStructure)
         Try
             Dim filenameNoExt As String = audio.FileName
             If filenameNoExt = "" Then Return

@@ -123,7 +123,7 @@ Partial Public Class AudioConfiguration
                 _meZacRepo.Clear()
 
                 ' WALLY2 projects never see this prompt, and an empty table never prompts either.
-                If (ProjMan.project_info.projectType <> TORVEREX.info.ProjectType.WALLY2) Then
+                If (ProjMan.project_info.projectType <> TORVEREX.ProjectInfoModule.ProjectType.WALLY2) Then
                     Dim message As String = TranslationExtensions.Localize("All zone audio files will be recompiled according to the selected frequency")
                     If (_dataSourceAudio.Rows.Count <> 0 AndAlso FlyoutMessageHelper.Show("Warning",
                                       message,
@@ -238,7 +238,7 @@ Partial Public Class AudioConfiguration
     ''' frequency in LookUpEditHz makes the ToString calls throw.
     ''' </summary>
     Private Sub ProcessAudioRow(row As System.Data.DataRow)
-        Dim message As New TORVEREX.sd.AudioStructure
+        Dim message As New TORVEREX.SdCard.AudioStructure
         Dim fileName As String = Path.GetFileName(row.Item(0).ToString)
         Dim savedSD As Boolean = Convert.ToBoolean(row.Item(5))
 
@@ -314,7 +314,7 @@ Partial Public Class AudioConfiguration
             End If
 
             ' Aggiorno i tZAC impattati in memoria (dentro _plant)
-            For Each z As TORVEREX.zac.tZAC In _plant.all_zacs
+            For Each z As TORVEREX.ZacModule.ZacZone In _plant.all_zacs
                 ' Zones are matched by Oid. A listed zone is pointed at this file and enabled. An
                 ' unlisted zone that still points here is disabled and cleared. A zone pointing at
                 ' another file is left as it is. msg_1 follows the same rule for the second

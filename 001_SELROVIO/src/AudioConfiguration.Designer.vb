@@ -418,7 +418,7 @@ Partial Class AudioConfiguration
         'AudioStructureBindingSource
         '
         Me.AudioStructureBindingSource.AllowNew = True
-        Me.AudioStructureBindingSource.DataSource = GetType(TORVEREX.sd.AudioStructure)
+        Me.AudioStructureBindingSource.DataSource = GetType(TORVEREX.SdCard.AudioStructure)
         '
         'AudioConfiguration
         '

@@ -10,7 +10,7 @@ Imports TORVEREX.FlyoutMessageHelper
 ''' flyout warning plus a log entry instead of throwing.
 ''' </summary>
 Public Class AudioHelper
-    Public Shared Sub addSDFile(fi As IO.FileInfo, audio As sd.AudioStructure, _meSluRepo As sd.tREPO, _tempSDPathQueue As Queue(Of WaveRepoInfo))
+    Public Shared Sub addSDFile(fi As IO.FileInfo, audio As SdCard.AudioStructure, _meSluRepo As SdCard.tREPO, _tempSDPathQueue As Queue(Of WaveRepoInfo))
         Try
             Dim id = _meSluRepo.seek_id_by_mnemokey(fi.Name)
             ' An empty id means no message with this file name is in the repository yet; names
@@ -29,7 +29,7 @@ Public Class AudioHelper
         End Try
     End Sub
 
-    Public Shared Sub ConvertAndValidateFile(fi As IO.FileInfo, type As String, waveType As WAVETYPE, audio As sd.AudioStructure, myWave As WaveFormat, codec As String, sampleRate As Integer, bitRate As String, _tempSDPathQueue As Queue(Of WaveRepoInfo), _meSluRepo As sd.tREPO, Optional maxSize As Long = 0)
+    Public Shared Sub ConvertAndValidateFile(fi As IO.FileInfo, type As String, waveType As WAVETYPE, audio As SdCard.AudioStructure, myWave As WaveFormat, codec As String, sampleRate As Integer, bitRate As String, _tempSDPathQueue As Queue(Of WaveRepoInfo), _meSluRepo As SdCard.tREPO, Optional maxSize As Long = 0)
         Dim ffmpeg_line As New System.Text.StringBuilder
         Dim output As String, argline As String
         Dim fTemp As New IO.FileInfo(fi.FullName)
@@ -78,7 +78,7 @@ Public Class AudioHelper
     ''' Returns True if the file exists. Otherwise it copies back the stored file named after the
     ''' repository id for that name: C:\msg\bell.wav with id 005 is restored from C:\msg\005.slu.
     ''' </summary>
-    Private Shared Function CheckExistingFile(fi As IO.FileInfo, ByRef repo As sd.tREPO, extension As String) As Boolean
+    Private Shared Function CheckExistingFile(fi As IO.FileInfo, ByRef repo As SdCard.tREPO, extension As String) As Boolean
         If Not IO.File.Exists(fi.FullName) Then
             Dim searchField = repo.seek_id_by_mnemokey(fi.Name)
             If searchField Is Nothing Then
@@ -96,7 +96,7 @@ Public Class AudioHelper
         Return True
     End Function
 
-    Public Shared Sub addNewSDFile(filename As String, audio As sd.AudioStructure, _meSluRepo As sd.tREPO, _tempSDPathQueue As Queue(Of WaveRepoInfo))
+    Public Shared Sub addNewSDFile(filename As String, audio As SdCard.AudioStructure, _meSluRepo As SdCard.tREPO, _tempSDPathQueue As Queue(Of WaveRepoInfo))
         Try
             Dim mnemonic As String = audio.FileName
             Dim newid As Integer = _meSluRepo.valid_id

@@ -29,7 +29,7 @@ Public Class ComponentComparer
     ''' Messages differ if the enable flags differ; otherwise file names are trimmed, with Nothing
     ''' read as empty, so Nothing, "" and "  " all match.
     ''' </summary>
-    Public Shared Function AreMsgEqual(a As Types.msg, b As Types.msg) As Boolean
+    Public Shared Function AreMsgEqual(a As Types.MessageSettings, b As Types.MessageSettings) As Boolean
         If a.enable <> b.enable Then Return False
         Dim na As String = If(a.msgfile, "").Trim()
         Dim nb As String = If(b.msgfile, "").Trim()
@@ -105,8 +105,8 @@ Public Class ComponentComparer
     ''' Copies a key in the same way as CopyGpi: the exec pack is built in a local and assigned at
     ''' the end, and only a soundPak payload gets a fresh copy.
     ''' </summary>
-    Public Shared Function copyKey(ByVal original As TORVEREX.kbd.tKey) As TORVEREX.kbd.tKey
-        Dim temp As New TORVEREX.kbd.tKey
+    Public Shared Function copyKey(ByVal original As TORVEREX.Keyboards.tKey) As TORVEREX.Keyboards.tKey
+        Dim temp As New TORVEREX.Keyboards.tKey
         temp.ENABLE = original.ENABLE
         temp.type = original.type
         temp.DURATION = original.DURATION

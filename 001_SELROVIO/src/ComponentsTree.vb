@@ -102,7 +102,7 @@ Public Class ComponentsTree
         End If
     End Sub
 
-    Public Sub AddEV8Z(element As ecu.tECU, plantId As Integer)
+    Public Sub AddEV8Z(element As EcuModule.Ecu, plantId As Integer)
         ' First throws if no plant node has this id, so the plant must already be in the tree.
         Dim plantNode = MyBase.Item(0).Childs.First(Function(x) x.PlantId = plantId)
         plantNode.Childs.Add(plantNode.AddMX8(element, plantId))
@@ -158,7 +158,7 @@ Public Class ComponentsTree
         End If
     End Sub
 
-    Friend Sub AddKeyboard(element As kbd.tKBD?, plantId As Integer)
+    Friend Sub AddKeyboard(element As Keyboards.Keyboard?, plantId As Integer)
 
         ' Throws if the plant is not in the tree.
         Dim plantNode = MyBase.Item(0).Childs.First(Function(x) x.PlantId = plantId)
@@ -196,7 +196,7 @@ Public Class ComponentsTree
         _treeNode.Childs.Add(_treeNode.AddModule(element, selNode.PlantId, selNode.Type))
     End Sub
 
-    Friend Sub AddMML(element As mml.tMML?, plantId As Integer)
+    Friend Sub AddMML(element As MmlModule.MmlBus?, plantId As Integer)
 
         Dim plantNode = MyBase.Item(0).Childs.First(Function(x) x.PlantId = plantId)
 
@@ -205,7 +205,7 @@ Public Class ComponentsTree
         plantNode.Childs.Add(plantNode.AddMML(element, plantId))
     End Sub
 
-    Friend Sub AddMIU(element As miu.tMIU?, plantId As Integer)
+    Friend Sub AddMIU(element As MiuModule.MiuBus?, plantId As Integer)
         Dim plantNode = MyBase.Item(0).Childs.First(Function(x) x.PlantId = plantId)
         plantNode.Childs.Add(plantNode.AddMIU(element, plantId))
     End Sub

@@ -96,7 +96,7 @@ Public Class ComponentsTreeList
     ''' Holds the keyboard built by the latest CloneKeyboard call. It is replaced on every iteration
     ''' of a multi-copy duplication.
     ''' </summary>
-    Private PastedKeyboard As kbd.tKBD
+    Private PastedKeyboard As Keyboards.Keyboard
 
     ''' <summary>
     ''' Content of the duplication flyout. A new instance is created on each keyboard copy and
@@ -195,10 +195,10 @@ Public Class ComponentsTreeList
     ''' keyboard section.
     ''' </summary>
     Public Function UpdateNode(oldNode As FocusedNodeInfo, newNode As FocusedNodeInfo)
-        Dim focusedNode As Tree.NodeTree
+        Dim focusedNode As NodeTree
         If oldNode.Level = TreeNodeLevel.Keyboard Then
-            Dim zoneNode As System.ComponentModel.BindingList(Of Tree.NodeTree) = Model(0).Childs.First(Function(x) x.PlantId = oldNode.PlantId).Childs
-            Dim keyboardSectionNode As Tree.NodeTree = zoneNode.FirstOrDefault(Function(x) x.Level = TreeNodeLevel.Keyboard AndAlso x.TypeComponent = TypeComponent.NONE)
+            Dim zoneNode As System.ComponentModel.BindingList(Of NodeTree) = Model(0).Childs.First(Function(x) x.PlantId = oldNode.PlantId).Childs
+            Dim keyboardSectionNode As NodeTree = zoneNode.FirstOrDefault(Function(x) x.Level = TreeNodeLevel.Keyboard AndAlso x.TypeComponent = TypeComponent.NONE)
             If keyboardSectionNode Is Nothing Then
                 Return Nothing
             End If
@@ -228,13 +228,13 @@ Public Class ComponentsTreeList
     Private Function GetObjectType(obj As Object) As String
         If obj Is Nothing Then
             Return "Unknown"
-        ElseIf TypeOf obj Is ecu.tECU Then
+        ElseIf TypeOf obj Is EcuModule.Ecu Then
             Return "ECU Device"
-        ElseIf TypeOf obj Is kbd.tKBD Then
+        ElseIf TypeOf obj Is Keyboards.Keyboard Then
             Return "Keyboard"
         ElseIf TypeOf obj Is plant.tPLANT Then
             Return "Plant"
-        ElseIf TypeOf obj Is sel.tSEL Then
+        ElseIf TypeOf obj Is Selection.DabTable Then
             Return "Selection Object"
         Else
             Return obj.GetType().Name
@@ -344,10 +344,10 @@ Public Class ComponentsTreeList
                         Select Case item.Tag.ToString()
                             Case "matrix"
                                 item.Visible = Not (funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2)
+                                       ProjectInfoModule.ProjectType.project2)
                             Case "cev"
                                 item.Visible = funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2
+                                       ProjectInfoModule.ProjectType.project2
                             Case "device"
                                 ' This is an exact string test. The three V2 devices appear only
                                 ' when FirmwareVersion is exactly "1.4.X"; any other value,
@@ -359,7 +359,7 @@ Public Class ComponentsTreeList
                                     item.Visible = False
                                 Else
                                     If funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 Then
+                                       ProjectInfoModule.ProjectType.project2 Then
                                         ' In project2 every device except VVF is offered. In other
                                         ' project types all of them are offered.
                                         item.Visible = Not (item.Name = "TsmItemAddVVF")
@@ -402,26 +402,26 @@ Public Class ComponentsTreeList
                         ElseIf selNode.Type = TypeComponent.EV6Z Then
                             shouldDisable = Me.TreeList.FocusedNode.Nodes.Count > 5
                             If funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 _
+                                       ProjectInfoModule.ProjectType.project2 _
                              AndAlso item.Tag.ToString() = "add" Then
                                 item.Visible = False
                             End If
 
                         ElseIf item.Tag.ToString() = "delete" AndAlso selNode.Type = TypeComponent.KBVVF _
                             AndAlso funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 Then
+                                       ProjectInfoModule.ProjectType.project2 Then
                             item.Visible = False
 
                         ElseIf item.Tag.ToString() = "delete" AndAlso
                         funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 AndAlso selNode.Type = TypeComponent.MZV2 Then
+                                       ProjectInfoModule.ProjectType.project2 AndAlso selNode.Type = TypeComponent.MZV2 Then
                             item.Visible = False
                         ElseIf item.Tag.ToString() = "Duplicate" Then
                             item.Visible = False
                         End If
 
                         If shouldDisable = True _
-                            OrElse funzioni.ProjMan.project_info.projectType = info.ProjectType.project2 Then
+                            OrElse funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.project2 Then
                             item.Visible = False
 
                         Else
@@ -470,7 +470,7 @@ Public Class ComponentsTreeList
                 ' for EV8Z, and everything else is hidden.
                 For Each item As ToolStripItem In Me.ContextMenuNodeOptions.Items
                     If item.Tag.ToString() = "add" And funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 Then
+                                       ProjectInfoModule.ProjectType.project2 Then
                         item.Visible = False
                     ElseIf item.Tag.ToString() = "add" AndAlso shouldDisable = False AndAlso maxKeyboardReached =
                                            False Then
@@ -496,7 +496,7 @@ Public Class ComponentsTreeList
                 For Each item As ToolStripItem In Me.ContextMenuNodeOptions.Items
                     If item.Tag.ToString() = "delete" And selNode.Bus = parentKeyboardBus And
                        funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 Then
+                                       ProjectInfoModule.ProjectType.project2 Then
                         item.Visible = False
 
                     ElseIf item.Tag.ToString() = "delete" AndAlso selNode.Bus = parentKeyboardBus Then
@@ -504,7 +504,7 @@ Public Class ComponentsTreeList
                     ElseIf item.Tag.ToString() = "Duplicate" Then
                         Dim currentNode = FocusedValue()
                         If funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 Then
+                                       ProjectInfoModule.ProjectType.project2 Then
 
                             item.Visible = (currentNode.Type <> TypeComponent.KBVVF AndAlso
                                            (currentNode.Type = TypeComponent.KBATI1000 OrElse
@@ -528,7 +528,7 @@ Public Class ComponentsTreeList
 
                     ElseIf item.Tag.ToString() = "delete" AndAlso selNode.Bus = parentKeyboardBus And
                            funzioni.ProjMan.project_info.projectType =
-                                       info.ProjectType.project2 Then
+                                       ProjectInfoModule.ProjectType.project2 Then
                         item.Visible = False
                     Else
                         ' Copy appears only on the zone types MZA, MZAB and MZV2. Continue For
@@ -637,7 +637,7 @@ Public Class ComponentsTreeList
     ''' The new matrix goes under the plant id of the focused row (column 1). Focus then moves one
     ''' visible row down.
     ''' </summary>
-    Friend Sub AddEV8Z(element As ecu.tECU)
+    Friend Sub AddEV8Z(element As EcuModule.Ecu)
         Me.Model.AddEV8Z(element, Me.TreeList.GetFocusedRowCellValue(Me.TreeList.Columns(1)))
         Me.TreeList.RefreshDataSource()
         TreeList.MoveNextVisible()
@@ -653,7 +653,7 @@ Public Class ComponentsTreeList
     ''' The keyboard is added to the plant of the focused row, so the caller must keep focus on that
     ''' plant's branch.
     ''' </summary>
-    Friend Sub AddKeyboard(v As Global.System.Nullable(Of kbd.tKBD))
+    Friend Sub AddKeyboard(v As Global.System.Nullable(Of Keyboards.Keyboard))
         Me.Model.AddKeyboard(v, Me.TreeList.GetFocusedRowCellValue(Me.TreeList.Columns(1)))
         Me.TreeList.RefreshDataSource()
     End Sub
@@ -1046,8 +1046,8 @@ Public Class ComponentsTreeList
         Dim selectedNode = FocusedValue()
 
         If selectedNode IsNot Nothing Then
-            Dim zacNew As zac.tZAC = projman.GetZacByOid(selectedNode.Oid)
-            Dim zacOld As zac.tZAC = projman.GetZacByOid(copiedZone.Oid)
+            Dim zacNew As ZacModule.ZacZone = projman.GetZacByOid(selectedNode.Oid)
+            Dim zacOld As ZacModule.ZacZone = projman.GetZacByOid(copiedZone.Oid)
             Dim internalMessages As List(Of String) = New List(Of String)
             internalMessages = ZoneHelper.ValidateInternalMessages(zacOld, zacNew)
             If internalMessages.Any() Then
@@ -1092,10 +1092,10 @@ Public Class ComponentsTreeList
     ''' becomes "Lobby7". The keyboard is registered with ProjMan, appended to the plant's tastiere,
     ''' and that last entry is added to the tree model.
     ''' </summary>
-    Private Sub CloneKeyboard(src As kbd.tKBD, ByRef plantId As Integer)
+    Private Sub CloneKeyboard(src As Keyboards.Keyboard, ByRef plantId As Integer)
         Dim plantSelected = funzioni.ProjMan.get_plant(plantId)
         Dim nameToCheck = plantSelected.get_valid_kbd_id(0, 0)(0)
-        PastedKeyboard = New kbd.tKBD(src.type)
+        PastedKeyboard = New Keyboards.Keyboard(src.type)
 
         ' Ottieni il nome originale
         Dim srcName As String = src.name
@@ -1125,7 +1125,7 @@ Public Class ComponentsTreeList
         funzioni.ProjMan.add_kbd(PastedKeyboard, plantId)
         plantSelected.tastiere.Add(PastedKeyboard)
 
-        Me.Model.AddKeyboard(New Global.System.Nullable(Of kbd.tKBD)(plantSelected.tastiere.Last()), plantId)
+        Me.Model.AddKeyboard(New Global.System.Nullable(Of Keyboards.Keyboard)(plantSelected.tastiere.Last()), plantId)
         Me.TreeList.RefreshDataSource()
 
     End Sub

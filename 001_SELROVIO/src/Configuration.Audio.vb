@@ -19,7 +19,7 @@ Partial Public Class AudioConfiguration
     ''' Names already in the SD repository are not converted, and any exception is shown and logged
     ''' instead of propagating.
     ''' </summary>
-    Private Sub addSDFile(fi As FileInfo, audio As sd.AudioStructure)
+    Private Sub addSDFile(fi As FileInfo, audio As SdCard.AudioStructure)
         Try
             Dim dstName = fi.Name
             If (_meSluRepo.seek_id_by_mnemokey(dstName) = "") Then
@@ -44,7 +44,7 @@ Partial Public Class AudioConfiguration
     ''' so each zone message has both forms. A name already in the zone repository is skipped
     ''' silently.
     ''' </summary>
-    Private Sub addZACFile(fi As FileInfo, audio As sd.AudioStructure)
+    Private Sub addZACFile(fi As FileInfo, audio As SdCard.AudioStructure)
         Try
             Dim msgHeader As New StringBuilder
             Dim dstName = fi.Name
@@ -70,7 +70,7 @@ Partial Public Class AudioConfiguration
     ''' <param name="repo"></param>
     ''' <param name="extension"></param>
     ''' <returns></returns>
-    Private Function CheckExistingFile(fi As FileInfo, ByRef repo As sd.tREPO, extension As String) As Boolean
+    Private Function CheckExistingFile(fi As FileInfo, ByRef repo As SdCard.tREPO, extension As String) As Boolean
         ' Only a missing source file needs work. An existing file returns True right away.
         If Not File.Exists(fi.FullName) Then
             ' The id is looked up in the SD repository whatever repo is passed in. The sibling
@@ -143,7 +143,7 @@ Partial Public Class AudioConfiguration
     fi As FileInfo,
     type As String,
     waveType As header.WAVETYPE,
-    audio As sd.AudioStructure,
+    audio As SdCard.AudioStructure,
     myWave As Types.WaveFormat,
     codec As String,
     sampleRate As Integer,
@@ -430,11 +430,11 @@ Partial Public Class AudioConfiguration
     End Sub
 
 #Region "ILocalizable"
-    Public Function GetSluAudio() As ICollection Implements ILocalizable.GetSluAudio
+    Public Function GetSluAudio() As ICollection
         Return _meSluRepo.list_of_mnemokeys()
     End Function
 
-    Public Function GetZacAudio() As ICollection Implements ILocalizable.GetZacAudio
+    Public Function GetZacAudio() As ICollection
         Return _meZacRepo.list_of_mnemokeys()
     End Function
 

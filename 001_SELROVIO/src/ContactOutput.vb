@@ -32,13 +32,13 @@ Public Class ContactOutput
     Private _parentOid As String
 
 
-    Private _localMiuSelectedList As List(Of miu.tMIU)
-    Public Event LocalMiuSelected(mius As List(Of miu.tMIU))
+    Private _localMiuSelectedList As List(Of MiuModule.MiuBus)
+    Public Event LocalMiuSelected(mius As List(Of MiuModule.MiuBus))
     ''' <summary>
     ''' Modules the list items refer to; the close-up handler writes the updated modules back into
     ''' it.
     ''' </summary>
-    Private _mius As New List(Of miu.tMIU)
+    Private _mius As New List(Of MiuModule.MiuBus)
     ''' <summary>
     ''' Separates bus, module name and contact in the text built by ConvertListBoxName.
     ''' </summary>
@@ -69,11 +69,11 @@ Public Class ContactOutput
         End Set
     End Property
 
-    Public Property LocalMiuSelectedList As List(Of miu.tMIU)
+    Public Property LocalMiuSelectedList As List(Of MiuModule.MiuBus)
         Get
             Return _localMiuSelectedList
         End Get
-        Set(value As List(Of miu.tMIU))
+        Set(value As List(Of MiuModule.MiuBus))
             _localMiuSelectedList = value
             ' _mius becomes the same list instance, so close-up edits reach this list until Setup
             ' replaces _mius.
@@ -87,7 +87,7 @@ Public Class ContactOutput
         Localize()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
         ' Runs the setter, so updateCheckedItems sees an empty list and _mius is never Nothing.
-        LocalMiuSelectedList = New List(Of miu.tMIU)
+        LocalMiuSelectedList = New List(Of MiuModule.MiuBus)
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
@@ -111,7 +111,7 @@ Public Class ContactOutput
         _plantId = parentOid.Split(":")(0)
         Funzioni.ProjMan.cleanup_all_mius_used_out_mask(_plantId)
         _mius = Funzioni.ProjMan.get_all_mius(_plantId)
-        For Each miu As miu.tMIU In _mius
+        For Each miu As MiuModule.MiuBus In _mius
             For i = 0 To 3
                 ' Bits 0 to 3 of out_mask mark which of the four outputs exist; out_mask 5 yields
                 ' items OUT=1 and OUT=3.
@@ -151,7 +151,7 @@ Public Class ContactOutput
     ''' Produces "name&lt;TAB&gt;OUT=n&lt;TAB&gt;output name"; ConvertListBoxName needs exactly one
     ''' "=" in it.
     ''' </summary>
-    Private Function SetListBoxName(ByVal listBoxName As miu.tMIU, ByVal index As Integer) As String
+    Private Function SetListBoxName(ByVal listBoxName As MiuModule.MiuBus, ByVal index As Integer) As String
         Dim miu_name = listBoxName.GetEditableOutputName(index)
         Return listBoxName.name + vbTab + "OUT=" + index.ToString() + vbTab + miu_name
     End Function
@@ -226,7 +226,7 @@ Public Class ContactOutput
     ''' </summary>
     Private Function ConvertListBoxName(ByVal listBoxName As CheckedListBoxItem) As String
         Dim miu_name As String = ""
-        For Each it As miu.tMiu In _mius
+        For Each it As MiuModule.MiuBus In _mius
             If it.Oid = listBoxName.Tag Then
                 Dim info = listBoxName.ToString().Split("=")
                 If info.Length = 2 Then

@@ -27,7 +27,7 @@ Public Class Ev6zControl
     ''' Raised with OK by saveState after the record is stored and with Cancel by DiscardState; both
     ''' pass the working record and the node given to the constructor.
     ''' </summary>
-    Public Event result(dr As DialogResult, slu As TORVEREX.slu.tSLU, node As FocusedNodeInfo)
+    Public Event result(dr As DialogResult, slu As TORVEREX.SluDevice.SluRecord, node As FocusedNodeInfo)
 
     Private _disposing As Boolean
     ''' <summary>
@@ -92,10 +92,10 @@ Public Class Ev6zControl
         slotMML.Enabled = True
         ' Only DAC projects show the unit picture; PAC projects hide its layout item, and other
         ' project types leave the picture empty.
-        If Funzioni.ProjMan.project_info.projectType = info.ProjectType.DAC Then
+        If Funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.DAC Then
             Ev6Picture.Image = My.Resources.GlobalResources.EV6
         Else
-            If Funzioni.ProjMan.project_info.projectType = info.ProjectType.PAC Then
+            If Funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.PAC Then
                 Ev6Picture.Image = Nothing
                 LayoutControlItem1.Visibility = LayoutVisibility.Never
             End If
@@ -447,7 +447,7 @@ Public Class Ev6zControl
     ''' When either input selects local MIU units, the same list goes to both inputs' outputs, so
     ''' the two stay in step.
     ''' </summary>
-    Private Sub UpdateContactOutput(mius As List(Of miu.tMIU)) Handles _contactOutput1.LocalMiuSelected, _contactOutput2.LocalMiuSelected
+    Private Sub UpdateContactOutput(mius As List(Of MiuModule.MiuBus)) Handles _contactOutput1.LocalMiuSelected, _contactOutput2.LocalMiuSelected
         Dim object1 As SettingSingleInput = CType(CType(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
         Dim object2 As SettingSingleInput = CType(CType(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
 
@@ -577,9 +577,9 @@ Public Class Ev6zControl
             ' copy below.
             SaveNoteState(meSLU.Notes)
             'crea uno slu temporaneo
-            Dim tempSLU As TORVEREX.slu.tSLU
+            Dim tempSLU As TORVEREX.SluDevice.SluRecord
 
-            tempSLU = New TORVEREX.slu.tSLU()
+            tempSLU = New TORVEREX.SluDevice.SluRecord()
             tempSLU = CopytSLU(Me.meSLU)
 
             tempSLU.aux.en = True

@@ -11,7 +11,7 @@ Imports TORVEREX.ObjectListDataLayerClass
 ''' it on OK or Enter. OK_Click calls updatePasswordXml, which checks the text again with
 ''' ValidatePWD and NDIGITS, opens the raw project XML at info_progetto, replaces the PWD node with
 ''' the encPWD result, writes the XML as ASCII, and overwrites the same path with the output of
-''' Enc.Cripta. The host learns the outcome only through NotifyResult: 1 means saved, and 2 means
+''' DesCipher.Cripta. The host learns the outcome only through NotifyResult: 1 means saved, and 2 means
 ''' failed or cancelled.
 ''' </summary>
 Public Class ForgotPassword
@@ -85,7 +85,7 @@ Public Class ForgotPassword
             Dim xmlString As String = System.Text.Encoding.ASCII.GetString(stream.ToArray())
 
             ' Salva la stringa criptata su disco
-            System.IO.File.WriteAllBytes(info_progetto, Enc.Cripta("PROJECT_ENCRYPTION_KEY", xmlString))
+            System.IO.File.WriteAllBytes(info_progetto, DesCipher.Cripta("PROJECT_ENCRYPTION_KEY", xmlString))
 
             Return True
         Catch ex As Exception

@@ -47,7 +47,7 @@ Public Class GroupConfig
     ''' fills it sorted by name, and new_group appends to both the list and the tree. TsDelete_Click
     ''' removes entries by reference or by node index.
     ''' </summary>
-    Private _MeGRPList As List(Of grp.tGRP)
+    Private _MeGRPList As List(Of GroupUtilities.Group)
     Private _Lista_impianti As List(Of plant.tPLANT)
     ''' <summary>
     ''' Names of the groups loaded from ProjMan.user_groups; populate_groups rebuilds it on each
@@ -82,7 +82,7 @@ Public Class GroupConfig
         GroupTreeList.OptionsSelection.EnableAppearanceFocusedCell = False
         GroupTreeList.OptionsSelection.EnableAppearanceFocusedRow = False
         _UpdatedZones = ProjMan.UpdatedZones()
-        _MeGRPList = New List(Of grp.tGRP)
+        _MeGRPList = New List(Of GroupUtilities.Group)
         _GroupLIST = New List(Of String)
         Me.Text = "Group".Localize
 
@@ -265,7 +265,7 @@ Public Class GroupConfig
         ' flyout is shown.
         If ProjMan.plant_count > 0 Then
 
-            Dim group As New grp.tGRP
+            Dim group As New GroupUtilities.Group
             ' Takes the lowest free tag and removes it from the pool. If all 225 tags are used,
             ' First() throws InvalidOperationException, and this handler does not catch it.
             group.init_group(_AvailableFakeBus.First())
@@ -298,11 +298,11 @@ Public Class GroupConfig
     Sub populate_groups()
         ' Rebuilds both the list and the tree from ProjMan.user_groups, discarding unsaved
         ' in-memory groups.
-        _MeGRPList = New List(Of grp.tGRP)
+        _MeGRPList = New List(Of GroupUtilities.Group)
         _GroupLIST.Clear()
         GroupTreeList.Nodes.Clear()
 
-        For Each g As grp.tGRP In ProjMan.user_groups
+        For Each g As GroupUtilities.Group In ProjMan.user_groups
             Me._GroupLIST.Add(g.name)
             _MeGRPList.Add(g)
         Next
@@ -314,14 +314,14 @@ Public Class GroupConfig
          Return x.name.CompareTo(y.name)
      End Function)
 
-        For Each g As grp.tGRP In _MeGRPList
+        For Each g As GroupUtilities.Group In _MeGRPList
 
             ' The address-book number is the id of the first dab entry whose oid equals the
             ' group's fakebus; without a match it is empty.
             Dim dab_entries = ProjMan.dab_entries
             Dim break As Boolean = False
 
-            For Each DE As sel.tDABENTRY In dab_entries
+            For Each DE As Selection.tDABENTRY In dab_entries
 
                 Dim OID = DE.dest
                 Dim ID = DE.id
@@ -343,7 +343,7 @@ Public Class GroupConfig
     ''' Populate the single tree node
     ''' </summary>
     ''' <param name="group"></param>
-    Public Sub AddGroup(group As grp.tGRP)
+    Public Sub AddGroup(group As GroupUtilities.Group)
         ' Values follow the column order: CheckBox, Name, Oid, address book. Parent -1 appends the
         ' group at root level.
         Dim task = GroupTreeList.AppendNode(New Object() {Nothing, group.name, Nothing, group.addressBook}, -1)
@@ -395,7 +395,7 @@ Public Class GroupConfig
                     Dim sluName As Object
                     ' The SLU caption depends on the project type; only non-desktop projects get
                     ' the "EV6Z-VA " prefix.
-                    If ProjMan.project_info.projectType = info.ProjectType.Desktop Then
+                    If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.Desktop Then
                         sluName = ProjMan.get_plant(plant.Id).slu.name
                     Else
                         sluName = "EV6Z-VA " & ProjMan.get_plant(plant.Id).slu.name
@@ -478,7 +478,7 @@ Public Class GroupConfig
     ''' Check Destinations
     ''' </summary>
     ''' <param name="group"></param>
-    Public Sub CheckDestinations(group As grp.tGRP)
+    Public Sub CheckDestinations(group As GroupUtilities.Group)
         ' Pass one ticks the nodes whose column 2 equals a member. Level 1 is searched first;
         ' levels 2 and 3 are searched only when level 1 has no match. Pass two rolls ticks up from
         ' zones to their parents.
@@ -646,7 +646,7 @@ Public Class GroupConfig
     ''' </summary>
     Private Sub TsDelete_Click(sender As Object, e As EventArgs) Handles TsDelete.Click
         Try
-            Dim group As New grp.tGRP
+            Dim group As New GroupUtilities.Group
             Dim node = GroupTreeList.FocusedNode
 
 
@@ -857,7 +857,7 @@ Public Class GroupConfig
         ' Stops users from rearranging the layout at run time.
         LayoutControl1.AllowCustomization = False
     End Sub
-    Private Sub updateStatusGroup(ByRef grp As grp.tGRP, idMaster As String)
+    Private Sub updateStatusGroup(ByRef grp As GroupUtilities.Group, idMaster As String)
         If Not grp.fakebus Is Nothing AndAlso Not String.IsNullOrEmpty(grp.fakebus) Then
             grp.isLoop = grp.GetMembersForBuild().Any(Function(bus) bus.Substring(0, bus.IndexOf(":")) <> idMaster)
         End If

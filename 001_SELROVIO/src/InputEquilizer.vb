@@ -11,7 +11,7 @@ Public Class InputEquilizer
     ''' Loads the aux, aux2 and kbd settings of the device record into the three rows, top to
     ''' bottom, labelling each row with its input name.
     ''' </summary>
-    Friend Sub Setup(meSLU As slu.tSLU)
+    Friend Sub Setup(meSLU As SluDevice.SluRecord)
         EqualizerAux1.Setup(meSLU.aux.vol, meSLU.aux.bass, meSLU.aux.mid, meSLU.aux.treb, "AUX 1", 15)
         EqualizerAux2.Setup(meSLU.aux2.vol, meSLU.aux2.bass, meSLU.aux2.mid, meSLU.aux2.treb, "AUX 2", 15)
         EqualizerKbd.Setup(meSLU.kbd.vol, meSLU.kbd.bass, meSLU.kbd.mid, meSLU.kbd.treb, "KBD", 15)

@@ -5,7 +5,7 @@ Public Class KBDComparer
     ''' The keypad header fields are checked first, with names, notes and Oid trimmed and Nothing
     ''' read as empty; then the keys are compared pairwise in list order.
     ''' </summary>
-    Public Shared Function AreEqual(ByVal a As kbd.tKBD, ByVal b As kbd.tKBD) As Boolean
+    Public Shared Function AreEqual(ByVal a As Keyboards.Keyboard, ByVal b As Keyboards.Keyboard) As Boolean
 
         If Not ComponentComparer.StringEquals(a.name, b.name) Then Return False
         If a.type <> b.type Then Return False
@@ -44,7 +44,7 @@ Public Class KBDComparer
     ''' When both payloads exist they must match. The full exec pack is compared only if either key
     ''' is enabled, so two disabled keys with, say, different priorities still count as equal.
     ''' </summary>
-    Private Shared Function AreKeysEqual(ByVal a As TORVEREX.kbd.tKey, ByVal b As TORVEREX.kbd.tKey) As Boolean
+    Private Shared Function AreKeysEqual(ByVal a As TORVEREX.Keyboards.tKey, ByVal b As TORVEREX.Keyboards.tKey) As Boolean
 
         If a.ENABLE <> b.ENABLE Then Return False
         If a.type <> b.type Then Return False

@@ -27,12 +27,12 @@ Public Class KeyboardControl
     ''' ProjMan.UpdateKeyboard and raises it in Result, and RevertState replaces it with a copy of
     ''' OriginalKBD.
     ''' </summary>
-    Private meKBD As kbd.tKBD
+    Private meKBD As Keyboards.Keyboard
     ''' <summary>
     ''' Baseline for change detection: built by CopyKBD in the constructor, replaced by CopySavedKBD
     ''' after each successful save, compared in HasUnsavedChanges and copied back by RevertState.
     ''' </summary>
-    Private OriginalKBD As kbd.tKBD
+    Private OriginalKBD As Keyboards.Keyboard
     ''' <summary>
     ''' Plant that owns the keyboard; its plant_id goes to ProjMan and to the default Oid, and its
     ''' tastiere list is searched for duplicate names in SaveState.
@@ -98,12 +98,12 @@ Public Class KeyboardControl
     Private WithEvents _contactOutput7 As ContactOutput
 #End Region
 
-    Public Event oldResult(dr As Windows.Forms.DialogResult, kbd As kbd.tKBD)
+    Public Event oldResult(dr As Windows.Forms.DialogResult, kbd As Keyboards.Keyboard)
     ''' <summary>
     ''' Raised with OK and the saved keyboard after SaveState succeeds, and with Cancel by
     ''' DiscardState; a save that fails or is rejected raises nothing.
     ''' </summary>
-    Public Event Result(dr As Windows.Forms.DialogResult, kbd As kbd.tKBD, node As FocusedNodeInfo)
+    Public Event Result(dr As Windows.Forms.DialogResult, kbd As Keyboards.Keyboard, node As FocusedNodeInfo)
 
     ''' <summary>
     ''' Key editors that OnBusIdChanged renames when the bus id changes.
@@ -115,7 +115,7 @@ Public Class KeyboardControl
     ''' equalizer editor is seeded from the mean values the keyboard reports before meKBD is
     ''' assigned.
     ''' </summary>
-    Public Sub New(cfgKBD As kbd.tKBD, ByVal imp As plant.tPLANT, Optional node As FocusedNodeInfo = Nothing)
+    Public Sub New(cfgKBD As Keyboards.Keyboard, ByVal imp As plant.tPLANT, Optional node As FocusedNodeInfo = Nothing)
         InitializeComponent()
         If node IsNot Nothing Then _node = node
         Dim EQ_Volume, EQ_Bass, EQ_Mid, EQ_Treble As Integer
@@ -179,8 +179,8 @@ Public Class KeyboardControl
     ''' under LayoutControlGroupKey. This copy carries neither id nor equalizer values;
     ''' HasUnsavedChanges sets those itself.
     ''' </summary>
-    Function CopyKBD(ByVal source As kbd.tKBD) As kbd.tKBD
-        Dim destination As New kbd.tKBD()
+    Function CopyKBD(ByVal source As Keyboards.Keyboard) As Keyboards.Keyboard
+        Dim destination As New Keyboards.Keyboard()
         ' Simple property assignments
         destination.name = source.name
         destination.type = source.type
@@ -199,8 +199,8 @@ Public Class KeyboardControl
         If source.keys IsNot Nothing AndAlso source.keys.Any(Function(k) k.exPACK.name IsNot Nothing) Then
             If source.keys IsNot Nothing Then
                 'Copy keys
-                Dim copiedKeys As New List(Of kbd.tKey)
-                For Each key As kbd.tKey In source.keys
+                Dim copiedKeys As New List(Of Keyboards.tKey)
+                For Each key As Keyboards.tKey In source.keys
                     copiedKeys.Add(ComponentComparer.copyKey(key))
                 Next
                 destination.keys = copiedKeys
@@ -237,8 +237,8 @@ Public Class KeyboardControl
     ''' mic check, music and equalizer are read back from the editors. The baseline therefore
     ''' matches what the editors show at save time.
     ''' </summary>
-    Function CopySavedKBD(ByVal source As kbd.tKBD) As kbd.tKBD
-        Dim destination As New kbd.tKBD()
+    Function CopySavedKBD(ByVal source As Keyboards.Keyboard) As Keyboards.Keyboard
+        Dim destination As New Keyboards.Keyboard()
         ' Simple property assignments
         destination.name = source.name
         destination.type = source.type
@@ -318,7 +318,7 @@ Public Class KeyboardControl
         If TypeOf e.Button Is GroupBoxButton Then
             Dim button As GroupBoxButton = CType(e.Button, GroupBoxButton)
             Dim keyId As Integer = CInt(button.Tag)
-            Dim key As kbd.tKey = meKBD.keys(keyId)
+            Dim key As Keyboards.tKey = meKBD.keys(keyId)
             Dim group As LayoutControlGroup = keyGroups(keyId)
             If button.VisibleIndex = 0 Then
                 group.ExpandButtonVisible = True
@@ -348,7 +348,7 @@ Public Class KeyboardControl
             Dim button As GroupBoxButton = CType(e.Button, GroupBoxButton)
             Dim keyId As Integer = CInt(button.Tag)
 
-            Dim key As kbd.tKey = meKBD.keys(keyId)
+            Dim key As Keyboards.tKey = meKBD.keys(keyId)
             Dim kType As header.KbdType = meKBD.type
             Dim group As LayoutControlGroup = keyGroups(keyId)
             Dim currentbusid As String = meKBD.busid.ToString
@@ -420,7 +420,7 @@ Public Class KeyboardControl
     Private Sub kmnuDelKey_Click(sender As Object, e As EventArgs) Handles kmnuDelKey.Click
 
         Dim index As Integer = tasto_premuto
-        Dim key As kbd.tKey = meKBD.keys.Item(index)
+        Dim key As Keyboards.tKey = meKBD.keys.Item(index)
         If Not key.type = header.KeyType.output Then
             AlertHelper.Show("information", Localize("Enable 3rd Output"), True, False)
             Exit Sub
@@ -443,7 +443,7 @@ Public Class KeyboardControl
     ''' </summary>
     Sub SaveState() Implements InterfaceSettingsControl.SaveState
         Try
-            Dim panels As New List(Of kbd.tKBD)
+            Dim panels As New List(Of Keyboards.Keyboard)
 
             panels.AddRange(impianto.tastiere)
             Dim newKeyboardName As String = Me.KeyboardGeneralSettingsControl.KeyboardName.Trim()
@@ -556,7 +556,7 @@ Public Class KeyboardControl
     ''' Whichever contact output raised the event, the selected MIU list is assigned to the contact
     ''' output of every key editor, the sender included, so all keys share one local selection.
     ''' </summary>
-    Private Sub UpdateContactOutput(mius As List(Of miu.tMIU)) Handles _contactOutput1.LocalMiuSelected, _contactOutput2.LocalMiuSelected, _contactOutput3.LocalMiuSelected, _contactOutput4.LocalMiuSelected, _contactOutput5.LocalMiuSelected, _contactOutput6.LocalMiuSelected, _contactOutput7.LocalMiuSelected
+    Private Sub UpdateContactOutput(mius As List(Of MiuModule.MiuBus)) Handles _contactOutput1.LocalMiuSelected, _contactOutput2.LocalMiuSelected, _contactOutput3.LocalMiuSelected, _contactOutput4.LocalMiuSelected, _contactOutput5.LocalMiuSelected, _contactOutput6.LocalMiuSelected, _contactOutput7.LocalMiuSelected
         For Each group As Object In LayoutControlGroupKey.Items
             If TypeOf group Is LayoutControlGroup Then
                 Dim groupKey As LayoutControlGroup = DirectCast(group, LayoutControlGroup)
@@ -756,7 +756,7 @@ Public Class KeyboardControl
     ''' </summary>
     Public ReadOnly Property HasUnsavedChanges As Boolean Implements IUnsavedChanges.HasUnsavedChanges
         Get
-            Dim currentKBD As kbd.tKBD
+            Dim currentKBD As Keyboards.Keyboard
             currentKBD = CopyKBD(Me.meKBD)
 
             For Each group As Object In LayoutControlGroupKey.Items

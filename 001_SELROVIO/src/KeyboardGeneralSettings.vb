@@ -17,7 +17,7 @@ Public Class KeyboardGeneralSettings
     ''' The keypad record being edited. The bus-id handler and the notes popup write into it
     ''' directly, not only SaveState.
     ''' </summary>
-    Dim meKBD As kbd.tKBD
+    Dim meKBD As Keyboards.Keyboard
     Dim plant As plant.tPLANT
     ''' <summary>
     ''' Copy of the last saved notes, read back by the Notes property.
@@ -29,7 +29,7 @@ Public Class KeyboardGeneralSettings
     ''' </summary>
     Public Event BusIdChanged(ByVal newBusId As String)
 
-    Public Sub Init(ByVal cfgKBD As kbd.tKBD, ByVal imp As plant.tPLANT) ' CFG caricato
+    Public Sub Init(ByVal cfgKBD As Keyboards.Keyboard, ByVal imp As plant.tPLANT) ' CFG caricato
 
         Localize()
         'PHONEBOOK
@@ -56,7 +56,7 @@ Public Class KeyboardGeneralSettings
         ' In APL projects the type tests for B1C101, B1C107 and BMD110 run before the name tests.
         ' For example, an IPS100 keypad whose name contains "BM" gets the bme101 picture. If
         ' nothing matches, the image is left unset.
-        If ProjMan.project_info.projectType = info.ProjectType.APL Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.APL Then
 
             If (meKBD.type = header.KbdType.B1C101) Then
                 keyboardPicture.Image = My.Resources.GlobalResources.bmc101
@@ -77,7 +77,7 @@ Public Class KeyboardGeneralSettings
             ElseIf (meKBD.type = header.KbdType.ATI1000R) Then
                 keyboardPicture.Image = My.Resources.GlobalResources.ATI1000R_130
             End If
-        ElseIf ProjMan.project_info.projectType = info.ProjectType.IMPIANTO Then
+        ElseIf ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
             keyboardPicture.Image = Nothing
             ' Hiding the layout item removes the picture column entirely instead of leaving an
             ' empty box.
@@ -86,7 +86,7 @@ Public Class KeyboardGeneralSettings
 
         ' In IMPIANTO projects a VVF_VA keypad keeps a fixed address. Its first key also gets its
         ' EXPACK cleared, which needs keys to hold at least one element.
-        If ProjMan.project_info.projectType = info.ProjectType.IMPIANTO AndAlso meKBD.type = header.KbdType.VVF_VA Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO AndAlso meKBD.type = header.KbdType.VVF_VA Then
             KBD_BUS_ID.Enabled = False
             Dim key = meKBD.keys(0)
             key.setEXPACK(Nothing)
@@ -208,7 +208,7 @@ Public Class KeyboardGeneralSettings
         End If
 
         ' Verifica se il progetto è di tipo IMPIANTO e se il tipo di tastiera non è VVF_VA
-        If ProjMan.project_info.projectType = info.ProjectType.IMPIANTO Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
             ' A VVF_VA keypad in an IMPIANTO project keeps its name exactly as typed.
             If meKBD.type <> header.KbdType.VVF_VA Then
                 ' Aggiorna il nome della tastiera combinando il nome base con l'ID selezionato
@@ -389,9 +389,9 @@ Public Class KeyboardGeneralSettings
 
         Dim validateMaxLength As Boolean = False
 
-        If ProjMan.project_info.projectType = info.ProjectType.IMPIANTO AndAlso meKBD.type <> header.KbdType.VVF_VA Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO AndAlso meKBD.type <> header.KbdType.VVF_VA Then
             validateMaxLength = True
-        ElseIf ProjMan.project_info.projectType <> info.ProjectType.IMPIANTO Then
+        ElseIf ProjMan.project_info.projectType <> ProjectInfoModule.ProjectType.IMPIANTO Then
             validateMaxLength = True
         End If
 
@@ -427,7 +427,7 @@ Public Class KeyboardGeneralSettings
             baseName = String.Join(" ", nameParts, 0, nameParts.Length - 1)  ' Rimuovi l'ID precedente dal nome
         End If
 
-        If ProjMan.project_info.projectType = info.ProjectType.IMPIANTO Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
             If meKBD.type <> header.KbdType.VVF_VA Then
                 ' Setting Text here raises this handler again, but the second pass builds the same
                 ' string.

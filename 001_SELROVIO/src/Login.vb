@@ -157,13 +157,13 @@ Public Class Login
 
             ' An EV1000 project under the OnlyEsserbus build, or a CEV project under OnlyNotifier,
             ' is refused with code 2, the same code as Cancel.
-            If AppConfiguration.LoadSoftwareType = SoftwareType.OnlyEsserbus AndAlso ProjMan.project_info.projectType = info.ProjectType.EV1000 Then
+            If AppConfiguration.LoadSoftwareType = SoftwareType.OnlyEsserbus AndAlso ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.EV1000 Then
                 FlyoutMessageHelper.Show("Error", ("You couldn't open EV1000 project with bravotro version").Localize, FlyoutMessageHelper.FlyoutMessageType.Error)
                 Result = False
                 RaiseEvent NotifyResult(2)
                 Visible = False
                 Return
-            ElseIf AppConfiguration.LoadSoftwareType = SoftwareType.OnlyNotifier AndAlso ProjMan.project_info.projectType = info.ProjectType.CEV Then
+            ElseIf AppConfiguration.LoadSoftwareType = SoftwareType.OnlyNotifier AndAlso ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.CEV Then
                 FlyoutMessageHelper.Show("Error", ("You couldn't open CEV project with notifier version").Localize, FlyoutMessageHelper.FlyoutMessageType.Error)
                 Result = False
                 RaiseEvent NotifyResult(2)
@@ -224,7 +224,7 @@ Public Class Login
     ''' Raised before any USB command, so a handler can prepare the connection for this project
     ''' type.
     ''' </summary>
-    Public Event UsbInitRequested(projectType As info.ProjectType)
+    Public Event UsbInitRequested(projectType As ProjectInfoModule.ProjectType)
 
     Public Event RackLoginResult(success As Boolean) 'per rack bravotro
     Public Event LockedRackLoginResult(success As Boolean)
@@ -309,7 +309,7 @@ Public Class Login
     Private Async Sub link_Click(sender As Object, e As EventArgs) Handles link.Click
         Dim rackUID As UInt32
         Dim plants As List(Of plant.tPLANT) = RetrievePlantsWithUID()
-        Dim projectType As info.ProjectType = Funzioni.ProjMan.loadTypeProject(info_progetto.FullName)
+        Dim projectType As ProjectInfoModule.ProjectType = Funzioni.ProjMan.loadTypeProject(info_progetto.FullName)
 
         RaiseEvent UsbInitRequested(projectType)
 

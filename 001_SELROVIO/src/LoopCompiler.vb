@@ -1314,12 +1314,12 @@ Public Class LoopCompiler
 
             Dim ms As New MemoryStream()
             ' The project is serialized in memory as ASCII and decoded back to a string, which is
-            ' what Enc.Cripta takes.
+            ' what DesCipher.Cripta takes.
             Dim tw As New XmlTextWriter(ms, Encoding.ASCII)
             myXmlCfg.Save(tw)
 
             Dim output As String = Encoding.ASCII.GetString(ms.ToArray())
-            IO.File.WriteAllBytes(path_impianto, Enc.Cripta("<PROJECT_FILE_KEY>", output))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while aggiorna_gpi_zac :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
             TORVEREX.LoggerHelper.LogError(ex.Message)
@@ -1360,7 +1360,7 @@ Public Class LoopCompiler
             myXmlCfg.Save(tw)
 
             Dim output As String = Encoding.ASCII.GetString(ms.ToArray())
-            IO.File.WriteAllBytes(path_impianto, Enc.Cripta("<PROJECT_FILE_KEY>", output))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while aggiorna_gpi_zac_ecu :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
             TORVEREX.LoggerHelper.LogError(ex.Message)
@@ -1418,7 +1418,7 @@ Public Class LoopCompiler
             Dim tw1 As New XmlTextWriter(ms_1, Encoding.ASCII)
             myXmlCfg.Save(tw1)
             Dim output As String = Encoding.ASCII.GetString(ms_1.ToArray())
-            IO.File.WriteAllBytes(path_impianto, Enc.Cripta("<PROJECT_FILE_KEY>", output))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while aggiorna_gpi_slu :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
             TORVEREX.LoggerHelper.LogError(ex.Message)
@@ -1453,7 +1453,7 @@ Public Class LoopCompiler
         myXmlCfg.Save(tw1)
 
         Dim output As String = Encoding.ASCII.GetString(ms.ToArray())
-        File.WriteAllBytes(path_impianto, Enc.Cripta("<PROJECT_FILE_KEY>", output))
+        File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
     End Sub
 
     ''' <summary>

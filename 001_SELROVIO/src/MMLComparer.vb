@@ -5,7 +5,7 @@ Public Class MMLComparer
     ''' Name, slot and bus are compared trimmed; the equaliser, volume, integrity and en_mvl
     ''' settings must match exactly.
     ''' </summary>
-    Public Shared Function AreEqual(ByVal a As mml.tMML, ByVal b As mml.tMML) As Boolean
+    Public Shared Function AreEqual(ByVal a As MmlModule.MmlBus, ByVal b As MmlModule.MmlBus) As Boolean
         If Not StringEquals(a.name, b.name) Then Return False
         If Not StringEquals(a.slotZac, b.slotZac) Then Return False
         If Not StringEquals(a.fakeBus, b.fakeBus) Then Return False

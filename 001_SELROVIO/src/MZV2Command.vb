@@ -215,7 +215,7 @@ Public Class MZV2Command
     ''' Both SECURTALK types look up the AUDIO repository, SOUND_MSG looks up SOUND, and any other
     ''' type leaves the id at 0.
     ''' </summary>
-    Function convMSGID(m As Types.msg, aTYP As AudioType, _plant As tPLANT) As Byte()
+    Function convMSGID(m As Types.MessageSettings, aTYP As AudioType, _plant As tPLANT) As Byte()
         Dim returnData() As Byte
         Dim audioid As UShort
         Try

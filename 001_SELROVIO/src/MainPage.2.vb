@@ -29,7 +29,7 @@ Partial Public Class MainPage
         Dim Filename As String = header.HW_CFGFILE
         Dim TheFile As New FileIni(Filename)
         Dim appo_list As Gruppo = TheFile.Carica
-        Dim temp_settings As zac.ZacSettings
+        Dim temp_settings As ZacModule.ZacSettings
 
         temp_settings.line_test_window = CInt(appo_list(0).Valore)
         temp_settings.line_fail_threshold = CInt(appo_list(1).Valore)
@@ -75,7 +75,7 @@ Partial Public Class MainPage
     ''' the status event, initialises it for the project type and connects. Called without an
     ''' argument, as after creating or opening a project, it uses BLUEPRINT.
     ''' </summary>
-    Private Sub setUsb(Optional typeProject As TORVEREX.info.ProjectType = TORVEREX.info.ProjectType.BLUEPRINT)
+    Private Sub setUsb(Optional typeProject As TORVEREX.ProjectInfoModule.ProjectType = TORVEREX.ProjectInfoModule.ProjectType.BLUEPRINT)
 
         ReleaseUsb()
 
@@ -181,8 +181,8 @@ Partial Public Class MainPage
     ''' This is called through ILocalizable when the culture changes, and it re-runs Localize on the
     ''' form.
     ''' </summary>
-    Private Sub OnCultureChanged() Implements ILocalizable.OnCultureChanged
-        Localize()
+    Private Sub OnCultureChanged()
+        SelrovioEvents_Localize_Page()
     End Sub
 
     ''' <summary>
@@ -258,7 +258,7 @@ Partial Public Class MainPage
                 ' panel is shown. Both are restored at the end of the Ok branch.
                 OverlayHelper.ShowProgressPanel(Me)
 
-                Dim temp As info.tINFO = DirectCast(Me._currentControl, NewProject).getINFO()
+                Dim temp As ProjectInfoModule.tINFO = DirectCast(Me._currentControl, NewProject).getINFO()
                 ProjMan.project_info = temp
                 ' The entered info becomes the project info, and the project is set up with a
                 ' fixed type tag. SaveAsPath is then cleared, so later saves go to the default
@@ -427,7 +427,7 @@ Partial Public Class MainPage
             For i = 0 To plant_l.Count - 1
 
                 Dim p As plant.tPLANT = (plant_l(i))
-                Dim item_i As New TORVEREX.info.tINFO
+                Dim item_i As New TORVEREX.ProjectInfoModule.tINFO
                 item_i = CType(p, plant.tPLANT).GetInfo
                 If (Not String.IsNullOrEmpty(item_i.pwd) AndAlso item_i.pwd <> ProjMan.myAudio.INFO.pwd) Then
                     CType(p, plant.tPLANT).SetLock(False)
@@ -633,7 +633,7 @@ Partial Public Class MainPage
                 ' This path is built before the name changes, so it still points at the folder
                 ' that holds the old messages.
                 Dim oldProjectPath As String = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), ProjMan.myAudio.INFO.projname)
-                Dim temp As info.tINFO = ProjMan.myAudio.INFO
+                Dim temp As ProjectInfoModule.tINFO = ProjMan.myAudio.INFO
                 temp.projname = newProjectName
                 ProjMan.project_info = temp
 

@@ -49,7 +49,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
             TORVEREX.header.PRIORITY_DEFAULT = 10
         End If
         InitializeComponent()
-        Localize()
+        SelrovioEvents_Localize_Page()
         TORVEREX.AlertHelper.SetForm(Me)
         btnReadSystem.Visible = False
         Plant.Expanded = False

@@ -70,7 +70,7 @@ Partial Class MainPage
                 ComponentTreeList.AddEV8Z(myEcu)
                 ' The general group is the one whose fakebus is "G:1:1" or "GL:1:1"; it is only
                 ' updated when a match with a name is found.
-                Dim GeneralGroup As grp.tGRP = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+                Dim GeneralGroup As GroupUtilities.Group = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
                 If Not GeneralGroup.name Is Nothing Then
                     Dim targetPlant As tPLANT = Funzioni.ProjMan.get_plant(plant.Id)
                     ' The ECU number is the second colon-separated field of the last ECU's Oid,
@@ -85,7 +85,7 @@ Partial Class MainPage
                     ' resynchronised after every addition so the master ZAC_0 entry and pack
                     ' updates follow each change.
                     For Each item In myEcu.slot.Values
-                        If (TypeOf item Is zac.tZAC) Then
+                        If (TypeOf item Is ZacModule.ZacZone) Then
                             If Not GeneralGroup.members.Contains(item.oid) Then
                                 GeneralGroup.member += item.oid
                                 updatALLGroup()
@@ -112,7 +112,7 @@ Partial Class MainPage
     ''' </summary>
     Private Sub RemoveFromAllGroup(ByVal memberName As String)
         Try
-            Dim generalGroup As grp.tGRP = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+            Dim generalGroup As GroupUtilities.Group = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
             If generalGroup.fakebus IsNot Nothing AndAlso generalGroup.members IsNot Nothing AndAlso generalGroup.members.Contains(memberName) Then
                 generalGroup.member -= memberName
             End If
@@ -160,7 +160,7 @@ Partial Class MainPage
         ' The group is fetched again so the values after the update are read.
         Dim allGroup As tGRP = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
 
-        Dim GeneralGroupDestination As sel.tDABENTRY = Funzioni.ProjMan.dab_entries.Where(Function(d) d.entry = allGroup.fakebus).FirstOrDefault()
+        Dim GeneralGroupDestination As Selection.tDABENTRY = Funzioni.ProjMan.dab_entries.Where(Function(d) d.entry = allGroup.fakebus).FirstOrDefault()
         ' The destination text becomes "<fakebus> - <name>", e.g. "G:1:1 - General", and is stored
         ' back through destById.
         If GeneralGroupDestination.dest IsNot Nothing Then
@@ -287,7 +287,7 @@ Partial Class MainPage
                     Dim valid_kbd_id As String = idecu.ToString()
                     Dim ecu As New tECU("1:" & valid_kbd_id & ":1")
                     If (plant.HasValue) Then plant?.AddEcu(ecu)
-                    Dim GeneralGroup As grp.tGRP = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+                    Dim GeneralGroup As GroupUtilities.Group = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
                     If Not GeneralGroup.name Is Nothing Then
                         Dim currentandValid_ecu_number As Integer = CInt(Funzioni.ProjMan.get_plant(plant?.Id).lista_ecu.Last.Oid.Split(":")(1))
                         Dim ecu_name As String = If(Not String.IsNullOrEmpty(plant?.lista_ecu.Last.name), Funzioni.ProjMan.get_plant(plant?.Id).lista_ecu.Last.name, "EV8Z-VA_" & currentandValid_ecu_number)
@@ -300,36 +300,36 @@ Partial Class MainPage
                 Else
                     ' Keyboard branch. Tests run in this order because names overlap: "VVFP" must
                     ' be checked before "VVF", since a VVFP name also contains "VVF".
-                    Dim keyboard As kbd.tKBD
+                    Dim keyboard As Keyboards.Keyboard
                     If (buttonElement.Name.Contains("VVFP")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.VVFP_EXP)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.VVFP_EXP)
                         keyboard.name = Localize("VVFP-VA")
                         keyboard.checkMIC = True
                         keyboard.checkMusic = False
                     ElseIf (buttonElement.Name.Contains("VVF")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.VVF_EXP)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.VVF_EXP)
                         keyboard.name = Localize("VVF-VA")
                     ElseIf (buttonElement.Name.Contains("ISP")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.TMA_1000)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.TMA_1000)
                         keyboard.name = Localize("ISP1000")
                         keyboard.checkMIC = False
                         keyboard.checkMusic = False
                     ElseIf (buttonElement.Name.Contains("BM7T")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.BM_TOUCH)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.BM_TOUCH)
                         keyboard.name = Localize("BM7T-VA")
                     ElseIf (buttonElement.Name.Contains("BM1T")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.BM1_TOUCH)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.BM1_TOUCH)
                         keyboard.name = Localize("BM1T-VA")
                     ElseIf (buttonElement.Name.Contains("BMD")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.BM2)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.BM2)
                         keyboard.name = Localize("BMD-VA")
                     ElseIf (buttonElement.Name.Contains("ATI")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.ATI_1000)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.ATI_1000)
                         keyboard.name = Localize("ATI1000R")
                         keyboard.checkMIC = False
                         keyboard.checkMusic = False
                     ElseIf (buttonElement.Name.Contains("BM7V2")) Then
-                        keyboard = New kbd.tKBD(header.KbdType.BM7_TOUCH_V2)
+                        keyboard = New Keyboards.Keyboard(header.KbdType.BM7_TOUCH_V2)
                         keyboard.name = Localize("BM7V2")
                         keyboard.checkMIC = False
                         keyboard.checkMusic = False

@@ -87,7 +87,7 @@ Partial Class MainPage
                 maybePlant?.AddEcu(newEcu)
                 ' The first user group whose fakebus is "G:1:1" or "GL:1:1" receives each new
                 ' expansion unit as a member.
-                Dim ecuGroup As grp.tGRP = ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+                Dim ecuGroup As GroupUtilities.Group = ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
                 ' The member string is only extended when the found group has a name, so without a
                 ' matching group the unit is added but no group changes.
                 If ecuGroup.name IsNot Nothing Then
@@ -233,7 +233,7 @@ Partial Class MainPage
 
                 ' The EV8Z unit is the first ECU whose bus occurs within the focused node's bus
                 ' string.
-                Dim ev8z As ECU.tECU = plant.lista_ecu.FirstOrDefault(Function(ecuItem) focusedNode.Bus.Contains(ecuItem.bus))
+                Dim ev8z As EcuModule.Ecu = plant.lista_ecu.FirstOrDefault(Function(ecuItem) focusedNode.Bus.Contains(ecuItem.bus))
                 slot_number = ev8z.slot.Count() + 2
                 slots = ev8z.slot
             End If

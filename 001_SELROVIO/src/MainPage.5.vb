@@ -48,7 +48,7 @@ Partial Public Class MainPage
 
                 If importedBluPrintRacks.Length > 0 Then
                     Dim bletitem As String = importedBluPrintRacks(0)
-                    Dim rack_info As info.tINFO = ProjMan.myAudio.GetInfo(bletitem)
+                    Dim rack_info As ProjectInfoModule.tINFO = ProjMan.myAudio.GetInfo(bletitem)
                     Dim fileName = Path.GetFileName(bletitem).Split(".")(0)
 
                     Dim bletFolder As String() = Directory.GetFiles(Path.Combine(Path.GetDirectoryName(bletitem)))
@@ -94,11 +94,11 @@ Partial Public Class MainPage
                 End If
 
 
-                Dim impianto_info As info.tINFO = ProjMan.myAudio.GetInfo(dialogOpenfile.FileName)
+                Dim impianto_info As ProjectInfoModule.tINFO = ProjMan.myAudio.GetInfo(dialogOpenfile.FileName)
                 ' AndAlso binds tighter than OrElse. The second clause also implies a type
                 ' mismatch, so any imported type different from the open project's type is
                 ' rejected.
-                If Not impianto_info.projectType = ProjMan.project_info.projectType OrElse ProjMan.project_info.projectType = Info.ProjectType.DigitalInput AndAlso impianto_info.projectType = Info.ProjectType.DigitalOutput Then
+                If Not impianto_info.projectType = ProjMan.project_info.projectType OrElse ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.DigitalInput AndAlso impianto_info.projectType = ProjectInfoModule.ProjectType.DigitalOutput Then
 
                     FlyoutMessageHelper.Show("Error", TranslationExtensions.Localize("The imported rack must be of type: ") & ProjMan.project_info.projectType.ToString())
                     Exit Sub
@@ -240,7 +240,7 @@ Partial Public Class MainPage
                 myUnlockedPlant.SetLock(True)
                 ComponentTreeList.UpdateLock(myUnlockedPlant)
 
-                Dim plantInfo As New info.tINFO
+                Dim plantInfo As New ProjectInfoModule.tINFO
                 plantInfo = ProjMan.get_plant(myUnlockedPlant.Id).GetInfo
                 ' Builds the single-plant editor from the stored info of that plant id, with the
                 ' copy flag off.
@@ -350,7 +350,7 @@ Partial Public Class MainPage
                 Dim myPlant = plants(i)
 
                 decPWD(myPlant.GetInfo.pwd)
-                Dim plantInfo As info.tINFO = myPlant.GetInfo()
+                Dim plantInfo As ProjectInfoModule.tINFO = myPlant.GetInfo()
                 ' The project password replaces each plant's password before saveRack writes the
                 ' plant into ProjectFILE.
                 plantInfo.pwd = ProjMan.project_info.pwd

@@ -74,7 +74,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
 
                 Case TypeComponent.Root
 
-                    Dim s As New info.tINFO
+                    Dim s As New ProjectInfoModule.tINFO
                     ' s is filled by the call and later handed to NewProject.
                     ProjMan.get_project_info(s)
 
@@ -118,7 +118,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
 
                 Case TypeComponent.Rack
 
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     ' The lock flag tells whether this rack has already been unlocked.
                     _loggedIn = ProjMan.get_plant(ts.Id).GetLock
@@ -235,7 +235,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                 Case TypeComponent.KBD1, TypeComponent.KBD6, TypeComponent.KBDD, TypeComponent.BM7V2,
                          TypeComponent.BM1V2, TypeComponent.BMD2, TypeComponent.KBVVF, TypeComponent.KBVVFP, TypeComponent.KBISP1000, TypeComponent.KBATI1000
 
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     _firmwareVersion = tmp.FirmwareVersion
 
@@ -255,7 +255,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         ' The keyboard is the entry in ts.tastiere whose info.Index equals the
                         ' node's kbdID; FirstOrDefault yields the type's default when none
                         ' matches.
-                        Dim kbd As kbd.tKBD = listKBDS.FirstOrDefault(Function(a1) a1.info.Index = selNode.kbdID)
+                        Dim kbd As Keyboards.Keyboard = listKBDS.FirstOrDefault(Function(a1) a1.info.Index = selNode.kbdID)
 
                         _currentControl = New KeyboardControl(kbd, ts, selNode)
                         ' Keyboard edits come back through Result to OnUpdateKeyboard.
@@ -266,7 +266,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
 
                     End If
                 Case TypeComponent.EV6Z
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     _firmwareVersion = tmp.FirmwareVersion
 
@@ -290,7 +290,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
 
                     End If
                 Case TypeComponent.EV8Z
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     _firmwareVersion = tmp.FirmwareVersion
                     If String.IsNullOrEmpty(_firmwareVersion) Then
@@ -310,7 +310,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         AddHandler DirectCast(_currentControl, Ev8zControl).result, AddressOf OnUpateEv8zControl
                     End If
                 Case TypeComponent.MZA, TypeComponent.MZAB, TypeComponent.MZV2
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     _firmwareVersion = tmp.FirmwareVersion
 
@@ -328,8 +328,8 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         ' fewer than three fields throws, and the outer Catch logs it.
                         Dim slotPos As Integer = CType(selNode.Bus.Split(":")(2), Integer)
                         Dim isOutput As Boolean = False
-                        Dim mml As mml.tMML = Nothing
-                        Dim zac As zac.tZAC = Nothing
+                        Dim mml As MmlModule.MmlBus = Nothing
+                        Dim zac As ZacModule.ZacZone = Nothing
 
                         ' Under an EV6Z, slots live on ts.slu. GetNextMML fills mml from slotPos,
                         ' and the zone module counts as an output when that mml has a slotZac.
@@ -344,7 +344,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                             ' "x:y:3", LastIndexOf gives 3 and Substring(0, 4) gives "x:y:", which
                             ' is compared with each ecu's bus.
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
-                            Dim ecu As ecu.tECU = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
+                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
 
                             ' The matched ecu is used only when its bus is not blank; otherwise
                             ' zac and mml stay Nothing and isOutput stays False.
@@ -376,7 +376,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         AddHandler DirectCast(_currentControl, ZacControl).result, AddressOf OnUpateZacControl
                     End If
                 Case TypeComponent.MIU
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     _firmwareVersion = tmp.FirmwareVersion
                     If String.IsNullOrEmpty(_firmwareVersion) Then
@@ -392,17 +392,17 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         ' The slot is found the same way as for zone modules: the third Bus field
                         ' selects the MIU by MiuPos.
                         Dim slotPos As Integer = CType(selNode.Bus.Split(":")(2), Integer)
-                        Dim listMiu As New List(Of miu.tMIU)
+                        Dim listMiu As New List(Of MiuModule.MiuBus)
                         If selNode.ParentType = TypeComponent.EV6Z Then
                             listMiu = ts.slu.mius
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
-                            Dim ecu As ecu.tECU = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
+                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
                             listMiu = ecu.mius
                         End If
                         ' FirstOrDefault yields the default when no MIU in the chosen list sits at
                         ' slotPos.
-                        Dim muX As miu.tMIU = listMiu.FirstOrDefault(Function(lp As miu.tMIU) lp.MiuPos = slotPos)
+                        Dim muX As MiuModule.MiuBus = listMiu.FirstOrDefault(Function(lp As MiuModule.MiuBus) lp.MiuPos = slotPos)
 
                         _currentControl = New MultiInputsAndOutpus(muX, ts, selNode)
 
@@ -411,7 +411,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         AddHandler DirectCast(_currentControl, MultiInputsAndOutpus).result, AddressOf OnUpateMusicControl
                     End If
                 Case TypeComponent.MCM
-                    Dim tmp As New info.tINFO
+                    Dim tmp As New ProjectInfoModule.tINFO
                     tmp = ProjMan.get_plant(ts.Id).GetInfo
                     _firmwareVersion = tmp.FirmwareVersion
                     If String.IsNullOrEmpty(_firmwareVersion) Then
@@ -424,8 +424,8 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         PanelControlSettings.Controls.Add(_currentControl)
                     Else
                         Dim slotPos As Integer = CType(selNode.Bus.Split(":")(2), Integer)
-                        Dim mml As mml.tMML = Nothing
-                        Dim zac As zac.tZAC = Nothing
+                        Dim mml As MmlModule.MmlBus = Nothing
+                        Dim zac As ZacModule.ZacZone = Nothing
                         If selNode.ParentType = TypeComponent.EV6Z Then
                             ' The reverse of the zone-module case: the music module is the slot
                             ' itself, and GetPrevZAC fills zac with the zone module before it.
@@ -433,7 +433,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                             ts.slu.GetPrevZAC(zac, slotPos)
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
-                            Dim ecu As ecu.tECU = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
+                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
                             If Not String.IsNullOrWhiteSpace(ecu.bus) Then
                                 mml = ecu.slot(slotPos)
                                 ecu.GetPrevZAC(zac, slotPos)

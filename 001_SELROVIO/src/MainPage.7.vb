@@ -85,7 +85,7 @@ Partial Public Class MainPage
     ''' On OK the tree node is refreshed from the edited MML, using fakeBus as the bus shown. Any
     ''' other result calls showSelectedControl for the same node. The zac argument is not read here.
     ''' </summary>
-    Private Sub OnUpdateMMLControl(dr As DialogResult, mml As TORVEREX.mml.tMML, zac As TORVEREX.zac.tZAC, node As FocusedNodeInfo)
+    Private Sub OnUpdateMMLControl(dr As DialogResult, mml As TORVEREX.MmlModule.MmlBus, zac As TORVEREX.ZacModule.ZacZone, node As FocusedNodeInfo)
         Try
             If dr = DialogResult.OK Then
                 ComponentTreeList.UpdateNode(node, New FocusedNodeInfo() With {.Name = mml.name, .Bus = mml.fakeBus, .Oid = mml.Oid})
@@ -124,7 +124,7 @@ Partial Public Class MainPage
     ''' Same pattern for a ZAC page. Only the ZAC's fields reach the tree, and the mml argument is
     ''' not read.
     ''' </summary>
-    Private Sub OnUpateZacControl(dr As DialogResult, zac As tZAC, mml As TORVEREX.mml.tMML, node As FocusedNodeInfo)
+    Private Sub OnUpateZacControl(dr As DialogResult, zac As tZAC, mml As TORVEREX.MmlModule.MmlBus, node As FocusedNodeInfo)
         Try
             If dr = DialogResult.OK Then
                 ComponentTreeList.UpdateNode(node, New FocusedNodeInfo() With {.Name = zac.name, .Bus = zac.bus, .Oid = zac.Oid})
@@ -396,9 +396,9 @@ Partial Public Class MainPage
                 Dim zac As tZAC = Nothing
                 ' A slot can hold a tZAC or a tMIU. An MIU goes through ConvertMIUtoZAC so that
                 ' the code below can work with a single tZAC.
-                If TypeOf mhash(key) Is TORVEREX.zac.tZAC Then
+                If TypeOf mhash(key) Is TORVEREX.ZacModule.ZacZone Then
                     zac = mhash(key)
-                ElseIf TypeOf mhash(key) Is TORVEREX.miu.tMIU Then
+                ElseIf TypeOf mhash(key) Is TORVEREX.MiuModule.MiuBus Then
                     Dim miu As tMIU = mhash(key)
                     zac = ConvertMIUtoZAC(miu)
                 Else
@@ -438,8 +438,8 @@ Partial Public Class MainPage
         End Try
     End Sub
 
-    Public Function ConvertMIUtoZAC(miu As tMIU) As TORVEREX.zac.tZAC
-        Return New TORVEREX.zac.tZAC()
+    Public Function ConvertMIUtoZAC(miu As tMIU) As TORVEREX.ZacModule.ZacZone
+        Return New TORVEREX.ZacModule.ZacZone()
     End Function
 
     ''' <summary>

@@ -168,7 +168,7 @@ Partial Public Class MainPage
     Private Sub tbnReboot_Click(sender As Object, e As EventArgs) Handles tbnReboot.Click
         OverlayHelper.ShowProgressPanel(Me)
         UsbHelper.Reboot()
-        setUsb(info.ProjectType.PT_INDIVIDUAL)
+        setUsb(ProjectInfoModule.ProjectType.PT_INDIVIDUAL)
         OverlayHelper.CloseProgressPanel()
     End Sub
     ''' <summary>
@@ -341,7 +341,7 @@ Partial Public Class MainPage
         ' form loads.
         TimerResources.Start()
 
-        If AppConfiguration.LoadSoftwareType() = info.ProjectType.PT_INDIVIDUAL Then
+        If AppConfiguration.LoadSoftwareType() = ProjectInfoModule.ProjectType.PT_INDIVIDUAL Then
             SplashScreenManager.HideImage()
         End If
 
@@ -568,7 +568,7 @@ Partial Public Class MainPage
                         ' The recursive delete also removes any file that CopyDir failed to move.
                         Directory.Delete(old_path, True)
                     End If
-                    Dim proj_info As info.tINFO = Funzioni.ProjMan.myAudio.INFO
+                    Dim proj_info As ProjectInfoModule.tINFO = Funzioni.ProjMan.myAudio.INFO
                     Funzioni.ProjMan.update_project(proj_info)
                     Dim destRoot As String = SettingsManager.getDEFAULT_STORE_PATH()
                     Dim myPlantList As List(Of plant.tPLANT) = Funzioni.ProjMan.plant_list

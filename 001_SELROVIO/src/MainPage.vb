@@ -56,7 +56,7 @@ Partial Public Class MainPage
     ''' returns Nothing rather than a FileInfo.
     ''' </summary>
     Private _tempInfoProj As FileInfo
-    Private Info As TORVEREX.info.tINFO
+    Private Info As TORVEREX.ProjectInfoModule.tINFO
     Private newFolder As String
     Private cartella_impianto As String
     ''' <summary>

@@ -6,7 +6,7 @@ Public Class MiuComparer
     ''' Nothing differs from "". The masks are compared as whole bytes, so any one differing bit
     ''' makes the modules unequal.
     ''' </summary>
-    Public Shared Function AreEqual(ByVal a As miu.tMIU, ByVal b As miu.tMIU) As Boolean
+    Public Shared Function AreEqual(ByVal a As MiuModule.MiuBus, ByVal b As MiuModule.MiuBus) As Boolean
         If Not ComponentComparer.AreStringsEqual(a.id, b.id) Then Return False
         If Not ComponentComparer.AreStringsEqual(a.name, b.name) Then Return False
         If Not ComponentComparer.AreStringsEqual(a.bus, b.bus) Then Return False

@@ -1147,12 +1147,12 @@ Public Class MultiInputsAndOutpus
     ''' OutputNames is cloned, so later renames do not change the snapshot. Because it reads the
     ''' eight input rows, it needs update_buttons to have run.
     ''' </summary>
-    Private Function CopytMIU(source As miu.tMIU) As miu.tMIU
+    Private Function CopytMIU(source As MiuModule.MiuBus) As MiuModule.MiuBus
         If source.Oid Is Nothing Then
-            Return New miu.tMIU
+            Return New MiuModule.MiuBus
         End If
 
-        Dim copy As New miu.tMIU With {
+        Dim copy As New MiuModule.MiuBus With {
             .id = source.id,
             .name = source.name,
             .bus = source.bus,

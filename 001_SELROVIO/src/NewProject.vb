@@ -150,7 +150,7 @@ Public Class NewProject
         End If
         ' Project-type records look for "VAS1000" under software type 1 and "LogiRack" otherwise;
         ' when no item has that text, nothing is checked.
-        If meProj.projectType = TORVEREX.info.ProjectType.Project Then
+        If meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Project Then
             If AppConfiguration.LoadSoftwareType() = 1 Then
                 For i As Int32 = 0 To ckSystemType.Items.Count - 1
                     If ckSystemType.Items.Item(i).ToString = "VAS1000" Then
@@ -224,7 +224,7 @@ Public Class NewProject
         InitialProj = getINFO()
         ' Project-type records and software type 0 offer only "1.3.X" and "1.4.X" before
         ' updateListFirmware narrows the list further.
-        If meProj.projectType = TORVEREX.info.ProjectType.Project Then
+        If meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Project Then
             FirmwareVersion.Properties.Items.Clear()
             FirmwareVersion.Properties.Items.AddRange({"1.3.X", "1.4.X"})
         End If
@@ -261,8 +261,8 @@ Public Class NewProject
                 If Not uniqueVersions.Contains(availableVersions(i)) Then
                     ' AndAlso binds tighter than OrElse, so Cev records take every later version,
                     ' Project records skip "<1.2.X" and "1.2.X", and other types add nothing.
-                    If meProj.projectType = TORVEREX.info.ProjectType.Cev _
-                        OrElse meProj.projectType = TORVEREX.info.ProjectType.Project _
+                    If meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Cev _
+                        OrElse meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Project _
                         AndAlso availableVersions(i) <> "<1.2.X" AndAlso availableVersions(i) <> "1.2.X" Then
                         uniqueVersions.Add(availableVersions(i))
                     End If
@@ -499,14 +499,14 @@ Public Class NewProject
             ' any other name maps to Cev.
             If ckSystemType.GetItemChecked(0) Then
                 systemTypeProj = ckSystemType.Items(0).ToString
-                If [Enum].IsDefined(GetType(TORVEREX.info.ProjectType), systemTypeProj) Then
-                    meProj.projectType = CInt([Enum].Parse(GetType(TORVEREX.info.ProjectType), systemTypeProj))
+                If [Enum].IsDefined(GetType(TORVEREX.ProjectInfoModule.ProjectType), systemTypeProj) Then
+                    meProj.projectType = CInt([Enum].Parse(GetType(TORVEREX.ProjectInfoModule.ProjectType), systemTypeProj))
                 Else
                     If AppConfiguration.LoadSoftwareType() = 1 _
                     AndAlso systemTypeProj = "VAS1000" Then
-                        meProj.projectType = TORVEREX.info.ProjectType.Project
+                        meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Project
                     Else
-                        meProj.projectType = TORVEREX.info.ProjectType.Cev
+                        meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Cev
                     End If
 
                 End If
@@ -628,10 +628,10 @@ Public Class NewProject
                 If ckSystemType.GetItemChecked(0) Then
                     Dim systemTypeProj As String = ckSystemType.Items(0).ToString
 
-                    If [Enum].IsDefined(GetType(TORVEREX.info.ProjectType), systemTypeProj) Then
-                        meProj.projectType = CInt([Enum].Parse(GetType(TORVEREX.info.ProjectType), systemTypeProj))
+                    If [Enum].IsDefined(GetType(TORVEREX.ProjectInfoModule.ProjectType), systemTypeProj) Then
+                        meProj.projectType = CInt([Enum].Parse(GetType(TORVEREX.ProjectInfoModule.ProjectType), systemTypeProj))
                     Else
-                        meProj.projectType = TORVEREX.info.ProjectType.Cev
+                        meProj.projectType = TORVEREX.ProjectInfoModule.ProjectType.Cev
                     End If
                 End If
 

@@ -67,7 +67,7 @@ Public Class NodeTree
             For Each tst In element.tastiere
                 ' In Meta2 projects, KBVVF keypads are listed as slots of the main controller and
                 ' not under the keyboard group.
-                If Funzioni.ProjMan.project_info.projectType = info.ProjectType.Meta2 AndAlso tst.type = header.KbdType.KBVVF Then
+                If Funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.Meta2 AndAlso tst.type = header.KbdType.KBVVF Then
                     Childs.FirstOrDefault(Function(x) x.TypeComponent = Global.SELROVIO.TypeComponent.EV6Z).Childs.Add(AddKeyboard(tst, element.Id, True))
                 Else
                     ' Find-or-create of one shared "Keyboards" group node. It is made only when
@@ -98,7 +98,7 @@ Public Class NodeTree
     ''' Builds a keypad leaf node. The IsSlot flag changes only the Level, Slot or Keyboard; every
     ''' other property is the same in both branches.
     ''' </summary>
-    Friend Function AddKeyboard(element As kbd.tKBD?, plantId As Integer, IsSlot As Boolean) As NodeTree
+    Friend Function AddKeyboard(element As Keyboards.Keyboard?, plantId As Integer, IsSlot As Boolean) As NodeTree
         Dim myType As TypeComponent
         ' When element is Nothing or its type matches no case, myType keeps the default value of
         ' TypeComponent, and Bus and Name become Nothing through the null-conditional access.
@@ -166,7 +166,7 @@ Public Class NodeTree
 
         ' The shown name ends with the bus slot index minus one. For example, bus "1:2:5" splits
         ' to "5", which gives 4 and a name such as "Zone (4)".
-        If slot.GetType Is GetType(zac.tZAC) Then
+        If slot.GetType Is GetType(ZacModule.ZacZone) Then
             myLevel = TreeNodeLevel.SlotCouldMusic
             myName = slot.bus
             indexSlot = Convert.ToInt32(slot.bus.Split(":")(2)) - 1
@@ -192,7 +192,7 @@ Public Class NodeTree
                 .PlantId = plantId,
                 .ParentType = parentType
             }
-        ElseIf slot.GetType Is GetType(mml.tMML) Then
+        ElseIf slot.GetType Is GetType(MmlModule.MmlBus) Then
             ' MML records carry their address in fakeBus, and that value is used both as the bus
             ' and as the source of the slot index.
             myName = slot.fakeBus
@@ -210,7 +210,7 @@ Public Class NodeTree
                 .PlantId = plantId,
                 .ParentType = parentType
             }
-        ElseIf slot.GetType Is GetType(miu.tMIU) Then
+        ElseIf slot.GetType Is GetType(MiuModule.MiuBus) Then
             ' MIU modules keep the Slot level, while ZAC and MML modules use SlotCouldMusic.
             myName = slot.bus
             myType = TypeComponent.MIU
@@ -230,12 +230,12 @@ Public Class NodeTree
             Return Nothing
         End If
     End Function
-    Friend Function AddMML(element As mml.tMML?, plantId As Integer) As NodeTree
+    Friend Function AddMML(element As MmlModule.MmlBus?, plantId As Integer) As NodeTree
         Return New NodeTree()
     End Function
 
 
-    Friend Function AddMIU(element As miu.tMIU?, plantId As Integer) As NodeTree
+    Friend Function AddMIU(element As MiuModule.MiuBus?, plantId As Integer) As NodeTree
         Dim myType As TypeComponent = TypeComponent.MZA
         Dim myName As String
         Dim myLevel = TreeNodeLevel.Slot
@@ -255,7 +255,7 @@ Public Class NodeTree
     ''' <summary>
     ''' Builds an expansion-controller node with its slot modules sorted by bus slot index.
     ''' </summary>
-    Public Function AddMX8(element As ecu.tECU, plantId As Integer)
+    Public Function AddMX8(element As EcuModule.Ecu, plantId As Integer)
         ' An unnamed controller is named from the second bus segment. For example, bus "0:3:0"
         ' gives "MX8 3".
         Dim ComponentName As String = If(String.IsNullOrEmpty(element.name), "MX8 " + element.bus.Split(":")(1), element.name)
@@ -277,7 +277,7 @@ Public Class NodeTree
             Dim bus = String.Empty
             Dim level = TreeNodeLevel.Slot
             Dim type As TypeComponent
-            If entry.Value.GetType Is GetType(zac.tZAC) Then
+            If entry.Value.GetType Is GetType(ZacModule.ZacZone) Then
                 level = TreeNodeLevel.SlotCouldMusic
                 bus = entry.Value.bus
                 If entry.Value.tipo_zac = "AB" Then
@@ -287,11 +287,11 @@ Public Class NodeTree
                 ElseIf entry.Value.tipo_zac = "V2" Then
                     type = TypeComponent.MZV2
                 End If
-            ElseIf entry.Value.GetType Is GetType(mml.tMML) Then
+            ElseIf entry.Value.GetType Is GetType(MmlModule.MmlBus) Then
                 bus = entry.Value.fakeBus
                 level = TreeNodeLevel.SlotCouldMusic
                 type = TypeComponent.MCM
-            ElseIf entry.Value.GetType Is GetType(miu.tMIU) Then
+            ElseIf entry.Value.GetType Is GetType(MiuModule.MiuBus) Then
                 bus = entry.Value.bus
                 type = TypeComponent.MIU
             End If
@@ -300,7 +300,7 @@ Public Class NodeTree
             ' The slot index comes from the last bus segment, after ":" is turned into "_". For
             ' example, "1:2:7" becomes "1_2_7", whose last part is "7", giving a label suffix of
             ' 6. Here the label comes from the bus, unlike in addMX6.
-            If entry.Value.GetType Is GetType(mml.tMML) Then
+            If entry.Value.GetType Is GetType(MmlModule.MmlBus) Then
                 key = entry.Value.fakebus.Replace(":", "_")
             Else
                 key = entry.Value.bus.Replace(":", "_")
@@ -340,7 +340,7 @@ Public Class NodeTree
     ''' Builds the main-controller node. Its slots are ordered by dictionary key, and each is
     ''' labelled with a running counter that starts at 1, not with its bus index.
     ''' </summary>
-    Private Function addMX6(plant_slu As slu.tSLU, plantId As Integer) As NodeTree
+    Private Function addMX6(plant_slu As SluDevice.SluRecord, plantId As Integer) As NodeTree
         Dim newChild As New NodeTree With {
             .TypeComponent = TypeComponent.EV6Z,
             .Level = TreeNodeLevel.Component,
@@ -362,7 +362,7 @@ Public Class NodeTree
             Dim level = TreeNodeLevel.Slot
             Dim type As TypeComponent
             Dim bus As String
-            If entry.Value.GetType Is GetType(zac.tZAC) Then
+            If entry.Value.GetType Is GetType(ZacModule.ZacZone) Then
                 If firstElement Then firstElement = False
                 level = TreeNodeLevel.SlotCouldMusic
                 bus = entry.Value.bus
@@ -374,11 +374,11 @@ Public Class NodeTree
                     type = TypeComponent.MZV2
                 End If
 
-            ElseIf entry.Value.GetType Is GetType(mml.tMML) Then
+            ElseIf entry.Value.GetType Is GetType(MmlModule.MmlBus) Then
                 bus = entry.Value.fakeBus
                 level = TreeNodeLevel.SlotCouldMusic
                 type = TypeComponent.MCM
-            ElseIf entry.Value.GetType Is GetType(miu.tMIU) Then
+            ElseIf entry.Value.GetType Is GetType(MiuModule.MiuBus) Then
                 bus = entry.Value.bus
                 type = TypeComponent.MIU
             End If

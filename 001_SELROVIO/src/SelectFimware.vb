@@ -24,7 +24,7 @@ Public Class SelectFimware
         Me._plantId = plantId
 
         ' UX1AND2 projects are offered only 1.3.X and 1.4.X, replacing the designer's list.
-        If ProjMan.project_info.projectType = info.ProjectType.UX1AND2 Then
+        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.UX1AND2 Then
             Me.FirmwareVersion.Properties.Items.Clear()
             Me.FirmwareVersion.Properties.Items.AddRange(New String() {"1.3.X", "1.4.X"})
         End If
@@ -47,7 +47,7 @@ Public Class SelectFimware
         ' Zero marks a new project, so index 0 (the first plant) gets the same version.
         If Me._plantId = 0 Then
             index = 0
-            Dim inf As New info.tINFO
+            Dim inf As New ProjectInfoModule.tINFO
             ProjMan.get_project_info(inf)
             inf.FirmwareVersion = Me.FirmwareVersion.SelectedItem
             ProjMan.project_info = inf

@@ -890,9 +890,9 @@ ApplyAudioPak:
             ProcessAudioRepoZones(file)
         Next
 
-        Dim groups As grp.tGRP() = ProjMan.user_groups
+        Dim groups As GroupUtilities.Group() = ProjMan.user_groups
 
-        For Each g As grp.tGRP In groups
+        For Each g As GroupUtilities.Group In groups
             ' A group applies when its fakebus text appears anywhere in Destination.
             If Me.Destination.Contains(g.fakebus) Then
                 ProcessUserGroup(g, missingInternalMessage1ZonesByRack, missingInternalMessage2ZonesByRack, allWithInternalMessage1, allWithInternalMessage2)
@@ -939,7 +939,7 @@ ApplyAudioPak:
     ''' the keys that belong to group g, and clears the matching ByRef flag for each zone that lacks
     ''' an internal message. Those zones are also recorded per plant.
     ''' </summary>
-    Private Sub ProcessUserGroup(g As grp.tGRP, missingInternalMessage1ZonesByRack As Dictionary(Of String, List(Of String)), missingInternalMessage2ZonesByRack As Dictionary(Of String, List(Of String)), ByRef allWithInternalMessage1 As Boolean, ByRef allWithInternalMessage2 As Boolean)
+    Private Sub ProcessUserGroup(g As GroupUtilities.Group, missingInternalMessage1ZonesByRack As Dictionary(Of String, List(Of String)), missingInternalMessage2ZonesByRack As Dictionary(Of String, List(Of String)), ByRef allWithInternalMessage1 As Boolean, ByRef allWithInternalMessage2 As Boolean)
         Dim ZonesInGroup As List(Of String) = g.members
         Dim ZonePlantList As Dictionary(Of String, Tuple(Of String, String)) = New Dictionary(Of String, Tuple(Of String, String))
 
@@ -1165,9 +1165,9 @@ ApplyAudioPak:
     ''' it skips plants with no updated-zone entry and keys the zones by plant name.
     ''' </summary>
     Private Sub ProcessInternalMessages(messageName As String, ByRef missingZones As List(Of String), ByRef allWithInternalMessage As Boolean)
-        Dim groups As grp.tGRP() = ProjMan.user_groups
+        Dim groups As GroupUtilities.Group() = ProjMan.user_groups
 
-        For Each g As grp.tGRP In groups
+        For Each g As GroupUtilities.Group In groups
             If Me.Destination.Contains(g.fakebus) Then
                 Dim ZonesInGroup As List(Of String) = g.members
                 Dim ZonePlantList As Dictionary(Of String, Tuple(Of String, String)) = New Dictionary(Of String, Tuple(Of String, String))

@@ -95,7 +95,7 @@ Class SendPlantToDevice
             Dim firmwareVersion = info.FirmwareVersion
             ' The enum is kept as its numeric text, for example "2", and each telemetry call
             ' converts it back with CType so the event shows the enum name.
-            Dim projectTypeStr As String = CInt(info.projectType)
+            Dim projectTypeStr As String = CInt(ProjectInfoModule.ProjectType)
             ' If command 49 does not return 0, success stays True and the SD card step is skipped
             ' entirely, so the tables are still sent.
             If Funzioni.UsbManager.send_to_usb(49, Nothing) = 0 Then
@@ -112,7 +112,7 @@ Class SendPlantToDevice
                     success = False
                     UsageTelemetry.Current.TrackEvent(TelemetryExtensions.TelemetryEvent.PlantDownloadFailed.GetDescription, New Dictionary(Of String, String) From {
                          {"PlantName", programmedPlantName},
-                         {"ProjectType", CType(projectTypeStr, TORVEREX.info.ProjectType).ToString()},
+                         {"ProjectType", CType(projectTypeStr, TORVEREX.ProjectInfoModule.ProjectType).ToString()},
                          {"FirmwareVersion", firmwareVersion},
                          {"IsMaster", Funzioni.ProjMan.get_plant_from_name(programmedPlantName).IsMaster}
                      })
@@ -137,7 +137,7 @@ Class SendPlantToDevice
                 If outscomma.Contains("OK") Then
                     UsageTelemetry.Current.TrackEvent(TelemetryExtensions.TelemetryEvent.PlantDownloadCompleted.GetDescription, New Dictionary(Of String, String) From {
                          {"PlantName", programmedPlantName},
-                         {"ProjectType", CType(projectTypeStr, TORVEREX.info.ProjectType).ToString()},
+                         {"ProjectType", CType(projectTypeStr, TORVEREX.ProjectInfoModule.ProjectType).ToString()},
                          {"FirmwareVersion", firmwareVersion},
                          {"IsMaster", Funzioni.ProjMan.get_plant_from_name(programmedPlantName).IsMaster}
                      })
@@ -146,7 +146,7 @@ Class SendPlantToDevice
                 Else
                     UsageTelemetry.Current.TrackEvent(TelemetryExtensions.TelemetryEvent.PlantDownloadFailed.GetDescription, New Dictionary(Of String, String) From {
                      {"PlantName", programmedPlantName},
-                     {"ProjectType", CType(projectTypeStr, TORVEREX.info.ProjectType).ToString()},
+                     {"ProjectType", CType(projectTypeStr, TORVEREX.ProjectInfoModule.ProjectType).ToString()},
                      {"FirmwareVersion", firmwareVersion},
                      {"IsMaster", Funzioni.ProjMan.get_plant_from_name(programmedPlantName).IsMaster}
                       })
@@ -158,7 +158,7 @@ Class SendPlantToDevice
                 ' checksum check in sendZipFile.
                 UsageTelemetry.Current.TrackEvent(TelemetryExtensions.TelemetryEvent.PlantDownloadFailed.GetDescription, New Dictionary(Of String, String) From {
                      {"PlantName", programmedPlantName},
-                     {"ProjectType", CType(projectTypeStr, TORVEREX.info.ProjectType).ToString()},
+                     {"ProjectType", CType(projectTypeStr, TORVEREX.ProjectInfoModule.ProjectType).ToString()},
                      {"FirmwareVersion", firmwareVersion},
                      {"IsMaster", Funzioni.ProjMan.get_plant_from_name(programmedPlantName).IsMaster}
                       })

@@ -29,7 +29,7 @@ Public Class SettingSingleKey
     ''' The key being edited; set by Setup and read or changed by every save, check and delete
     ''' method, so Setup must run before any of them.
     ''' </summary>
-    Private meKEY As TORVEREX.kbd.tKey
+    Private meKEY As TORVEREX.Keyboards.tKey
     Private info(2) As String
     ''' <summary>
     ''' Stored by Setup from its loop_c argument.
@@ -45,7 +45,7 @@ Public Class SettingSingleKey
     ''' </summary>
     Public KeyId As Integer
     Dim originalText As String
-    Dim meKBD As TORVEREX.kbd.tKBD
+    Dim meKBD As TORVEREX.Keyboards.Keyboard
     ''' <summary>
     ''' These five fields cache the latest values reported by the child-panel events so each
     ''' outgoing event can carry the full state; _isLoop is also what checkPACK and getPACK pass to
@@ -86,7 +86,7 @@ Public Class SettingSingleKey
     ''' strict EN54 rule, then the BM7V2 rule, which has the final say on the alarm checkbox for
     ''' that type.
     ''' </summary>
-    Public Sub Setup(cfgK As TORVEREX.kbd.tKey, loop_c As Boolean, imp As TORVEREX.plant.tPLANT, keyId As Integer, kbdType As TypeComponent, kbdOid As String)
+    Public Sub Setup(cfgK As TORVEREX.Keyboards.tKey, loop_c As Boolean, imp As TORVEREX.plant.tPLANT, keyId As Integer, kbdType As TypeComponent, kbdOid As String)
         Me.KeyId = keyId
         meKEY = cfgK
         loop_configuration = loop_c
@@ -242,7 +242,7 @@ Public Class SettingSingleKey
     ''' Returns the key with the current contact address and mask copied into its payload; when the
     ''' payload is Nothing the key is returned without them.
     ''' </summary>
-    Public Function returnKEY() As TORVEREX.kbd.tKey
+    Public Function returnKEY() As TORVEREX.Keyboards.tKey
         If meKEY.exPACK.payload IsNot Nothing Then
             meKEY.exPACK.payload.miu_addr = ContactOutput.Address
             meKEY.exPACK.payload.miu_mask = ContactOutput.Mask

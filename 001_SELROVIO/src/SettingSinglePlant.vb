@@ -19,7 +19,7 @@ Public Class SettingSinglePlant
     ''' Working copy of the rack's info record; SaveState, HasUnsavedChanges and the note popup all
     ''' write into it before it reaches the plant list.
     ''' </summary>
-    Public MeProj As info.tINFO
+    Public MeProj As ProjectInfoModule.tINFO
     ''' <summary>
     ''' Filled only by the full constructor; the panel built with New(plantID) alone keeps this list
     ''' empty.
@@ -47,7 +47,7 @@ Public Class SettingSinglePlant
     ''' Loads the rack's record into the editors. It also subscribes to CultureChanged, which the
     ''' Dispose override in the designer part unsubscribes.
     ''' </summary>
-    Public Sub New(myINFO As TORVEREX.info.tINFO, isNew As Boolean, bReadOnly As Boolean, plantID As Integer, Optional node As FocusedNodeInfo = Nothing)
+    Public Sub New(myINFO As TORVEREX.ProjectInfoModule.tINFO, isNew As Boolean, bReadOnly As Boolean, plantID As Integer, Optional node As FocusedNodeInfo = Nothing)
         Me.New(plantID)
         ' Raised for the duration of the load and lowered at the end, before the firmware combo is
         ' filled.
@@ -147,7 +147,7 @@ Public Class SettingSinglePlant
         firmwareVersion.EditValue = MeProj.FirmwareVersion
         ' UniPLC racks are limited to the two newest firmware entries here, before
         ' updateListFirmware rebuilds the list from the record's version.
-        If MeProj.projectType = info.ProjectType.UniPLC Then
+        If MeProj.projectType = ProjectInfoModule.ProjectType.UniPLC Then
             firmwareVersion.Properties.Items.Clear()
             firmwareVersion.Properties.Items.AddRange(New Object() {"1.3.X", "1.4.X"})
 
@@ -568,7 +568,7 @@ Public Class SettingSinglePlant
         Return Date.Compare(CDate(val1).Date, val2.Date) = 0
     End Function
 
-    Public Function getINFO() As info.tINFO
+    Public Function getINFO() As ProjectInfoModule.tINFO
         Return MeProj
     End Function
 
@@ -622,7 +622,7 @@ Public Class SettingSinglePlant
     Private initialPlant As String
     Private initialDate As Date
     ' salviamo lo stato iniziale
-    Public InitialProj As info.tINFO
+    Public InitialProj As ProjectInfoModule.tINFO
 
     Private Sub SettingSinglePlant_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Stops users from rearranging the layout at run time.

@@ -18,26 +18,26 @@ Partial Public Class ZacControl
 	''' Raised with OK after a save and with Cancel on discard. It carries the working ZAC, the MML
 	''' object and the tree node given to the constructor.
 	''' </summary>
-	Public Event result(dr As DialogResult, zac As zac.tZAC, mml As mml.tMML, node As FocusedNodeInfo)
+	Public Event result(dr As DialogResult, zac As ZacModule.ZacZone, mml As MmlModule.MmlBus, node As FocusedNodeInfo)
 	''' <summary>
 	''' Working copy that the controls edit. save_state writes it to the project.
 	''' </summary>
-	Dim meZAC As zac.tZAC = Nothing
+	Dim meZAC As ZacModule.ZacZone = Nothing
 	''' <summary>
 	''' Snapshot used by RevertState and by HasUnsavedChanges. It is retaken through CopytZAC after
 	''' each save, so "unsaved" always means "changed since the last save or load".
 	''' </summary>
-	Dim OrginalZac As zac.tZAC = Nothing
+	Dim OrginalZac As ZacModule.ZacZone = Nothing
 	''' <summary>
 	''' Address-book id selected at load or last save, compared as a string in HasUnsavedChanges.
 	''' </summary>
 	Dim originalAdressbook As String
-	Dim meMML As mml.tMML = Nothing
+	Dim meMML As MmlModule.MmlBus = Nothing
 	''' <summary>
 	''' Hardware monitoring values shared by the constructor, save_state, the MZv2 toggle and
 	''' HasUnsavedChanges. Each of them overwrites parts of it.
 	''' </summary>
-	Dim zac_settings As zac.ZacSettings
+	Dim zac_settings As ZacModule.ZacSettings
 	''' <summary>
 	''' Index of the last expanded input, starting at 0. It is held as Object, so the comparisons in
 	''' OnNotifyExpanded are late-bound.
@@ -66,7 +66,7 @@ Partial Public Class ZacControl
 	''' and update_window read it. update_window must have built the two input items before CopytZAC
 	''' reads them for the first snapshot.
 	''' </summary>
-	Sub New(ByVal cfgZAC As zac.tZAC, ByVal cfgMML As mml.tMML, ByVal plantId As Integer, ByVal enableMML As Boolean, Optional node As FocusedNodeInfo = Nothing)
+	Sub New(ByVal cfgZAC As ZacModule.ZacZone, ByVal cfgMML As MmlModule.MmlBus, ByVal plantId As Integer, ByVal enableMML As Boolean, Optional node As FocusedNodeInfo = Nothing)
 
 		InitializeComponent()
 
@@ -204,8 +204,8 @@ Partial Public Class ZacControl
 	''' Builds a new tZAC field by field. The sacMaster list is duplicated so that later edits to
 	''' the working copy do not reach the snapshot.
 	''' </summary>
-	Private Function CopytZAC(ByVal source As zac.tZAC) As zac.tZAC
-		Dim copiedZac As New zac.tZAC()
+	Private Function CopytZAC(ByVal source As ZacModule.ZacZone) As ZacModule.ZacZone
+		Dim copiedZac As New ZacModule.ZacZone()
 		copiedZac.id = source.id
 		copiedZac.name = source.name
 		copiedZac.bass = source.bass
@@ -425,7 +425,7 @@ Partial Public Class ZacControl
 
 	End Sub
 
-	Function returnZAC() As zac.tZAC
+	Function returnZAC() As ZacModule.ZacZone
 		Return meZAC
 	End Function
 
@@ -738,7 +738,7 @@ Partial Public Class ZacControl
 	''' A selection in either input's contact output is pushed to both. The same list instance ends
 	''' up in both inputs.
 	''' </summary>
-	Private Sub UpdateContactOutput(mius As List(Of miu.tMIU)) Handles _contactOutput1.LocalMiuSelected, _contactOutput2.LocalMiuSelected
+	Private Sub UpdateContactOutput(mius As List(Of MiuModule.MiuBus)) Handles _contactOutput1.LocalMiuSelected, _contactOutput2.LocalMiuSelected
 		Dim ssi1 As SettingSingleInput = DirectCast(DirectCast(Me.LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
 		Dim ssi2 As SettingSingleInput = DirectCast(DirectCast(Me.LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
 		ssi1.ContactOutput.LocalMiuSelectedList = mius
@@ -828,7 +828,7 @@ Partial Public Class ZacControl
 	''' </summary>
 	Public ReadOnly Property HasUnsavedChanges As Boolean Implements IUnsavedChanges.HasUnsavedChanges
 		Get
-			Dim tmpZac As zac.tZAC = New zac.tZAC
+			Dim tmpZac As ZacModule.ZacZone = New ZacModule.ZacZone
 			tmpZac = CopytZAC(Me.meZAC)
 			Dim eq As Types.audioBUS = Equalizer.getEQ()
 

@@ -7,7 +7,7 @@ Public Class ZoneHelper
     ''' zone is saved under the plant named by the Oid prefix before the first colon. CloneZac
     ''' reports its own failures.
     ''' </summary>
-    Public Shared Function CopyZoneParameters(sourceZone As TORVEREX.zac.tZAC, destinationZone As TORVEREX.zac.tZAC) As Boolean
+    Public Shared Function CopyZoneParameters(sourceZone As TORVEREX.ZacModule.ZacZone, destinationZone As TORVEREX.ZacModule.ZacZone) As Boolean
         Try
             If CloneZac(sourceZone, destinationZone) Then
                 Dim plant_d As plant.tPLANT
@@ -29,17 +29,17 @@ Public Class ZoneHelper
     ''' bus up to its last colon. Example: bus 2:1:5 uses slu, while bus 2:3:5 searches lista_ecu
     ''' for 2:3:.
     ''' </summary>
-    Public Shared Function GetMMLandZAC(src As zac.tZAC, plant As plant.tPLANT, slotINT As Integer, ByRef MML As mml.tMML) As zac.tZAC
-        Dim zac As New zac.tZAC
+    Public Shared Function GetMMLandZAC(src As ZacModule.ZacZone, plant As plant.tPLANT, slotINT As Integer, ByRef MML As MmlModule.MmlBus) As ZacModule.ZacZone
+        Dim zac As New ZacModule.ZacZone
         If CType(src.bus.Split(":")(1), Integer) = 1 Then
             plant.slu.GetNextMML(MML, slotINT)
-            Return CType(plant.slu.slot(slotINT), zac.tZAC)
+            Return CType(plant.slu.slot(slotINT), ZacModule.ZacZone)
         Else
-            Dim ecu As ecu.tECU = plant.lista_ecu.FirstOrDefault(Function(x) x.bus.Contains(src.bus.Substring(0, src.bus.LastIndexOf(":") + 1)))
+            Dim ecu As EcuModule.Ecu = plant.lista_ecu.FirstOrDefault(Function(x) x.bus.Contains(src.bus.Substring(0, src.bus.LastIndexOf(":") + 1)))
             ' An ECU with a blank bus counts as no match: an empty tZAC is returned and MML keeps
             ' its incoming value.
             If Not String.IsNullOrWhiteSpace(ecu.bus) Then
-                Dim zac_temp As zac.tZAC = CType(ecu.slot(slotINT), zac.tZAC)
+                Dim zac_temp As ZacModule.ZacZone = CType(ecu.slot(slotINT), ZacModule.ZacZone)
                 ecu.GetNextMML(MML, slotINT)
                 Return zac_temp
             End If
@@ -53,7 +53,7 @@ Public Class ZoneHelper
     ''' the audio fields, the GPIs and the MML settings. An MML failure lets copying finish but
     ''' returns False.
     ''' </summary>
-    Public Shared Function CloneZac(src As TORVEREX.zac.tZAC, ByRef dest As TORVEREX.zac.tZAC) As Boolean
+    Public Shared Function CloneZac(src As TORVEREX.ZacModule.ZacZone, ByRef dest As TORVEREX.ZacModule.ZacZone) As Boolean
         Try
             If String.IsNullOrEmpty(src.Oid) OrElse String.IsNullOrEmpty(dest.Oid) Then
                 LoggerHelper.LogError("CloneZac called with an invalid source or destination zone")
@@ -155,8 +155,8 @@ Public Class ZoneHelper
                 Dim dest_plant = Funzioni.ProjMan.myAudio.FindPlantByPlantId(CType(dest.Oid.Split(":")(0), Integer)).Value
                 Dim src_slotINT = CType(src.bus.Split(":")(2), Integer)
                 Dim dest_slotINT = CType(dest.bus.Split(":")(2), Integer)
-                Dim src_mml As mml.tMML = Nothing
-                Dim dest_mml As mml.tMML = Nothing
+                Dim src_mml As MmlModule.MmlBus = Nothing
+                Dim dest_mml As MmlModule.MmlBus = Nothing
 
                 ' The returned tZAC is not used; only the ByRef MML result matters.
                 GetMMLandZAC(src, src_plant, src_slotINT, src_mml)

@@ -22,7 +22,7 @@ Public Class PrinPhonebooktHelper
     ''' printing system is ever created for an empty phonebook.
     ''' </summary>
     Public Shared Sub PrintPhonebook()
-        Dim items As List(Of sel.tDABENTRY) = ProjMan.dab_entries
+        Dim items As List(Of Selection.tDABENTRY) = ProjMan.dab_entries
         If items Is Nothing OrElse items.Count = 0 Then
             AlertHelper.Show("Information", "No phonebook entries to print", True, False)
             Return

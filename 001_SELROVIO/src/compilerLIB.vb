@@ -316,12 +316,12 @@ Public Module compilerLIB
         Buffer.BlockCopy(New SByte() {CSByte(a.treb), CSByte(a.mid), CSByte(a.bass), CSByte(a.vol)}, 0, seq, 0, 4)
         Return seq
     End Function
-    Public Function convEQUALIZER(ByVal z As zac.tZAC) As Byte()
+    Public Function convEQUALIZER(ByVal z As ZacModule.ZacZone) As Byte()
         Dim seq(3) As Byte
         Buffer.BlockCopy(New SByte() {CSByte(z.treb), CSByte(z.mid), CSByte(z.bass), CSByte(z.vol)}, 0, seq, 0, 4)
         Return seq
     End Function
-    Public Function convEQUALIZER_MML(ByVal z As mml.tMML) As Byte()
+    Public Function convEQUALIZER_MML(ByVal z As MmlModule.MmlBus) As Byte()
         Dim seq(3) As Byte
         ' Same treble, mid, bass, volume order, read from the eq_ fields of the MML.
         Buffer.BlockCopy(New SByte() {CSByte(z.eq_treb), CSByte(z.eq_mid), CSByte(z.eq_bass), CSByte(z.eq_vol)}, 0, seq, 0, 4)
@@ -487,7 +487,7 @@ Public Module compilerLIB
     'Funzione di conversione che prende in ingresso 
     'la stringa del nome del messaggio 
     'lo split del repository id
-    Public Function convMSGID(ByVal m As Types.msg, ByVal aTYP As header.AudioType) As Byte()
+    Public Function convMSGID(ByVal m As Types.MessageSettings, ByVal aTYP As header.AudioType) As Byte()
         ' Returns the message's repository index as two little-endian bytes. WAVE and MIC look
         ' in the AUDIO repository, and MSG_ZAC looks in the MSG repository. A disabled
         ' message, or any other type, gives 0. The index must fit in 0..65535.
@@ -714,7 +714,7 @@ Public Module compilerLIB
         Return array2
     End Function
 
-    Public Function calculate_crc(ByVal sel_msg As Types.msg, ByVal repo_type As header.RepoType, ByVal is_mzv2 As Boolean) As Types.tCRC
+    Public Function calculate_crc(ByVal sel_msg As Types.MessageSettings, ByVal repo_type As header.RepoType, ByVal is_mzv2 As Boolean) As Types.tCRC
         ' A disabled message gives value 0 with two zero bytes. AUDIO entries are summed over
         ' their whole .slu file. MSG entries are summed over the first and last pages of the
         ' .zac file, using the mp3 variant when is_mzv2 is set. Any other repository type

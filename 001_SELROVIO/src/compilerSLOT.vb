@@ -386,7 +386,7 @@ Module compilerSLOT
     ''' <param name="coll">collezione double mapped oggetti miu</param>
     ''' <param name="bIMP">byte di importanza allarme</param>
     ''' <returns>true or false</returns>
-    Public Function analyzeMIU(ByVal coll As List(Of miu.tMIU), ByVal bIMP As Byte) As Boolean
+    Public Function analyzeMIU(ByVal coll As List(Of MiuModule.MiuBus), ByVal bIMP As Byte) As Boolean
         ' Each MIU produces one event per enabled logical input that has a destination, and then
         ' one slot descriptor.
         Dim z As tMIU
@@ -543,13 +543,13 @@ Module compilerSLOT
         ' If the object matches none of the four types, this 32-byte zero array is appended as it
         ' is.
         Dim slot_payload(31) As Byte
-        If TypeOf zs Is zac.tZAC Then
+        If TypeOf zs Is ZacModule.ZacZone Then
             slot_payload = convZAC(zs)
         ElseIf TypeOf zs Is tSAC Then
             slot_payload = convSAC(zs)
-        ElseIf TypeOf zs Is mml.tMML Then
+        ElseIf TypeOf zs Is MmlModule.MmlBus Then
             slot_payload = convMML(zs)
-        ElseIf TypeOf zs Is miu.tMIU Then
+        ElseIf TypeOf zs Is MiuModule.MiuBus Then
             slot_payload = convMIU(zs)
         End If
         ' Each call grows tableSLOTS by one descriptor, so slot positions follow the order in

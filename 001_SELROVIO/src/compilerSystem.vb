@@ -16,18 +16,18 @@ Module compilerSYSTEM
     End Sub
 
     ''' <summary>
-    ''' Copies the MZAB gpi settings and zone messages onto every zac.tZAC in the plant's slu slots
+    ''' Copies the MZAB gpi settings and zone messages onto every ZacModule.ZacZone in the plant's slu slots
     ''' and in every ECU's slots, and sets the slu mzonegpi flags to match. The results are written
     ''' back through ProjMan.update_slu_proj and _plant.UpdateEcu.
     ''' </summary>
-    Sub _compile_manual_msg(ByVal _mmEV6ZGPI0 As Types.gpiconf, ByVal _mmEV6ZGPI1 As Types.gpiconf, ByVal _mmMZABGPI0 As Types.gpiconf, ByVal _mmMZABGPI1 As Types.gpiconf, ByVal _zone0_filemsg As Types.msg, ByVal _zone1_filemsg As Types.msg)
+    Sub _compile_manual_msg(ByVal _mmEV6ZGPI0 As Types.gpiconf, ByVal _mmEV6ZGPI1 As Types.gpiconf, ByVal _mmMZABGPI0 As Types.gpiconf, ByVal _mmMZABGPI1 As Types.gpiconf, ByVal _zone0_filemsg As Types.MessageSettings, ByVal _zone1_filemsg As Types.MessageSettings)
         Try
 
 
-            Dim tempSLU As slu.tSLU = _plant.slu
-            Dim tempZAC As zac.tZAC = New zac.tZAC()
-            Dim tempSLU2 = New slu.tSLU()
-            Dim tempECU As ecu.tECU = New ecu.tECU()
+            Dim tempSLU As SluDevice.SluRecord = _plant.slu
+            Dim tempZAC As ZacModule.ZacZone = New ZacModule.ZacZone()
+            Dim tempSLU2 = New SluDevice.SluRecord()
+            Dim tempECU As EcuModule.Ecu = New EcuModule.Ecu()
 
 
             Dim EV6ZGPI0Enabled As Boolean = _mmEV6ZGPI0.ENABLE = 1
@@ -41,7 +41,7 @@ Module compilerSYSTEM
             ' _plant.slu.slot, so the enumerated collection is not modified during the loop.
             tempSLU2.slot = tempSLU.slot.Clone()
 
-            For Each tempZAC In _plant.slu.slot.Values.OfType(Of zac.tZAC)
+            For Each tempZAC In _plant.slu.slot.Values.OfType(Of ZacModule.ZacZone)
                 ' The slot key is the third colon-separated field of bus. For example, bus "0:1:5"
                 ' gives key 5. A bus with fewer than three fields throws, and the outer Catch
                 ' reports it.
@@ -72,7 +72,7 @@ Module compilerSYSTEM
                     tempZAC.mmsg_1.enable = False
                 End If
 
-                ' Remove comes before Add so that key i ends up holding the updated zac.tZAC
+                ' Remove comes before Add so that key i ends up holding the updated ZacModule.ZacZone
                 ' exactly once.
                 tempSLU2.slot.Remove(i)
                 tempSLU2.slot.Add(i, tempZAC)
@@ -86,10 +86,10 @@ Module compilerSYSTEM
             For i = 0 To _plant.lista_ecu.Count - 1
                 If _plant.lista_ecu.Count <> 0 Then
 
-                    Dim currentECU As ecu.tECU = _plant.lista_ecu.Item(i)
+                    Dim currentECU As EcuModule.Ecu = _plant.lista_ecu.Item(i)
 
                     tempECU.slot = currentECU.slot.Clone()
-                    For Each tempZAC In currentECU.slot.Values.OfType(Of zac.tZAC)
+                    For Each tempZAC In currentECU.slot.Values.OfType(Of ZacModule.ZacZone)
                         Dim j As Integer = CInt(tempZAC.bus.Split(":")(2))
 
                         If MZABGPI0Enabled Then
@@ -145,7 +145,7 @@ Module compilerSYSTEM
     ''' inputs, and the zone1 and zone2 messages. Errors inside _compile_manual_msg are reported
     ''' there, so this Catch covers only errors raised before that call completes.
     ''' </summary>
-    Function analyzeMANUALMSG(ByVal slu As slu.tSLU, ByVal bIMP As Byte) As Boolean
+    Function analyzeMANUALMSG(ByVal slu As SluDevice.SluRecord, ByVal bIMP As Byte) As Boolean
 
         Try
             _compile_manual_msg(slu.mgpi1, slu.mgpi2, slu.mzonegpi1, slu.mzonegpi2, slu.mmsg_zone1,
@@ -236,7 +236,7 @@ Module compilerSYSTEM
     ''' For each ECU, passes a 2-byte status to PackBytes at index into a 26-byte buffer. The first
     ''' status byte stays 0, and the second is 1 when hasBCK is set.
     ''' </summary>
-    Public Function convECUS(ByVal e As List(Of ecu.tECU)) As Byte()
+    Public Function convECUS(ByVal e As List(Of EcuModule.Ecu)) As Byte()
         Dim ECUn As Byte() = New Byte(25) {} '26 bytes
         Dim status As Byte() = New Byte(1) {} '2 bytes
 
@@ -258,7 +258,7 @@ Module compilerSYSTEM
     ''' <summary>
     ''' Returns two zero bytes for any ECU.
     ''' </summary>
-    Function convECU(ByVal t As ecu.tECU) As Byte()
+    Function convECU(ByVal t As EcuModule.Ecu) As Byte()
 
         Dim ecu_stat As Byte() = New Byte() {0, 0}
 
@@ -271,7 +271,7 @@ Module compilerSYSTEM
     ''' 1000 rows per call without clearing earlier rows. Each row is two xRFUx bytes followed by a
     ''' 2-byte address, or FF FF when the id has no usable entry.
     ''' </summary>
-    Function analyzeDAB(ByVal myDAB As List(Of sel.tDABENTRY), ByVal plant As plant.tPLANT, ByVal isMaster As Boolean) As Boolean
+    Function analyzeDAB(ByVal myDAB As List(Of Selection.tDABENTRY), ByVal plant As plant.tPLANT, ByVal isMaster As Boolean) As Boolean
         Try
 
             Dim div As Byte() = {&HFF, &HFF}
@@ -281,7 +281,7 @@ Module compilerSYSTEM
 
                 ' When several used entries share an id, First picks the earliest one in the list.
                 If myDAB.Any(Function(s) s.id = i AndAlso s.isUsed) Then
-                    Dim tmp As sel.tDABENTRY = myDAB.First(Function(s) s.id = i AndAlso s.isUsed)
+                    Dim tmp As Selection.tDABENTRY = myDAB.First(Function(s) s.id = i AndAlso s.isUsed)
 
                     Dim groups = Funzioni.GetUserGroupsByPlantId(plant.Id)
 

@@ -6,6 +6,7 @@ Public Module ProjectInfoModule
 
         EV1000
         CEV
+        BLUEPRINT = EV1000
 
     End Enum
 
