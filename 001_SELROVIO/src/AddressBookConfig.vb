@@ -103,7 +103,7 @@ Public Class AddressBookConfig
         For Each zoneDict As Object In zoneOnThePlantsDictionary.Values
             count += zoneDict.Count
         Next
-        groupCount = ProjMan.user_groups.Count
+        groupCount = ProjMan.get_user_groups().Count
 
         If (count + groupCount > 999) Then
             AutomaticSetBtn.Enabled = False
@@ -122,7 +122,7 @@ Public Class AddressBookConfig
             AddressTreeList.Nodes.Clear()
 
             ' popolo rubrica
-            Dim dabEntries As IEnumerable(Of tDABENTRY) = ProjMan.dab_entries.Where(Function(x) x.isUsed)
+            Dim dabEntries As IEnumerable(Of tDABENTRY) = ProjMan.get_dab_entries().Where(Function(x) x.isUsed)
 
             For Each dab As tDABENTRY In dabEntries
 
@@ -131,8 +131,8 @@ Public Class AddressBookConfig
                 ' The entry object is the node's data, but its number and destination are also
                 ' written explicitly into the two cells, which is where the search, save and
                 ' delete code reads them.
-                AddressTreeList.Nodes.LastNode.SetValue(0, dab.id)
-                AddressTreeList.Nodes.LastNode.SetValue(1, dab.dest)
+                AddressTreeList.Nodes.LastNode.SetValue(0, dab.get_id())
+                AddressTreeList.Nodes.LastNode.SetValue(1, dab.get_dest())
             Next
 
         Catch ex As Exception
@@ -274,7 +274,7 @@ Public Class AddressBookConfig
             Else
                 ' The list stays in ascending order, so First gives the smallest gap; with rows 1,
                 ' 2 and 4 the new entry gets 3.
-                entry.id = usedNumbers.First()
+                entry.set_id(usedNumbers.First())
                 AddressTreeList.AppendNode(entry, -1)
             End If
 
@@ -355,18 +355,18 @@ Public Class AddressBookConfig
                 ' loop, because removing nodes while For Each walks the collection would break the
                 ' enumeration.
                 If Node.GetValue(1) IsNot Nothing Then
-                    dabentry.dest = Node.GetValue(1)
+                    dabentry.set_dest(Node.GetValue(1))
                 Else
                     nodesToDelete.Add(Node)
                     Continue For
                 End If
 
                 If Node.GetValue(0) IsNot Nothing Then
-                    dabentry.id = CInt(Node.GetValue(0))
+                    dabentry.set_id(CInt(Node.GetValue(0)))
                 End If
 
                 ' Assicurati che dabentry.dest sia assegnato correttamente
-                If dabentry.dest IsNot Nothing Then
+                If dabentry.get_dest() IsNot Nothing Then
                     ProjMan.AddDabEntry(dabentry)
                 End If
             Next
@@ -439,7 +439,7 @@ Public Class AddressBookConfig
             Dim zoneComparer = New OidComparer()
             ' Plants are visited in plant_list order, and only plants that have an entry in the
             ' zone table add rows.
-            For Each plant As tPLANT In ProjMan.plant_list
+            For Each plant As tPLANT In ProjMan.get_plant_list()
                 If zoneOnThePlantsDictionary IsNot Nothing AndAlso zoneOnThePlantsDictionary.ContainsKey(plant.GetName) Then
                     tmpDict = DirectCast(zoneOnThePlantsDictionary.Item(plant.GetName), Dictionary(Of String, String))
 
@@ -473,10 +473,10 @@ Public Class AddressBookConfig
                 End If
             Next
             ' aggiungo le zone agli indirizzi, per distinguerli da quelli assegnati allo stesso plexer, aggiungo lo zone in fantasia e cambio il nome
-            Dim plantMaster As tPLANT = ProjMan.plant_list.Where(Function(p) p.IsMaster).FirstOrDefault
+            Dim plantMaster As tPLANT = ProjMan.get_plant_list().Where(Function(p) p.IsMaster).FirstOrDefault
             ' Every user group gets one row after the zones; its prefix shows whether it is a loop
             ' group or a local one.
-            For Each g As tGRP In ProjMan.user_groups
+            For Each g As tGRP In ProjMan.get_user_groups()
                 ' A group counts as a loop when any member's text before the first ":", read as a
                 ' number, differs from the master plant's Id; for example, with master Id 1 the
                 ' members "1:4:2" and "2:1:1" make a loop. A group with no members counts as
@@ -568,7 +568,7 @@ Public Class AddressBookConfig
 
                     ' The suffix marks the master plant in the rack column; for example "Rack A"
                     ' would show as "Rack A (Master)".
-                    If plant.IsMaster() Then
+                    If plant.IsMaster Then
                         result = $"{rackName} (Master)"
                     Else
                         result = rackName
@@ -584,7 +584,7 @@ Public Class AddressBookConfig
     ' funzione che ricercha la centralina(plexer) a seguito del nome
     Private Function FindPlantByRackName(rackName As String) As tPLANT
         ' Returns the first plant whose name equals the given text exactly, or Nothing.
-        Dim plantList As List(Of tPLANT) = ProjMan.plant_list
+        Dim plantList As List(Of tPLANT) = ProjMan.get_plant_list()
 
         For Each plant As tPLANT In plantList
             If plant.GetName = rackName Then

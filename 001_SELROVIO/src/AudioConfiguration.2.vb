@@ -269,7 +269,7 @@ Partial Public Class AudioConfiguration
         End If
 
         ' ComeliTracking projects never show the frequency selector.
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.ComeliTracking Then
+        If ProjMan.get_project_info.projectType = ProjectInfoModule.ProjectType.ComeliTracking Then
             LayoutControlItemHz.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
         End If
     End Sub

@@ -48,29 +48,29 @@ Partial Public Class AudioConfiguration
                         selectedZoneName = selectedRowView("ZoneName")?.ToString()
 
                         ' The zone is found by name, taking the first zac with that name.
-                        Dim selectedZac As tZAC = _plant.all_zacs.FirstOrDefault(Function(x) x.name = selectedZoneName)
+                        Dim selectedZac As tZAC = _plant.get_all_zacs.FirstOrDefault(Function(x) x.name = selectedZoneName)
 
                         If selectedZac.Oid IsNot Nothing Then
                             ' qui devo capire cosa sto aprendo: se sono in multiselect posso reupare il destination dal primo elemento selezionato 
                             If _plant.IsMaster Then
-                                For Each zac In _plant.all_zacs
-                                    If zac.gpi_0.exPack.destination = selectedZac.Oid AndAlso zac.gpi_0.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                                For Each zac In _plant.get_all_zacs
+                                    If zac.ContactInput1.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                         allowedZones.Add(selectedZoneName)
                                         controlZones.Add(String.Format("'{0}' (used by input 1 of zone {1})".Localize, selectedZoneName, zac.name))
                                         Exit For
-                                    ElseIf zac.gpi_1.exPack.destination = selectedZac.Oid AndAlso zac.gpi_1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                                    ElseIf zac.ContactInput2.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput2.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                         allowedZones.Add(selectedZoneName)
                                         controlZones.Add(String.Format("'{0}' (used by input 2 of zone {1})".Localize, selectedZoneName, zac.name))
                                         Exit For
                                     End If
                                 Next
                             Else
-                                For Each zac In _plant.all_zacs
-                                    If zac.gpi_0.exPack.destination = selectedZac.Oid AndAlso zac.gpi_0.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                                For Each zac In _plant.get_all_zacs
+                                    If zac.ContactInput1.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                         allowedZones.Add(selectedZoneName)
                                         controlZones.Add(String.Format("'{0}' (used by input 1 of zone {1})".Localize, selectedZoneName, zac.name))
                                         Exit For
-                                    ElseIf zac.gpi_1.exPack.destination = selectedZac.Oid AndAlso zac.gpi_1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                                    ElseIf zac.ContactInput2.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput2.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                         allowedZones.Add(selectedZoneName)
                                         controlZones.Add(String.Format("'{0}' (used by input 2 of zone {1})".Localize, selectedZoneName, zac.name))
                                         Exit For
@@ -82,12 +82,12 @@ Partial Public Class AudioConfiguration
 
                                 ' The master plant is scanned only when it has a name.
                                 If masterPlant.GetName IsNot Nothing Then
-                                    For Each zac In masterPlant.all_zacs
-                                        If zac.gpi_0.exPack.destination = selectedZac.Oid AndAlso zac.gpi_0.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                                    For Each zac In masterPlant.get_all_zacs
+                                        If zac.ContactInput1.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                             allowedZones.Add(selectedZoneName)
                                             controlZones.Add(String.Format("'{0}' (used by input 1 of zone {1} in master plant)".Localize, selectedZoneName, zac.name))
                                             Exit For
-                                        ElseIf zac.gpi_1.exPack.destination = selectedZac.Oid AndAlso zac.gpi_1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                                        ElseIf zac.ContactInput2.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput2.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                             allowedZones.Add(selectedZoneName)
                                             controlZones.Add(String.Format("'{0}' (used by input 2 of zone {1} in master plant)".Localize, selectedZoneName, zac.name))
                                             Exit For
@@ -150,21 +150,21 @@ Partial Public Class AudioConfiguration
                 If _popupGridView.IsRowSelected(clickedRowIndex) Then
                     Console.WriteLine("CHECKED row: " & clickedRowIndex)
                 Else
-                    Dim selectedZac = _plant.all_zacs.Where(Function(x) x.name = selectedZoneName).FirstOrDefault
+                    Dim selectedZac = _plant.get_all_zacs.Where(Function(x) x.name = selectedZoneName).FirstOrDefault
 
                     If _plant.IsMaster Then
-                        For Each zac In _plant.all_zacs
+                        For Each zac In _plant.get_all_zacs
                             ' Unlike the multi-row branch, a null destination is skipped before
                             ' the Oid comparison. The first match re-selects the row and leaves
                             ' the sub, so only one blocking zone is reported.
-                            If zac.gpi_0.exPack.destination IsNot Nothing AndAlso zac.gpi_0.exPack.destination = selectedZac.Oid AndAlso zac.gpi_0.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                            If zac.ContactInput1.exPack.destination IsNot Nothing AndAlso zac.ContactInput1.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                 _isUpdatingSelection = True
                                 _popupGridView.SelectRow(clickedRowIndex)
                                 _isUpdatingSelection = False
 
                                 FlyoutMessageHelper.Show("Action not allowed".Localize, "You cannot unselect the following zone:".Localize & Environment.NewLine & "'" & selectedZoneName & "' (" & "used by input 1 of zone".Localize & " " & zac.name & ")", FlyoutMessageHelper.FlyoutMessageType.Danger)
                                 Exit Sub
-                            ElseIf zac.gpi_1.exPack.destination IsNot Nothing AndAlso zac.gpi_1.exPack.destination = selectedZac.Oid AndAlso zac.gpi_1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                            ElseIf zac.ContactInput2.exPack.destination IsNot Nothing AndAlso zac.ContactInput2.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput2.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                 _isUpdatingSelection = True
                                 _popupGridView.SelectRow(clickedRowIndex)
                                 _isUpdatingSelection = False
@@ -174,15 +174,15 @@ Partial Public Class AudioConfiguration
                             End If
                         Next
                     Else
-                        For Each zac In _plant.all_zacs
-                            If zac.gpi_0.exPack.destination IsNot Nothing AndAlso zac.gpi_0.exPack.destination = selectedZac.Oid AndAlso zac.gpi_0.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                        For Each zac In _plant.get_all_zacs
+                            If zac.ContactInput1.exPack.destination IsNot Nothing AndAlso zac.ContactInput1.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                 _isUpdatingSelection = True
                                 _popupGridView.SelectRow(clickedRowIndex)
                                 _isUpdatingSelection = False
 
                                 FlyoutMessageHelper.Show("Action not allowed".Localize, "You cannot unselect the following zone:".Localize & Environment.NewLine & "'" & selectedZoneName & "' (" & "used by input 1 of zone".Localize & " " & zac.name & ")", FlyoutMessageHelper.FlyoutMessageType.Danger)
                                 Exit Sub
-                            ElseIf zac.gpi_1.exPack.destination IsNot Nothing AndAlso zac.gpi_1.exPack.destination = selectedZac.Oid AndAlso zac.gpi_1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                            ElseIf zac.ContactInput2.exPack.destination IsNot Nothing AndAlso zac.ContactInput2.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput2.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                 _isUpdatingSelection = True
                                 _popupGridView.SelectRow(clickedRowIndex)
                                 _isUpdatingSelection = False
@@ -197,15 +197,15 @@ Partial Public Class AudioConfiguration
                         Dim masterPlant As plant.tPLANT
                         masterPlant = ProjMan.get_plant(1)
 
-                        For Each zac In masterPlant.all_zacs
-                            If zac.gpi_0.exPack.destination IsNot Nothing AndAlso zac.gpi_0.exPack.destination = selectedZac.Oid AndAlso zac.gpi_0.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                        For Each zac In masterPlant.get_all_zacs
+                            If zac.ContactInput1.exPack.destination IsNot Nothing AndAlso zac.ContactInput1.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                 _isUpdatingSelection = True
                                 _popupGridView.SelectRow(clickedRowIndex)
                                 _isUpdatingSelection = False
 
                                 FlyoutMessageHelper.Show("Action not allowed".Localize, "You cannot unselect the following zone:".Localize & Environment.NewLine & "'" & selectedZoneName & "' (" & "used by input 1 of zone".Localize & " " & zac.name & ")", FlyoutMessageHelper.FlyoutMessageType.Danger)
                                 Exit Sub
-                            ElseIf zac.gpi_1.exPack.destination IsNot Nothing AndAlso zac.gpi_1.exPack.destination = selectedZac.Oid AndAlso zac.gpi_1.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
+                            ElseIf zac.ContactInput2.exPack.destination IsNot Nothing AndAlso zac.ContactInput2.exPack.destination = selectedZac.Oid AndAlso zac.ContactInput2.exPack.payload.seq(0).info.ToString.Localize = currentInput Then
                                 _isUpdatingSelection = True
                                 _popupGridView.SelectRow(clickedRowIndex)
                                 _isUpdatingSelection = False
@@ -272,17 +272,19 @@ Partial Public Class AudioConfiguration
                     ' The focused column's field name picks which of the zac's two message slots
                     ' is reset; any other column changes nothing.
                     If currentColumn.FieldName = "ZoneMex1" Then
-                        For Each zac In _plant.all_zacs
-                            If zac.msg_0.enable And zac.msg_0.msgfile = zone Then
-                                zac.msg_0.enable = False
-                                zac.msg_0.msgfile = ""
+                        For Each zac In _plant.get_all_zacs
+                            If zac.Message1.enable And zac.Message1.msgfile = zone Then
+                                zac.Message1.enable = False
+                                zac.Message1.msgfile = ""
+                                ProjMan.save_zac(_plant.Id, zac)
                             End If
                         Next
                     ElseIf currentColumn.FieldName = "ZoneMex2" Then
-                        For Each zac In _plant.all_zacs
-                            If zac.msg_1.enable And zac.msg_1.msgfile = zone Then
-                                zac.msg_1.enable = False
-                                zac.msg_1.msgfile = ""
+                        For Each zac In _plant.get_all_zacs
+                            If zac.Message2.enable And zac.Message2.msgfile = zone Then
+                                zac.Message2.enable = False
+                                zac.Message2.msgfile = ""
+                                ProjMan.save_zac(_plant.Id, zac)
                             End If
                         Next
                     End If

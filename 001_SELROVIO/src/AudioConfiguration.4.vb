@@ -175,7 +175,7 @@ Partial Public Class AudioConfiguration
         dt.Columns.Add("Id", GetType(String))
         dt.Columns.Add("ZoneName", GetType(String))
 
-        For Each zone As TORVEREX.ZacModule.ZacZone In _plant.all_zacs
+        For Each zone As TORVEREX.ZacModule.ZacZone In _plant.get_all_zacs
             dt.Rows.Add(zone.Oid, zone.name)
         Next
 
@@ -506,7 +506,7 @@ Partial Public Class AudioConfiguration
         Dim filenameNoExt As String = Path.GetFileNameWithoutExtension(filename.Name)
         If filenameNoExt = "" Then Return
 
-        Dim oid As Integer = _meSluRepo.valid_id
+        Dim oid As Integer = _meSluRepo.get_valid_id
         If oid < 0 Then
             FlyoutMessageHelper.Show("adding file".Localize, "Impossible adding the file. The maximum number of storable messages has been reached!".Localize, FlyoutMessageHelper.FlyoutMessageType.ERROR)
             Return
@@ -552,7 +552,7 @@ Partial Public Class AudioConfiguration
             If Not mustReindex AndAlso _oldSluIds IsNot Nothing AndAlso _oldSluIds.ContainsKey(filenameNoExt) Then
                 oid = Integer.Parse(_oldSluIds(filenameNoExt))
             Else
-                oid = _meSluRepo.valid_id
+                oid = _meSluRepo.get_valid_id
             End If
             ' A reused id can be negative only if _oldSluIds held one. Otherwise a negative value
             ' comes from valid_id when no id is free.
@@ -611,7 +611,7 @@ Partial Public Class AudioConfiguration
             If Not mustReindex AndAlso _oldZacIds IsNot Nothing AndAlso _oldZacIds.ContainsKey(filenameNoExt) Then
                 oid = Integer.Parse(_oldZacIds(filenameNoExt))
             Else
-                oid = _meZacRepo.valid_id
+                oid = _meZacRepo.get_valid_id
             End If
 
             If oid < 0 Then

@@ -59,7 +59,7 @@ Partial Public Class AudioConfiguration
                             If File.Exists(sluPath) Then
                                 File.Delete(sluPath)
                             End If
-                            _meSluRepo.by_name -= sluPath
+                            _meSluRepo.remove_by_name(sluPath)
                             ' Rimuovo File dal repo del progetto
                             ProjMan.remove_repo_entry(_meSluRepo.type, nid, _plant)
                         End If
@@ -74,7 +74,7 @@ Partial Public Class AudioConfiguration
                         If File.Exists(zacPath) Then
                             File.Delete(zacPath)
                         End If
-                        _meZacRepo.by_name -= zacPath
+                        _meZacRepo.remove_by_name(zacPath)
                         ' Rimuovo File dal repo del progetto
                         ProjMan.remove_repo_entry(_meZacRepo.type, nid, _plant)
                     End If
@@ -123,7 +123,7 @@ Partial Public Class AudioConfiguration
                 _meZacRepo.Clear()
 
                 ' WALLY2 projects never see this prompt, and an empty table never prompts either.
-                If (ProjMan.project_info.projectType <> TORVEREX.ProjectInfoModule.ProjectType.WALLY2) Then
+                If (ProjMan.get_project_info.projectType <> TORVEREX.ProjectInfoModule.ProjectType.WALLY2) Then
                     Dim message As String = TranslationExtensions.Localize("All zone audio files will be recompiled according to the selected frequency")
                     If (_dataSourceAudio.Rows.Count <> 0 AndAlso FlyoutMessageHelper.Show("Warning",
                                       message,
@@ -210,7 +210,7 @@ Partial Public Class AudioConfiguration
                 Dim utl = get_wav_utilization(fileName, _plant)
 
                 If utl.isUsed() Then
-                    FlyoutMessageHelper.Show(TranslationExtensions.Localize("Warning"), TranslationExtensions.Localize("Impossible to uncheck SD, the file is used by") + " : " + vbCrLf + utl.text, TORVEREX.FlyoutMessageHelper.FlyoutMessageType.WARNING_MESSAGE)
+                    FlyoutMessageHelper.Show(TranslationExtensions.Localize("Warning"), TranslationExtensions.Localize("Impossible to uncheck SD, the file is used by") + " : " + vbCrLf + utl.get_text, TORVEREX.FlyoutMessageHelper.FlyoutMessageType.WARNING_MESSAGE)
                     e.Cancel = True ' Block uncheck
                 End If
             End If
@@ -314,29 +314,29 @@ Partial Public Class AudioConfiguration
             End If
 
             ' Aggiorno i tZAC impattati in memoria (dentro _plant)
-            For Each z As TORVEREX.ZacModule.ZacZone In _plant.all_zacs
+            For Each z As TORVEREX.ZacModule.ZacZone In _plant.get_all_zacs
                 ' Zones are matched by Oid. A listed zone is pointed at this file and enabled. An
                 ' unlisted zone that still points here is disabled and cleared. A zone pointing at
                 ' another file is left as it is. msg_1 follows the same rule for the second
                 ' message, and every zone is saved, whether or not it changed.
                 If message.ZonesMex1.ContainsKey(z.Oid) Then
-                    If z.msg_0.msgfile <> message.FileName Then
-                        z.msg_0.enable = True
-                        z.msg_0.msgfile = message.FileName
+                    If z.Message1.msgfile <> message.FileName Then
+                        z.Message1.enable = True
+                        z.Message1.msgfile = message.FileName
                     End If
-                ElseIf z.msg_0.msgfile = message.FileName Then
-                    z.msg_0.enable = False
-                    z.msg_0.msgfile = Nothing
+                ElseIf z.Message1.msgfile = message.FileName Then
+                    z.Message1.enable = False
+                    z.Message1.msgfile = Nothing
                 End If
 
                 If message.ZonesMex2.ContainsKey(z.Oid) Then
-                    If z.msg_1.msgfile <> message.FileName Then
-                        z.msg_1.enable = True
-                        z.msg_1.msgfile = message.FileName
+                    If z.Message2.msgfile <> message.FileName Then
+                        z.Message2.enable = True
+                        z.Message2.msgfile = message.FileName
                     End If
-                ElseIf z.msg_1.msgfile = message.FileName Then
-                    z.msg_1.enable = False
-                    z.msg_1.msgfile = Nothing
+                ElseIf z.Message2.msgfile = message.FileName Then
+                    z.Message2.enable = False
+                    z.Message2.msgfile = Nothing
                 End If
 
                 ProjMan.save_zac(_plant.Id, z)

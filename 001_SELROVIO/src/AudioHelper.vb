@@ -99,7 +99,7 @@ Public Class AudioHelper
     Public Shared Sub addNewSDFile(filename As String, audio As SdCard.AudioStructure, _meSluRepo As SdCard.tREPO, _tempSDPathQueue As Queue(Of WaveRepoInfo))
         Try
             Dim mnemonic As String = audio.FileName
-            Dim newid As Integer = _meSluRepo.valid_id
+            Dim newid As Integer = _meSluRepo.get_valid_id
 
             ' A negative valid_id means the repository has no free slot.
             If newid < 0 Then

@@ -1,4 +1,11 @@
 Public Class AudioObject
+    ''' <summary>
+    ''' AudioType values: No_Used is the 0 of the "No Used" entries.
+    ''' </summary>
+    Public Enum Kind
+        No_Used
+    End Enum
+
     Public Property FileName As String
 
     Public Property AudioType As Integer

@@ -92,11 +92,11 @@ Public Class AutoSavePrameters
         End If
 
         Try
-            If Not String.IsNullOrWhiteSpace(Funzioni.ProjMan.project_info.projname) Then
+            If Not String.IsNullOrWhiteSpace(Funzioni.ProjMan.get_project_info().projname) Then
                 Return True
             End If
 
-            If Funzioni.ProjMan.plant_count > 0 Then
+            If Funzioni.ProjMan.get_plant_count() > 0 Then
                 Return True
             End If
 
@@ -195,7 +195,7 @@ Public Class AutoSavePrameters
                 Return
             End If
 
-            Dim projectName As String = Funzioni.ProjMan.project_info.projname
+            Dim projectName As String = Funzioni.ProjMan.get_project_info().projname
             ' One temp folder per project name; it is emptied first so files from an earlier run
             ' do not end up in this archive.
             Dim tempPath As String = Path.Combine(Path.GetTempPath(), "SELROVIO_TempBackup_" & projectName)
@@ -209,7 +209,7 @@ Public Class AutoSavePrameters
 
             Directory.CreateDirectory(tempPath)
 
-            Dim plantlist = Funzioni.ProjMan.plant_list
+            Dim plantlist = Funzioni.ProjMan.get_plant_list()
 
             If plantlist IsNot Nothing Then
                 For x As Integer = 0 To plantlist.Count - 1

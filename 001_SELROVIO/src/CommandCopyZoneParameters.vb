@@ -61,7 +61,7 @@ Public Class CommandCopyZoneParameters
 #End Region
 
     Private Sub PopulateComboBoxes()
-        Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.plant_list
+        Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
         ' With no plants the combos stay empty and unselected, which the constructor's guard
         ' relies on.
         If plantList Is Nothing OrElse plantList.Count <= 0 Then
@@ -176,7 +176,7 @@ Public Class CommandCopyZoneParameters
     ''' </summary>
     Private Function GetZonesForRack(selectedRack As String) As Dictionary(Of String, String)
         Dim rackZones As New Dictionary(Of String, String)()
-        For Each rack As TORVEREX.plant.tPLANT In Funzioni.ProjMan.plant_list
+        For Each rack As TORVEREX.plant.tPLANT In Funzioni.ProjMan.get_plant_list()
             Dim zonesKey As String = rack.GetName
             If selectedRack = zonesKey Then
                 If Funzioni.ProjMan.UpdatedZones.ContainsKey(zonesKey) Then

@@ -68,7 +68,7 @@ Public Class CommandSelectRack
 
         ' Only plants whose LoggedIn is True are listed, and the list is filled only here, once
         ' per panel.
-        Dim plant_list As List(Of tPLANT) = Funzioni.ProjMan.plant_list
+        Dim plant_list As List(Of tPLANT) = Funzioni.ProjMan.get_plant_list()
         If plant_list IsNot Nothing Then
             For Each plant As tPLANT In plant_list
                 If plant.LoggedIn Then
@@ -215,7 +215,7 @@ Public Class CommandSelectRack
                 LockAccordion?.Invoke(False)
             End If
             ' Start and end are logged only while a project name is set.
-            If Funzioni.ProjMan.project_info.projname IsNot Nothing Then
+            If Funzioni.ProjMan.get_project_info().projname IsNot Nothing Then
                 LoggerHelper.Log.Information($"{_command} start")
             End If
             OverlayHelper.ShowProgressPanel(Me)
@@ -249,7 +249,7 @@ Public Class CommandSelectRack
                 Case CommandSingleRack.LoadFromSdCard
                     SdCardHelper.Load(CmbSdCard.SelectedText)
             End Select
-            If Funzioni.ProjMan.project_info.projname IsNot Nothing Then
+            If Funzioni.ProjMan.get_project_info().projname IsNot Nothing Then
                 LoggerHelper.Log.Information($"{_command} end")
             End If
         Catch ex As Exception

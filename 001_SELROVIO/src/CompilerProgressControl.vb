@@ -102,7 +102,7 @@ Public Class CompilerProgressControl
         Dim ret As Boolean = False
         For kI As Integer = 0 To imp.tastiere.Count - 1
             For Lp As Integer = 0 To imp.tastiere(kI).keys.Count - 1
-                If imp.tastiere(kI).keys(Lp).key_type = header.KeyType.ALM_LOOP_F0 Or imp.tastiere(kI).keys(Lp).key_type = header.KeyType.ALM_LOOP_F1 Then
+                If imp.tastiere(kI).keys(Lp).get_key_type() = header.KeyType.ALM_LOOP_F0 Or imp.tastiere(kI).keys(Lp).get_key_type() = header.KeyType.ALM_LOOP_F1 Then
                     ret = True
                     Exit For
                 End If

@@ -56,7 +56,7 @@ Public Class ComponentComparer
     ''' </summary>
     Public Shared Function CopySoundPak(ByVal original As exec_pack.soundPak) As exec_pack.soundPak
         Dim temp As New exec_pack.soundPak With {
-        .vol = original.vol,
+        .Volume = original.Volume,
         .mid = original.mid,
         .treb = original.treb,
         .bass = original.bass,
@@ -172,7 +172,7 @@ Public Class ComponentComparer
     ''' against an empty array counts as different, and lengths 2 and 3 fail at the length check.
     ''' </summary>
     Public Shared Function AreSoundPaksEqual(a As exec_pack.soundPak, b As exec_pack.soundPak) As Boolean
-        If a.vol <> b.vol Then Return False
+        If a.Volume <> b.Volume Then Return False
         If a.mid <> b.mid Then Return False
         If a.treb <> b.treb Then Return False
         If a.bass <> b.bass Then Return False

@@ -36,23 +36,23 @@ Public Class ComponentsTree
 
             ' In strict EN54 mode the root caption is prefixed, so project "Hall" shows as "EN54 -
             ' Hall"; an empty project name leaves the root caption unchanged.
-            If Not Funzioni.ProjMan.project_info.strictEN54 Then
+            If Not Funzioni.ProjMan.get_project_info().strictEN54 Then
 
-                If Not String.IsNullOrEmpty(Funzioni.ProjMan.project_info.projname) Then
-                    MyBase.Item(0).Name = Funzioni.ProjMan.project_info.projname
+                If Not String.IsNullOrEmpty(Funzioni.ProjMan.get_project_info().projname) Then
+                    MyBase.Item(0).Name = Funzioni.ProjMan.get_project_info().projname
                 End If
 
             Else
 
-                If Not String.IsNullOrEmpty(Funzioni.ProjMan.project_info.projname) Then
-                    MyBase.Item(0).Name = "EN54" & " - " & Funzioni.ProjMan.project_info.projname
+                If Not String.IsNullOrEmpty(Funzioni.ProjMan.get_project_info().projname) Then
+                    MyBase.Item(0).Name = "EN54" & " - " & Funzioni.ProjMan.get_project_info().projname
                 End If
 
             End If
 
             ' Each NodeTree built from a plant fills in that plant's own subtree; this loop only
             ' attaches it under the root.
-            For Each plant As plant.tPLANT In Funzioni.ProjMan.myAudio.plant_list
+            For Each plant As plant.tPLANT In Funzioni.ProjMan.myAudio.PLANT
                 Dim x = New NodeTree(plant)
                 MyBase.Item(0).Childs.Add(x)
             Next
@@ -246,14 +246,14 @@ Public Class ComponentsTree
     Public Function GetPassword(node As TreeListNode) As String
         ' Returns the password of the plant whose id equals the node's PlantId; a node with
         ' PlantId 0, or with no matching plant, yields Nothing.
-        For Each nd As plant.tPLANT In Funzioni.ProjMan.myAudio.plant_list
+        For Each nd As plant.tPLANT In Funzioni.ProjMan.myAudio.PLANT
 
             Dim x = node.GetValue("PlantId")
             ' if a node of the tree lists is a plant.... his id is not 0 ( zero because each node 
             ' is related to a type of component and it is not a plant...)
 
             If node.GetValue("PlantId") = nd.Id AndAlso node.GetValue("PlantId") <> 0 Then
-                Return nd.Info.pwd
+                Return nd.Info.Password
             Else
                 Continue For
             End If

@@ -197,7 +197,7 @@ Public Class ComponentsTreeList
     Public Function UpdateNode(oldNode As FocusedNodeInfo, newNode As FocusedNodeInfo)
         Dim focusedNode As NodeTree
         If oldNode.Level = TreeNodeLevel.Keyboard Then
-            Dim zoneNode As System.ComponentModel.BindingList(Of NodeTree) = Model(0).Childs.First(Function(x) x.PlantId = oldNode.PlantId).Childs
+            Dim zoneNode As System.ComponentModel.BindingList(Of NodeTree) = Model.Item(0).Childs.First(Function(x) x.PlantId = oldNode.PlantId).Childs
             Dim keyboardSectionNode As NodeTree = zoneNode.FirstOrDefault(Function(x) x.Level = TreeNodeLevel.Keyboard AndAlso x.TypeComponent = TypeComponent.NONE)
             If keyboardSectionNode Is Nothing Then
                 Return Nothing
@@ -249,7 +249,7 @@ Public Class ComponentsTreeList
     ''' </summary>
     Private Function IsBMDv2Visible(node As FocusedNodeInfo) As Boolean
         ' Get the firmware version for the plant of the focused node
-        Dim fwVersion = Funzioni.ProjMan.plant_list.Find(Function(x) x.Id = node.PlantId).GetInfo.FirmwareVersion
+        Dim fwVersion = Funzioni.ProjMan.get_plant_list().Find(Function(x) x.Id = node.PlantId).GetInfo.FirmwareVersion
 
         If fwVersion IsNot Nothing Then
             ' Normalize firmware version string: remove leading "<" and trim whitespace
@@ -290,12 +290,12 @@ Public Class ComponentsTreeList
         Dim selNode As FocusedNodeInfo = Me.FocusedValue()
 
         Dim shouldDisable As Boolean = False
-        Dim FwVersion = Funzioni.ProjMan.plant_list.Find(Function(x) x.Id = selNode.PlantId).GetInfo.FirmwareVersion
+        Dim FwVersion = Funzioni.ProjMan.get_plant_list().Find(Function(x) x.Id = selNode.PlantId).GetInfo.FirmwareVersion
         Select Case selNode.Level
             Case TreeNodeLevel.Root
                 For Each item As ToolStripItem In Me.ContextMenuNodeOptions.Items
-                    Dim count As Integer = Funzioni.ProjMan.plant_count
-                    Dim lastPlant = Funzioni.ProjMan.plant_list
+                    Dim count As Integer = Funzioni.ProjMan.get_plant_count()
+                    Dim lastPlant = Funzioni.ProjMan.get_plant_list()
 
                     ' Plant ids appear to be capped at 33, so the last plant having that id blocks
                     ' adding another even if the count is lower.
@@ -343,10 +343,10 @@ Public Class ComponentsTreeList
 
                         Select Case item.Tag.ToString()
                             Case "matrix"
-                                item.Visible = Not (funzioni.ProjMan.project_info.projectType =
+                                item.Visible = Not (funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2)
                             Case "cev"
-                                item.Visible = funzioni.ProjMan.project_info.projectType =
+                                item.Visible = funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2
                             Case "device"
                                 ' This is an exact string test. The three V2 devices appear only
@@ -358,7 +358,7 @@ Public Class ComponentsTreeList
                                     item.Name = "TsmItemAddBM7V2") Then
                                     item.Visible = False
                                 Else
-                                    If funzioni.ProjMan.project_info.projectType =
+                                    If funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 Then
                                         ' In project2 every device except VVF is offered. In other
                                         ' project types all of them are offered.
@@ -401,19 +401,19 @@ Public Class ComponentsTreeList
 
                         ElseIf selNode.Type = TypeComponent.EV6Z Then
                             shouldDisable = Me.TreeList.FocusedNode.Nodes.Count > 5
-                            If funzioni.ProjMan.project_info.projectType =
+                            If funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 _
                              AndAlso item.Tag.ToString() = "add" Then
                                 item.Visible = False
                             End If
 
                         ElseIf item.Tag.ToString() = "delete" AndAlso selNode.Type = TypeComponent.KBVVF _
-                            AndAlso funzioni.ProjMan.project_info.projectType =
+                            AndAlso funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 Then
                             item.Visible = False
 
                         ElseIf item.Tag.ToString() = "delete" AndAlso
-                        funzioni.ProjMan.project_info.projectType =
+                        funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 AndAlso selNode.Type = TypeComponent.MZV2 Then
                             item.Visible = False
                         ElseIf item.Tag.ToString() = "Duplicate" Then
@@ -421,7 +421,7 @@ Public Class ComponentsTreeList
                         End If
 
                         If shouldDisable = True _
-                            OrElse funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.project2 Then
+                            OrElse funzioni.ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.project2 Then
                             item.Visible = False
 
                         Else
@@ -469,7 +469,7 @@ Public Class ComponentsTreeList
                 ' not full and the cached keyboard limit is not reached. Delete is offered only
                 ' for EV8Z, and everything else is hidden.
                 For Each item As ToolStripItem In Me.ContextMenuNodeOptions.Items
-                    If item.Tag.ToString() = "add" And funzioni.ProjMan.project_info.projectType =
+                    If item.Tag.ToString() = "add" And funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 Then
                         item.Visible = False
                     ElseIf item.Tag.ToString() = "add" AndAlso shouldDisable = False AndAlso maxKeyboardReached =
@@ -495,7 +495,7 @@ Public Class ComponentsTreeList
 
                 For Each item As ToolStripItem In Me.ContextMenuNodeOptions.Items
                     If item.Tag.ToString() = "delete" And selNode.Bus = parentKeyboardBus And
-                       funzioni.ProjMan.project_info.projectType =
+                       funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 Then
                         item.Visible = False
 
@@ -503,7 +503,7 @@ Public Class ComponentsTreeList
                         item.Visible = True
                     ElseIf item.Tag.ToString() = "Duplicate" Then
                         Dim currentNode = FocusedValue()
-                        If funzioni.ProjMan.project_info.projectType =
+                        If funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 Then
 
                             item.Visible = (currentNode.Type <> TypeComponent.KBVVF AndAlso
@@ -527,7 +527,7 @@ Public Class ComponentsTreeList
                         End If
 
                     ElseIf item.Tag.ToString() = "delete" AndAlso selNode.Bus = parentKeyboardBus And
-                           funzioni.ProjMan.project_info.projectType =
+                           funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2 Then
                         item.Visible = False
                     Else
@@ -571,7 +571,7 @@ Public Class ComponentsTreeList
     ''' </summary>
     Public Sub Populate(Optional ByVal projectName = "")
         Me.Model.ClearAll()
-        Dim plntL = funzioni.ProjMan.myAudio.plant_list
+        Dim plntL = funzioni.ProjMan.myAudio.PLANT
         Me.Model.Populate(projectName)
         Me.TreeList.RefreshDataSource()
 
@@ -610,7 +610,7 @@ Public Class ComponentsTreeList
         ' Cache lock status to avoid redundant calls
         _loggedIn = funzioni.ProjMan.get_plant(plantId).GetLock()
 
-        Return (Not String.IsNullOrEmpty(password) AndAlso password <> funzioni.ProjMan.myAudio.INFO.pwd AndAlso Not _loggedIn)
+        Return (Not String.IsNullOrEmpty(password) AndAlso password <> funzioni.ProjMan.myAudio.INFO.Password AndAlso Not _loggedIn)
     End Function
 
 
@@ -900,7 +900,7 @@ Public Class ComponentsTreeList
                     }
                 duplicateKeyboardControl.Controls.Add(testLabel)
                 ' Every plant is offered as a target rack, and the first one is preselected.
-                Dim plantList As List(Of plant.tPLANT) = funzioni.ProjMan.plant_list ' Assume this is populated
+                Dim plantList As List(Of plant.tPLANT) = funzioni.ProjMan.get_plant_list() ' Assume this is populated
                 Dim rackNames As New List(Of String)
 
                 For Each plant As plant.tPLANT In plantList
@@ -1114,13 +1114,13 @@ Public Class ComponentsTreeList
         PastedKeyboard.checkMusic = src.checkMusic
         PastedKeyboard.keys = src.keys
 
-        PastedKeyboard.id = nameToCheck
-        PastedKeyboard.bus = "0"
+        PastedKeyboard.set_id(nameToCheck)
+        PastedKeyboard.set_bus("0")
         ' The oid is the plant id, then the second dot-separated segment of the new keyboard's
         ' busid, then "0".
         PastedKeyboard.Oid = String.Join(":",
-                     {plantSelected.plant_id.ToString(),
-                      PastedKeyboard.busid.Split(New Char() {"."c}).Skip(1).FirstOrDefault(),
+                     {plantSelected.get_plant_id().ToString(),
+                      PastedKeyboard.get_busid().Split(New Char() {"."c}).Skip(1).FirstOrDefault(),
                       "0"})
         funzioni.ProjMan.add_kbd(PastedKeyboard, plantId)
         plantSelected.tastiere.Add(PastedKeyboard)

@@ -384,19 +384,19 @@ Partial Public Class AudioConfiguration
                 If CType(GridViewFileList.GetFocusedRowCellValue("SavedSD"), Boolean) Then
                     Dim callerList As Types.UsedDestinations = Funzioni.get_wav_utilization(wavtoDel, _plant)
                     If (callerList.isUsed) Then
-                        s = s & vbNewLine & callerList.text
+                        s = s & vbNewLine & callerList.get_text
                         flgUsedAudio = True
                     End If
                 End If
                 ' Every zone is scanned when either zone-message column holds a value. A match
                 ' counts only when that message slot is enabled.
                 If (Not IsNothing(GridViewFileList.GetFocusedRowCellValue("ZonesMex1")) OrElse Not IsNothing(GridViewFileList.GetFocusedRowCellValue("ZonesMex2"))) Then
-                    For Each zac In _plant.all_zacs
-                        If zac.msg_0.enable AndAlso zac.msg_0.msgfile = wavtoDel Then
+                    For Each zac In _plant.get_all_zacs
+                        If zac.Message1.enable AndAlso zac.Message1.msgfile = wavtoDel Then
                             s = s & vbNewLine & zac.name & " : MSG 0"
                             flgUsedWav = True
                         End If
-                        If zac.msg_1.enable AndAlso zac.msg_1.msgfile = wavtoDel Then
+                        If zac.Message2.enable AndAlso zac.Message2.msgfile = wavtoDel Then
                             s = s & vbNewLine & zac.name & " : MSG 1"
                             flgUsedWav = True
                         End If

@@ -92,10 +92,10 @@ Public Class Ev6zControl
         slotMML.Enabled = True
         ' Only DAC projects show the unit picture; PAC projects hide its layout item, and other
         ' project types leave the picture empty.
-        If Funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.DAC Then
+        If Funzioni.ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.DAC Then
             Ev6Picture.Image = My.Resources.GlobalResources.EV6
         Else
-            If Funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.PAC Then
+            If Funzioni.ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.PAC Then
                 Ev6Picture.Image = Nothing
                 LayoutControlItem1.Visibility = LayoutVisibility.Never
             End If
@@ -131,21 +131,21 @@ Public Class Ev6zControl
         slu.name = source.name
         slu.bus = source.bus
         slu.slot = CType(source.slot.Clone(), Hashtable)
-        slu.kbd = source.kbd
-        slu.aux = source.aux
+        slu.KeyboardAudio = source.KeyboardAudio
+        slu.AuxAudio = source.AuxAudio
         slu.hasBCK = source.hasBCK
         slu.hasSHR = source.hasSHR
-        slu.mzonegpi1 = source.mzonegpi1
-        slu.mzonegpi2 = source.mzonegpi2
+        slu.MultiZoneContactInput1 = source.MultiZoneContactInput1
+        slu.MultiZoneContactInput2 = source.MultiZoneContactInput2
         slu.mmsg_zone1 = source.mmsg_zone1
         slu.mmsg_zone2 = source.mmsg_zone2
-        slu.KBDS = CType(source.KBDS.Clone(), Hashtable)
+        slu.Keyboards = CType(source.Keyboards.Clone(), Hashtable)
         slu.xPOS = source.xPOS
         slu.yPOS = source.yPOS
-        slu.aux2 = source.aux2
+        slu.SecondAuxAudio = source.SecondAuxAudio
         slu.slu_loop_id = source.slu_loop_id
         slu.terminal_mode = source.terminal_mode
-        slu.c_ver = source.c_ver
+        slu.CountryVersion = source.CountryVersion
         slu.low_power_test_period = source.low_power_test_period
         slu.low_power_test_duration = source.low_power_test_duration
         slu.manual_msg = source.manual_msg
@@ -158,19 +158,19 @@ Public Class Ev6zControl
         ' When the source input has a pack name it is copied directly; otherwise the input is read
         ' back from the live editor at layout position 0, which requires update_buttons to have
         ' added it.
-        If (source.gpi0.exPack.name IsNot Nothing) Then
-            slu.gpi0 = ComponentComparer.CopyGpi(source.gpi0)
+        If (source.ContactInput1.exPack.name IsNot Nothing) Then
+            slu.ContactInput1 = ComponentComparer.CopyGpi(source.ContactInput1)
         Else
             CType(CType(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getPack()
-            slu.gpi0 = CType(CType(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI()
+            slu.ContactInput1 = CType(CType(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI()
         End If
 
         ' Same rule for the second input, read from the editor at layout position 1.
-        If (source.gpi1.exPack.name IsNot Nothing) Then
-            slu.gpi1 = ComponentComparer.CopyGpi(source.gpi1)
+        If (source.ContactInput2.exPack.name IsNot Nothing) Then
+            slu.ContactInput2 = ComponentComparer.CopyGpi(source.ContactInput2)
         Else
             CType(CType(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getPack()
-            slu.gpi1 = CType(CType(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI()
+            slu.ContactInput2 = CType(CType(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI()
         End If
 
         Return slu
@@ -237,19 +237,19 @@ Public Class Ev6zControl
     Public Sub saveState()
         SaveNoteState(meSLU.Notes)
 
-        meSLU.aux.en = True
+        meSLU.AuxAudio.en = True
         ' Equalizer positions 0, 1 and 2 map to aux, aux2 and kbd; HasUnsavedChanges uses the same
         ' mapping.
-        meSLU.aux = InputEquilizer1.Value(0)
+        meSLU.AuxAudio = InputEquilizer1.Value(0)
 
-        meSLU.aux2.en = True
-        meSLU.aux2 = InputEquilizer1.Value(1)
+        meSLU.SecondAuxAudio.en = True
+        meSLU.SecondAuxAudio = InputEquilizer1.Value(1)
 
         ' The bus is always written as "1:1:1", whatever it held before.
         meSLU.bus = "1:1:1"
 
-        meSLU.kbd.en = True
-        meSLU.kbd = InputEquilizer1.Value(2)
+        meSLU.KeyboardAudio.en = True
+        meSLU.KeyboardAudio = InputEquilizer1.Value(2)
 
         meSLU.hasBCK = ckSpare.Checked
         meSLU.hasSHR = ckShare.Checked
@@ -258,8 +258,8 @@ Public Class Ev6zControl
         meSLU.name = "Main Unit"
         ' saveGPI validates each contact-input editor and saves its output state before reading
         ' its configuration.
-        meSLU.gpi0 = saveGPI(0)
-        meSLU.gpi1 = saveGPI(1)
+        meSLU.ContactInput1 = saveGPI(0)
+        meSLU.ContactInput2 = saveGPI(1)
         meSLU.checkGPI = ckGpi.Checked
         meSLU.LPSmartVolume = CkSmartVolume.Checked
 
@@ -355,7 +355,7 @@ Public Class Ev6zControl
 
         Dim GpiFirst As New SettingSingleInput
         GpiFirst.Name = "controlInput_1"
-        GpiFirst.Setup(Me.meSLU.oid, Me.meSLU.gpi0, 1, True, False, 0, False)
+        GpiFirst.Setup(Me.meSLU.oid, Me.meSLU.ContactInput1, 1, True, False, 0, False)
         item1.Control = GpiFirst
 
         item1.OptionsTableLayoutItem.ColumnIndex = 0
@@ -374,7 +374,7 @@ Public Class Ev6zControl
 
         Dim Gpi2 As New SettingSingleInput
         Gpi2.Name = "controlInput_2"
-        Gpi2.Setup(Me.meSLU.oid, Me.meSLU.gpi1, 2, True, False, 0, False)
+        Gpi2.Setup(Me.meSLU.oid, Me.meSLU.ContactInput2, 2, True, False, 0, False)
         item2.Control = Gpi2
 
         _contactOutput2 = Gpi2.ContactOutput
@@ -582,16 +582,16 @@ Public Class Ev6zControl
             tempSLU = New TORVEREX.SluDevice.SluRecord()
             tempSLU = CopytSLU(Me.meSLU)
 
-            tempSLU.aux.en = True
-            tempSLU.aux = InputEquilizer1.Value(0)
+            tempSLU.AuxAudio.en = True
+            tempSLU.AuxAudio = InputEquilizer1.Value(0)
 
-            tempSLU.aux2.en = True
-            tempSLU.aux2 = InputEquilizer1.Value(1)
+            tempSLU.SecondAuxAudio.en = True
+            tempSLU.SecondAuxAudio = InputEquilizer1.Value(1)
 
             tempSLU.bus = "1:1:1"
 
-            tempSLU.kbd.en = True
-            tempSLU.kbd = InputEquilizer1.Value(2)
+            tempSLU.KeyboardAudio.en = True
+            tempSLU.KeyboardAudio = InputEquilizer1.Value(2)
 
             tempSLU.hasBCK = ckSpare.Checked
             tempSLU.hasSHR = ckShare.Checked
@@ -600,17 +600,17 @@ Public Class Ev6zControl
             Dim objectInput1 As SettingSingleInput
 
             objectInput1 = CType(CType(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
-            tempSLU.gpi0.exPack.payload = objectInput1.getPack()
-            tempSLU.gpi0 = objectInput1.getGPI()
+            tempSLU.ContactInput1.exPack.payload = objectInput1.getPack()
+            tempSLU.ContactInput1 = objectInput1.getGPI()
 
             Dim objectInput2 As SettingSingleInput
 
             objectInput2 = CType(CType(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
-            tempSLU.gpi1.exPack.payload = objectInput2.getPack()
+            tempSLU.ContactInput2.exPack.payload = objectInput2.getPack()
             tempSLU.checkGPI = ckGpi.Checked
             tempSLU.LPSmartVolume = CkSmartVolume.Checked
 
-            tempSLU.gpi1 = objectInput2.getGPI()
+            tempSLU.ContactInput2 = objectInput2.getGPI()
 
 
             ' Same encoding as saveState; for example, entry 2 with number 1 gives 8 + 2 = 10.

@@ -137,7 +137,7 @@ Public Class EventsLog
     ''' </summary>
     Public Sub addNewLog(page As Integer, index As Integer, _log As tLog)
 #Region "LOG"
-        Dim logSrc As String() = _log.log_description
+        Dim logSrc As String() = _log.get_log_description()
 
         If logSrc.Length >= 5 Then
             Dim newLogEntry As New LogEntry

@@ -15,6 +15,15 @@ Public Class FocusedNodeInfo
     ''' </summary>
     Public locked As Boolean
 
+    ''' <summary>
+    ''' On a keyboard node Bus holds the keyboard's "bus.address"; this is the address.
+    ''' </summary>
+    Public ReadOnly Property kbdID As Integer
+        Get
+            Return CInt(Bus.Split("."c)(1))
+        End Get
+    End Property
+
     Sub New()
 
     End Sub

@@ -85,7 +85,7 @@ Public Class ForgotPassword
             Dim xmlString As String = System.Text.Encoding.ASCII.GetString(stream.ToArray())
 
             ' Salva la stringa criptata su disco
-            System.IO.File.WriteAllBytes(info_progetto, DesCipher.Cripta("PROJECT_ENCRYPTION_KEY", xmlString))
+            System.IO.File.WriteAllBytes(info_progetto, DesCipher.Cripta(CRIPTO_KEY, xmlString))
 
             Return True
         Catch ex As Exception

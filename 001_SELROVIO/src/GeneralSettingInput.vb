@@ -208,7 +208,7 @@ Public Class GeneralSettingInput
         ' selection exists.
         layDefaultDestination.AppearanceItemCaption.ForeColor = Color.Maroon
         cmbDefaultDestination.Properties.Items.Clear()
-        Dim possibleDestinations As List(Of Types.BusItem) = ProjMan.GetPossibleDestinations(ProjMan.plant(plantId).IsMaster, plantId)
+        Dim possibleDestinations As List(Of Types.BusItem) = ProjMan.GetPossibleDestinations(ProjMan.get_plant(plantId).IsMaster, plantId)
         For i As Integer = 0 To possibleDestinations.Count - 1
             ' Entries whose description contains "talk_to_all" are left out of the list.
             If Not possibleDestinations(i).description.Contains("talk_to_all") Then
@@ -321,7 +321,7 @@ Public Class GeneralSettingInput
         If Not String.IsNullOrEmpty(selectedItem) Then
             Dim tmp As String() = selectedItem.Split("-"c)
             Dim destinationCode As String = tmp(0).Trim()
-            Dim check = ProjMan.plant_list
+            Dim check = ProjMan.get_plant_list()
             ' True only for plant 1 when the code starts with "GL" or starts with a digit other
             ' than 1: on plant 1, "GL02 - Hall" and "205 - Lobby" give True, "105 - Lobby" gives
             ' False; on any other plant it is always False.

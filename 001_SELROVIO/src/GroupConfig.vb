@@ -125,8 +125,7 @@ Public Class GroupConfig
     End Sub
 
     ''' <summary>
-    ''' Clears the unsaved flag; nothing in this class calls it, so the host calls it after it has
-    ''' saved.
+    ''' Clears the unsaved flag; save_state calls it once the groups are in the project.
     ''' </summary>
     Public Sub SetSaved()
         hasUnsavedChanges = False
@@ -263,7 +262,7 @@ Public Class GroupConfig
     Private Sub new_group(sender As Object, e As EventArgs) Handles NEW_GRP_BUT.Click
         ' A group needs at least one plant to hang its tree under; without one, only the error
         ' flyout is shown.
-        If ProjMan.plant_count > 0 Then
+        If ProjMan.get_plant_count() > 0 Then
 
             Dim group As New GroupUtilities.Group
             ' Takes the lowest free tag and removes it from the pool. If all 225 tags are used,
@@ -302,7 +301,7 @@ Public Class GroupConfig
         _GroupLIST.Clear()
         GroupTreeList.Nodes.Clear()
 
-        For Each g As GroupUtilities.Group In ProjMan.user_groups
+        For Each g As GroupUtilities.Group In ProjMan.get_user_groups()
             Me._GroupLIST.Add(g.name)
             _MeGRPList.Add(g)
         Next
@@ -318,16 +317,16 @@ Public Class GroupConfig
 
             ' The address-book number is the id of the first dab entry whose oid equals the
             ' group's fakebus; without a match it is empty.
-            Dim dab_entries = ProjMan.dab_entries
+            Dim dab_entries = ProjMan.get_dab_entries()
             Dim break As Boolean = False
 
             For Each DE As Selection.tDABENTRY In dab_entries
 
-                Dim OID = DE.dest
-                Dim ID = DE.id
+                Dim OID = DE.get_dest()
+                Dim ID = DE.get_id()
 
-                If g.fakebus = DE.oid Then
-                    g.addressBook = DE.id.ToString
+                If g.fakebus = DE.get_oid() Then
+                    g.addressBook = DE.get_id().ToString
                     break = True
                     Exit For
                 End If
@@ -367,7 +366,7 @@ Public Class GroupConfig
         Dim zac As Integer
         Dim zon As Integer
         Try
-            For Each plant As plant.tPLANT In ProjMan.plant_list
+            For Each plant As plant.tPLANT In ProjMan.get_plant_list()
 
                 ' When there is no zone snapshot, the group node gets no children at all.
                 If _UpdatedZones IsNot Nothing Then
@@ -395,10 +394,10 @@ Public Class GroupConfig
                     Dim sluName As Object
                     ' The SLU caption depends on the project type; only non-desktop projects get
                     ' the "EV6Z-VA " prefix.
-                    If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.Desktop Then
-                        sluName = ProjMan.get_plant(plant.Id).slu.name
+                    If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.Desktop Then
+                        sluName = ProjMan.get_plant(plant.Id).get_slu().name
                     Else
-                        sluName = "EV6Z-VA " & ProjMan.get_plant(plant.Id).slu.name
+                        sluName = "EV6Z-VA " & ProjMan.get_plant(plant.Id).get_slu().name
                     End If
 
                     GroupTreeList.AppendNode(New Object() {False, sluName}, subclassId).Tag = subclassNodeName
@@ -650,8 +649,8 @@ Public Class GroupConfig
             Dim node = GroupTreeList.FocusedNode
 
 
-            If ProjMan.user_groups IsNot Nothing Then
-                If ProjMan.user_groups.Count > 0 Then
+            If ProjMan.get_user_groups() IsNot Nothing Then
+                If ProjMan.get_user_groups().Count > 0 Then
                     If node.Tag IsNot Nothing Then
                         ' When the project has no groups or the node has no tag, the blank tGRP
                         ' created above is used instead.
@@ -669,7 +668,7 @@ Public Class GroupConfig
 
                     ' With no master plant, FirstOrDefault returns Nothing, the next line throws,
                     ' and the catch reports it.
-                    Dim master = ProjMan.plant_list.FirstOrDefault(Function(p) p.IsMaster)
+                    Dim master = ProjMan.get_plant_list().FirstOrDefault(Function(p) p.IsMaster)
                     If Not master.GetName Is Nothing Then
 
                         Dim PEL = Funzioni.getPElist(master.Id)
@@ -681,7 +680,7 @@ Public Class GroupConfig
                                 UsedDest.new_analysis()
                                 Dim checkResult = Funzioni.ChecUsedDestinationInMaster(PEL, UsedDest, group.fakebus, useGroup) 'Check regarding to masterloop relationship 
                                 If checkResult.isUsed Then
-                                    AlertHelper.Show("Error", $"{"Group impossible removal. Change the following configuration before retrying".Localize} {vbCrLf} {checkResult.text}", True, False)
+                                    AlertHelper.Show("Error", $"{"Group impossible removal. Change the following configuration before retrying".Localize} {vbCrLf} {checkResult.get_text()}", True, False)
                                     Return
                                 End If
 
@@ -695,7 +694,7 @@ Public Class GroupConfig
                                 Dim fake_bus As String = node.Tag
                                 UsedDest = Funzioni.CheckUsedDestination(oid_to_check_forGroup, fake_bus, False)
                                 If UsedDest.isUsed Then
-                                    AlertHelper.Show("Error".Localize(), $"{"Group impossible removal. Change the following configuration before retrying".Localize} {vbCrLf} {UsedDest.text}", True, False)
+                                    AlertHelper.Show("Error".Localize(), $"{"Group impossible removal. Change the following configuration before retrying".Localize} {vbCrLf} {UsedDest.get_text()}", True, False)
                                     Return
                                 End If
                             End If
@@ -832,6 +831,60 @@ Public Class GroupConfig
 
     Public Sub SaveState() Implements InterfaceSettingsControl.SaveState
         save_state()
+    End Sub
+
+    ''' <summary>
+    ''' Commits the group rows to the project. Each group takes the name and address-book cells of
+    ''' its row, and as members the keys of its ticked zone rows followed by the old members that
+    ''' the tree does not show (such as "plant/ZAC_0"). Its address-book entry is rewritten as
+    ''' "fakebus - name". Groups whose row was deleted leave the project with their entries.
+    ''' </summary>
+    Private Sub save_state()
+        Try
+            Dim master = ProjMan.get_plant_list().FirstOrDefault(Function(p) p.IsMaster)
+            For Each g As GroupUtilities.Group In ProjMan.get_user_groups()
+                If Not GroupTreeList.Nodes.Any(Function(n) n.Tag = g.fakebus) Then
+                    ProjMan.remove_user_group(g)
+                    ProjMan.get_dab_entries().RemoveAll(Function(d) d.get_oid() = g.fakebus)
+                End If
+            Next
+            Dim saved As New List(Of GroupUtilities.Group)
+            For Each node As TreeListNode In GroupTreeList.Nodes
+                Dim grp = _MeGRPList.First(Function(g) g.fakebus = node.Tag)
+                grp.name = node.GetValue(1)
+                grp.addressBook = CStr(node.GetValue(3))
+                Dim shown As New List(Of String)
+                Dim members As New List(Of String)
+                For Each plantNode As TreeListNode In node.Nodes
+                    For Each unitNode As TreeListNode In plantNode.Nodes
+                        For Each zone As TreeListNode In unitNode.Nodes
+                            Dim key As String = zone.GetValue(2)
+                            If key Is Nothing Then Continue For
+                            shown.Add(key)
+                            If zone.GetValue(0) = True AndAlso Not members.Contains(key) Then members.Add(key)
+                        Next
+                    Next
+                Next
+                members.AddRange(grp.get_members().Where(Function(m) Not shown.Contains(m)))
+                grp.update_members(members)
+                updateStatusGroup(grp, master.Id.ToString())
+                ProjMan.update_user_group_proj(grp)
+                Dim fakebus = grp.fakebus
+                ProjMan.get_dab_entries().RemoveAll(Function(d) d.get_oid() = fakebus)
+                If Not String.IsNullOrEmpty(grp.addressBook) Then
+                    Dim entry As New Selection.tDABENTRY
+                    entry.set_id(CInt(grp.addressBook))
+                    entry.set_dest(fakebus & " - " & grp.name)
+                    ProjMan.set_destById(entry)
+                End If
+                saved.Add(grp)
+            Next
+            _MeGRPList = saved
+            SetSaved()
+        Catch ex As Exception
+            LoggerHelper.LogError("An error occurred: " + ex.Message)
+            FlyoutMessageHelper.Show("Error", "An error occurred while saving groups: " + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+        End Try
     End Sub
 
     ''' <summary>

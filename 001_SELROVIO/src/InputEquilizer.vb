@@ -12,9 +12,9 @@ Public Class InputEquilizer
     ''' bottom, labelling each row with its input name.
     ''' </summary>
     Friend Sub Setup(meSLU As SluDevice.SluRecord)
-        EqualizerAux1.Setup(meSLU.aux.vol, meSLU.aux.bass, meSLU.aux.mid, meSLU.aux.treb, "AUX 1", 15)
-        EqualizerAux2.Setup(meSLU.aux2.vol, meSLU.aux2.bass, meSLU.aux2.mid, meSLU.aux2.treb, "AUX 2", 15)
-        EqualizerKbd.Setup(meSLU.kbd.vol, meSLU.kbd.bass, meSLU.kbd.mid, meSLU.kbd.treb, "KBD", 15)
+        EqualizerAux1.Setup(meSLU.AuxAudio.vol, meSLU.AuxAudio.bass, meSLU.AuxAudio.mid, meSLU.AuxAudio.treb, "AUX 1", 15)
+        EqualizerAux2.Setup(meSLU.SecondAuxAudio.vol, meSLU.SecondAuxAudio.bass, meSLU.SecondAuxAudio.mid, meSLU.SecondAuxAudio.treb, "AUX 2", 15)
+        EqualizerKbd.Setup(meSLU.KeyboardAudio.vol, meSLU.KeyboardAudio.bass, meSLU.KeyboardAudio.mid, meSLU.KeyboardAudio.treb, "KBD", 15)
     End Sub
     Friend Property Expanded As Boolean
         Get

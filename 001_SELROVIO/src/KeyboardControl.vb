@@ -126,17 +126,17 @@ Public Class KeyboardControl
         ' Builds a missing Oid as plant id, bus segment and 0. For example, plant 7 with busid
         ' "1.4" gives "7:4:0". A busid with no dot has no second segment; FirstOrDefault returns
         ' Nothing, which String.Join writes as empty, giving "7::0".
-        If String.IsNullOrEmpty(meKBD.Oid) Then meKBD.Oid = String.Join(":", imp.plant_id.ToString, meKBD.busid.Split(".").Skip(1).FirstOrDefault, "0")
+        If String.IsNullOrEmpty(meKBD.Oid) Then meKBD.Oid = String.Join(":", imp.get_plant_id().ToString, meKBD.get_busid().Split(".").Skip(1).FirstOrDefault, "0")
         impianto = imp
         ' In a strict EN54 project, ENTRANCE_TINY and VIDEO keyboards get the microphone check box
         ' disabled so the user cannot change it.
-        If (meKBD.type = header.KbdType.ENTRANCE_TINY Or meKBD.type = header.KbdType.VIDEO) AndAlso ProjMan.project_info.strictEN54 = True Then
+        If (meKBD.type = header.KbdType.ENTRANCE_TINY Or meKBD.type = header.KbdType.VIDEO) AndAlso ProjMan.get_project_info().strictEN54 = True Then
             KeyboardGeneralSettingsControl.MIC_CHECK.Checked = True
             KeyboardGeneralSettingsControl.MIC_CHECK.Enabled = False
         End If
         KeyboardGeneralSettingsControl.MIC_CHECK.Checked = meKBD.checkMIC
         If meKBD.Notes = "" Then
-            meKBD.Note = meKBD.note
+            meKBD.set_Note(meKBD.get_note())
         End If
 
         EnableEqualizer()
@@ -169,7 +169,7 @@ Public Class KeyboardControl
     ''' </summary>
     Sub RevertState() Implements IUnsavedChanges.RevertState
         meKBD = CopyKBD(OriginalKBD)
-        ProjMan.UpdateKeyboard(meKBD, impianto.plant_id)
+        ProjMan.UpdateKeyboard(meKBD, impianto.get_plant_id())
     End Sub
 
     ''' <summary>
@@ -188,7 +188,7 @@ Public Class KeyboardControl
         destination.allChime = source.allChime
         destination.allChimeName = source.allChimeName
         destination.xPOS = source.xPOS
-        destination.busid = source.busid
+        destination.set_busid(source.get_busid())
         destination.yPOS = source.yPOS
         destination.uniqueID = source.uniqueID
         destination.checkMusic = source.checkMusic
@@ -264,6 +264,41 @@ Public Class KeyboardControl
 
         Return destination
     End Function
+
+    ''' <summary>
+    ''' Adds under LayoutControlGroupKey one group "keyGroup_&lt;index&gt;" per key of meKBD, holding a
+    ''' SettingSingleKey set up for that key, with its events and header toggle wired. Keys that
+    ''' already have a group only have their editor set up again from meKBD.
+    ''' </summary>
+    Sub update_buttons(type As TypeComponent)
+        For i = 0 To meKBD.keys.Count - 1
+            If keyGroups.ContainsKey(i) Then
+                DirectCast(keyGroups(i).Items.OfType(Of LayoutControlItem).First().Control, SettingSingleKey).Setup(meKBD.keys(i), True, impianto, i, type, meKBD.Oid)
+                Continue For
+            End If
+            Dim group As New LayoutControlGroup With {.Name = "keyGroup_" & i, .Text = If(meKBD.keys(i).type = header.KeyType.DIALER_KEY, "Dialer ", "Key ") & (i + 1)}
+            Dim settingsKey As New SettingSingleKey With {.Name = "keyControl_" & i}
+            group.AddItem(New LayoutControlItem With {.Control = settingsKey, .TextVisible = False})
+            LayoutControlGroupKey.AddItem(group)
+            keyGroups(i) = group
+            keyControls.Add(settingsKey)
+            AddHandler settingsKey.DestinationChanged, AddressOf OnDestinationValuesChanged
+            AddHandler settingsKey.FirstAudioUpdated, AddressOf OnFirstAudioUpdated
+            AddHandler settingsKey.ToggleCheckedChanged, AddressOf OnToggleCheckedChanged
+            settingsKey.Setup(meKBD.keys(i), True, impianto, i, type, meKBD.Oid)
+            ' The WithEvents fields keep the contact outputs of the first seven keys in step.
+            Select Case i
+                Case 0 : _contactOutput1 = settingsKey.ContactOutput
+                Case 1 : _contactOutput2 = settingsKey.ContactOutput
+                Case 2 : _contactOutput3 = settingsKey.ContactOutput
+                Case 3 : _contactOutput4 = settingsKey.ContactOutput
+                Case 4 : _contactOutput5 = settingsKey.ContactOutput
+                Case 5 : _contactOutput6 = settingsKey.ContactOutput
+                Case 6 : _contactOutput7 = settingsKey.ContactOutput
+            End Select
+            AddToggleButton(group, meKBD.keys(i).ENABLE, i)
+        Next
+    End Sub
 
     ''' <summary>
     ''' Adds a check-style header button to a key's group, with the key index in Tag. Image index 0
@@ -351,7 +386,7 @@ Public Class KeyboardControl
             Dim key As Keyboards.tKey = meKBD.keys(keyId)
             Dim kType As header.KbdType = meKBD.type
             Dim group As LayoutControlGroup = keyGroups(keyId)
-            Dim currentbusid As String = meKBD.busid.ToString
+            Dim currentbusid As String = meKBD.get_busid().ToString
             Dim BusId As String
             If currentbusid.Contains(".") Then
                 BusId = currentbusid.Split(".")(1)
@@ -468,7 +503,7 @@ Public Class KeyboardControl
                                 Dim keyControl As SettingSingleKey = DirectCast(controlItem.Control, SettingSingleKey)
 
                                 'save keys to tmpKBD
-                                Dim isEnabled As Boolean = keyControl.checkPACK(meKBD.type, meKBD.busid)
+                                Dim isEnabled As Boolean = keyControl.checkPACK(meKBD.type, meKBD.get_busid())
                                 meKBD.set_key(keyControl.KeyId, keyControl.returnKEY())
                                 'save key to mem
                                 ProjMan.update_key_proj(meKBD.keys(keyControl.KeyId), keyControl.KeyId, meKBD.uniqueID, impianto)
@@ -492,7 +527,7 @@ Public Class KeyboardControl
             End If
 
 
-            meKBD.id = Me.KeyboardGeneralSettingsControl.Id
+            meKBD.set_id(Me.KeyboardGeneralSettingsControl.Id)
             meKBD.checkMIC = Me.KeyboardGeneralSettingsControl.CheckMic
             meKBD.checkMusic = Me.toggleMusic.EditValue
 
@@ -501,7 +536,7 @@ Public Class KeyboardControl
             ' checks measure against the state just saved.
             OriginalKBD = CopySavedKBD(meKBD)
 
-            ProjMan.UpdateKeyboard(meKBD, impianto.plant_id)
+            ProjMan.UpdateKeyboard(meKBD, impianto.get_plant_id())
 
             RaiseEvent Result(DialogResult.OK, meKBD, _node)
         Catch ex As Exception
@@ -632,7 +667,7 @@ Public Class KeyboardControl
                     _keyType = settingsKey.find_key_type(meKBD.type, loopCondition).ToString
                 Else
 
-                    _keyType = meKBD.keys(_currentKeyId).key_type.ToString
+                    _keyType = meKBD.keys(_currentKeyId).get_key_type().ToString
                 End If
                 'Append the key type to the current text
                 currentKeyText &= " - " & _keyType
@@ -728,7 +763,7 @@ Public Class KeyboardControl
                 _keyType = settingsKey.find_key_type(meKBD.type, _isLoop).ToString
             Else
 
-                _keyType = meKBD.keys(_currentKeyId).key_type.ToString
+                _keyType = meKBD.keys(_currentKeyId).get_key_type().ToString
             End If
             'Append the key type to the current text
             currentKeyText &= " - " & _keyType
@@ -786,10 +821,10 @@ Public Class KeyboardControl
             If Me.KeyboardGeneralSettingsControl.Notes IsNot Nothing AndAlso Me.KeyboardGeneralSettingsControl.Notes <> "" Then
                 currentKBD.Notes = Me.KeyboardGeneralSettingsControl.Notes
             Else
-                currentKBD.Notes = meKBD.note
+                currentKBD.Notes = meKBD.get_note()
             End If
 
-            currentKBD.id = Me.KeyboardGeneralSettingsControl.Id
+            currentKBD.set_id(Me.KeyboardGeneralSettingsControl.Id)
             currentKBD.checkMIC = Me.KeyboardGeneralSettingsControl.CheckMic
             currentKBD.checkMusic = Me.toggleMusic.EditValue
 

@@ -48,7 +48,7 @@ Public Class KeyboardGeneralSettings
         ' handler runs.
         KBD_NAME.Text = meKBD.name
 
-        update_valid_addresses(meKBD.id)
+        update_valid_addresses(meKBD.get_id())
         keyboardPicture.SizeMode = PictureBoxSizeMode.StretchImage
         keyboardPicture.Width = 200
         keyboardPicture.Height = 150
@@ -56,7 +56,7 @@ Public Class KeyboardGeneralSettings
         ' In APL projects the type tests for B1C101, B1C107 and BMD110 run before the name tests.
         ' For example, an IPS100 keypad whose name contains "BM" gets the bme101 picture. If
         ' nothing matches, the image is left unset.
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.APL Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.APL Then
 
             If (meKBD.type = header.KbdType.B1C101) Then
                 keyboardPicture.Image = My.Resources.GlobalResources.bmc101
@@ -77,7 +77,7 @@ Public Class KeyboardGeneralSettings
             ElseIf (meKBD.type = header.KbdType.ATI1000R) Then
                 keyboardPicture.Image = My.Resources.GlobalResources.ATI1000R_130
             End If
-        ElseIf ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
+        ElseIf ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
             keyboardPicture.Image = Nothing
             ' Hiding the layout item removes the picture column entirely instead of leaving an
             ' empty box.
@@ -86,7 +86,7 @@ Public Class KeyboardGeneralSettings
 
         ' In IMPIANTO projects a VVF_VA keypad keeps a fixed address. Its first key also gets its
         ' EXPACK cleared, which needs keys to hold at least one element.
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO AndAlso meKBD.type = header.KbdType.VVF_VA Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.IMPIANTO AndAlso meKBD.type = header.KbdType.VVF_VA Then
             KBD_BUS_ID.Enabled = False
             Dim key = meKBD.keys(0)
             key.setEXPACK(Nothing)
@@ -116,7 +116,7 @@ Public Class KeyboardGeneralSettings
             trovato = False
             For i = 0 To tastiere.Count - 1
                 ' CInt on each stored id expects numeric id strings.
-                If CInt(tastiere(i).id) = a And Not CInt(tastiere(i).id) = CInt(identificativo) Then
+                If CInt(tastiere(i).get_id()) = a And Not CInt(tastiere(i).get_id()) = CInt(identificativo) Then
                     trovato = True
                 End If
             Next
@@ -124,7 +124,7 @@ Public Class KeyboardGeneralSettings
                 KBD_BUS_ID.Properties.Items.Add(a)
             End If
             a = a + 1
-        Loop While a <= header.max_njoystick
+        Loop While a <= header.MAXIMUM_KEYBOARD_BUS
         KBD_BUS_ID.SelectedItem = CInt(identificativo)
 
     End Sub
@@ -136,7 +136,7 @@ Public Class KeyboardGeneralSettings
         If Not KBD_NAME.Text = "" Then
             meKBD.name = KBD_NAME.Text
         End If
-        meKBD.id = KBD_BUS_ID.SelectedItem.ToString
+        meKBD.set_id(KBD_BUS_ID.SelectedItem.ToString)
         If MIC_CHECK.EditValue Then
             meKBD.checkMIC = True
         End If
@@ -208,7 +208,7 @@ Public Class KeyboardGeneralSettings
         End If
 
         ' Verifica se il progetto è di tipo IMPIANTO e se il tipo di tastiera non è VVF_VA
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
             ' A VVF_VA keypad in an IMPIANTO project keeps its name exactly as typed.
             If meKBD.type <> header.KbdType.VVF_VA Then
                 ' Aggiorna il nome della tastiera combinando il nome base con l'ID selezionato
@@ -227,7 +227,7 @@ Public Class KeyboardGeneralSettings
         RaiseEvent BusIdChanged(selectedId)
 
         ' Aggiorna anche la proprietà dello stato della tastiera
-        meKBD.id = KBD_BUS_ID.SelectedItem.ToString()
+        meKBD.set_id(KBD_BUS_ID.SelectedItem.ToString())
     End Sub
 
     ''' <summary>
@@ -304,7 +304,7 @@ Public Class KeyboardGeneralSettings
         ' Handle the SaveClicked event to update the meKBD controller
         AddHandler NotebookControl.SaveClicked, Sub(notesText)
                                                     ' Save first writes meKBD.Notes. SaveNoteState then
-                                                    ' writes meKBD.Note and note, and closing runs
+                                                    ' writes meKBD.Notes and note, and closing runs
                                                     ' FormClosing, which saves the same text once more.
                                                     meKBD.Notes = notesText
                                                     SaveNoteState(notesText) ' Update the notes property
@@ -340,7 +340,7 @@ Public Class KeyboardGeneralSettings
         AddHandler NoteForm.Deactivate, Sub(sender2, e2)
                                             ' Clicking outside the popup closes it. Through
                                             ' FormClosing, the current editor text goes into note
-                                            ' and meKBD.Note but not into meKBD.Notes.
+                                            ' and meKBD.Notes.
                                             NoteForm.Close()
                                         End Sub
 
@@ -350,7 +350,7 @@ Public Class KeyboardGeneralSettings
 
     Private Sub SaveNoteState(ByVal notes As String)
         ' Aggiorna lo stato interno con le modifiche apportate
-        meKBD.Note = notes
+        meKBD.set_Note(notes)
         note = notes
     End Sub
 
@@ -389,9 +389,9 @@ Public Class KeyboardGeneralSettings
 
         Dim validateMaxLength As Boolean = False
 
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO AndAlso meKBD.type <> header.KbdType.VVF_VA Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.IMPIANTO AndAlso meKBD.type <> header.KbdType.VVF_VA Then
             validateMaxLength = True
-        ElseIf ProjMan.project_info.projectType <> ProjectInfoModule.ProjectType.IMPIANTO Then
+        ElseIf ProjMan.get_project_info().projectType <> ProjectInfoModule.ProjectType.IMPIANTO Then
             validateMaxLength = True
         End If
 
@@ -427,7 +427,7 @@ Public Class KeyboardGeneralSettings
             baseName = String.Join(" ", nameParts, 0, nameParts.Length - 1)  ' Rimuovi l'ID precedente dal nome
         End If
 
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.IMPIANTO Then
             If meKBD.type <> header.KbdType.VVF_VA Then
                 ' Setting Text here raises this handler again, but the second pass builds the same
                 ' string.

@@ -27,7 +27,7 @@ Public Class LogEventsManager
 
                 ' The 32-byte entry is taken from offset 2 of the receive buffer, so the first two
                 ' received bytes are not part of it.
-                Buffer.BlockCopy(USBManager.usb_rx_data, 2, data, 0, LogEntrySize)
+                Buffer.BlockCopy(USBManager.get_usb_rx_data(), 2, data, 0, LogEntrySize)
 
                 If IsEmptyPage(data) Then
                     Exit For

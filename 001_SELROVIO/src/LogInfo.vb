@@ -24,4 +24,7 @@ Public Enum LogInfo
     ''' Inizio procedura
     ''' </summary>
     ProcedureStart
+
+    Errors = ProcedureError
+    ProcedureEnded = ProcedureDone
 End Enum

@@ -157,13 +157,13 @@ Public Class Login
 
             ' An EV1000 project under the OnlyEsserbus build, or a CEV project under OnlyNotifier,
             ' is refused with code 2, the same code as Cancel.
-            If AppConfiguration.LoadSoftwareType = SoftwareType.OnlyEsserbus AndAlso ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.EV1000 Then
+            If AppConfiguration.LoadSoftwareType = SoftwareType.OnlyEsserbus AndAlso ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.EV1000 Then
                 FlyoutMessageHelper.Show("Error", ("You couldn't open EV1000 project with bravotro version").Localize, FlyoutMessageHelper.FlyoutMessageType.Error)
                 Result = False
                 RaiseEvent NotifyResult(2)
                 Visible = False
                 Return
-            ElseIf AppConfiguration.LoadSoftwareType = SoftwareType.OnlyNotifier AndAlso ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.CEV Then
+            ElseIf AppConfiguration.LoadSoftwareType = SoftwareType.OnlyNotifier AndAlso ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.CEV Then
                 FlyoutMessageHelper.Show("Error", ("You couldn't open CEV project with notifier version").Localize, FlyoutMessageHelper.FlyoutMessageType.Error)
                 Result = False
                 RaiseEvent NotifyResult(2)
@@ -343,7 +343,7 @@ Public Class Login
 
         ' The rack's UID is read from the first four bytes of the reply buffer.
         If Funzioni.UsbManager.send_to_usb(USB_LIB.USB_CTL.USB_CMD.CMD_GET_NEXT_ADDRESS) = USB_LIB.USB_CTL.USB_RX_STATE.EVERYTHING_OK Then
-            rackUID = BitConverter.ToUInt32(Funzioni.UsbManager.usb_rx_data, 0)
+            rackUID = BitConverter.ToUInt32(Funzioni.UsbManager.get_usb_rx_data(), 0)
             Dim found As Boolean = False
 
             For Each plant In plants

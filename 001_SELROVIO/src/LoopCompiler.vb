@@ -231,7 +231,7 @@ Public Class LoopCompiler
             ' vado a salvare i parametri di configurazione del device
 
             If CheckMaster() Then
-                Dim impianti As List(Of tPLANT) = ProjMan.plant_list
+                Dim impianti As List(Of tPLANT) = ProjMan.get_plant_list
                 Dim lista_impianti_usati As New List(Of String)
                 lista_impianti_usati.Clear
                 Dim impianti_collegati As Integer = 0
@@ -291,7 +291,7 @@ Public Class LoopCompiler
                     LoopCompile()
 
                     ' Read again so that the counts reflect the lists LoopCompile rewrote.
-                    impianti = ProjMan.plant_list
+                    impianti = ProjMan.get_plant_list
                     For i = 0 To impianti.Count - 1 Step 1
                         If DownloadCancellationManager.IsCancellationRequested Then
                             Return
@@ -344,7 +344,7 @@ Public Class LoopCompiler
     ''' </summary>
     Public Function CheckMaster() As Boolean
         Dim esiste = False
-        Dim impianti As List(Of tPLANT) = ProjMan.plant_list
+        Dim impianti As List(Of tPLANT) = ProjMan.get_plant_list
         For i = 0 To impianti.Count - 1
             If impianti(i).ismaster OrElse impianti.Count = 1 Then
                 esiste = True
@@ -412,7 +412,7 @@ Public Class LoopCompiler
     ''' </summary>
     Public Sub CancellaLoop()
         Try
-            Dim impianti As List(Of tPLANT) = ProjMan.plant_list
+            Dim impianti As List(Of tPLANT) = ProjMan.get_plant_list
             Dim impiantoTemp As New tPLANT
             Dim lista_src As New List(Of Byte())
             Dim lista_pe As New List(Of Byte())
@@ -667,7 +667,7 @@ Public Class LoopCompiler
             ' that group and its name.
             Dim FakeGroupsList As New List(Of tGRP)
 
-            Dim masterSLU As tSLU = master_plant.slu
+            Dim masterSLU As tSLU = master_plant.plant_slu
             Dim ecu As List(Of tECU) = master_plant.lista_ecu
             Dim tastiere As List(Of tKBD) = master_plant.tastiere
             ' Restarting at 0 gives the first routed entry id 1.
@@ -678,28 +678,28 @@ Public Class LoopCompiler
                 Return
             End If
 
-            If isGPIValid(masterSLU.gpi0, masterSLU.oid) Then
+            If isGPIValid(masterSLU.ContactInput1, masterSLU.oid) Then
                 ' The master SLU's own GPIs pass Nothing as origin, so LoopBinaryWriteGPI uses its
                 ' default source byte 17.
-                ProcessGPI(masterSLU.gpi0, 0, Nothing, masterSLU.oid, FakeGroupsList)
+                ProcessGPI(masterSLU.ContactInput1, 0, Nothing, masterSLU.oid, FakeGroupsList)
             End If
 
-            If isGPIValid(masterSLU.gpi1, masterSLU.oid) Then
-                ProcessGPI(masterSLU.gpi1, 1, Nothing, masterSLU.oid, FakeGroupsList)
+            If isGPIValid(masterSLU.ContactInput2, masterSLU.oid) Then
+                ProcessGPI(masterSLU.ContactInput2, 1, Nothing, masterSLU.oid, FakeGroupsList)
             End If
 
             ' ********  GPI ZAC 
-            For Each zac As tZAC In masterSLU.zacs
+            For Each zac As tZAC In masterSLU.get_zacs()
                 If DownloadCancellationManager.IsCancellationRequested Then
                     Return
                 End If
                 ' Value 1 marks gpi_0 enabled and 16 marks gpi_1 enabled: both enabled gives 17,
                 ' only gpi_1 gives 16. Nothing is written when neither is enabled.
                 Dim gpic As Byte = &H0
-                If zac.gpi_0.ENABLE Then
+                If zac.ContactInput1.ENABLE Then
                     gpic = 1
                 End If
-                If zac.gpi_1.ENABLE Then
+                If zac.ContactInput2.ENABLE Then
                     gpic = gpic + 16
                 End If
                 If gpic > 0 Then
@@ -711,12 +711,12 @@ Public Class LoopCompiler
                     modifygPIO_inHEXSLOT(sFilePath, compilerLIB.convZAC_SLU_BUSID(zac.bus), gpic)
                 End If
 
-                If isGPIValid(zac.gpi_0, zac.Oid) Then
-                    ProcessGPI(zac.gpi_0, 0, zac, zac.Oid, FakeGroupsList)
+                If isGPIValid(zac.ContactInput1, zac.Oid) Then
+                    ProcessGPI(zac.ContactInput1, 0, zac, zac.Oid, FakeGroupsList)
                 End If
 
-                If isGPIValid(zac.gpi_1, zac.Oid) Then
-                    ProcessGPI(zac.gpi_1, 1, zac, zac.Oid, FakeGroupsList)
+                If isGPIValid(zac.ContactInput2, zac.Oid) Then
+                    ProcessGPI(zac.ContactInput2, 1, zac, zac.Oid, FakeGroupsList)
                 End If
 
 
@@ -731,10 +731,10 @@ Public Class LoopCompiler
                     End If
 
                     Dim gpic As Byte = &H0
-                    If zac.gpi_0.ENABLE Then
+                    If zac.ContactInput1.ENABLE Then
                         gpic = 1
                     End If
-                    If zac.gpi_1.ENABLE Then
+                    If zac.ContactInput2.ENABLE Then
                         gpic = gpic + 16
                     End If
                     If gpic > 0 Then
@@ -742,12 +742,12 @@ Public Class LoopCompiler
                         modifygPIO_inHEXSLOT(sFilePath, compilerLIB.convZAC_SLU_BUSID(zac.bus), gpic)
                     End If
 
-                    If isGPIValid(zac.gpi_0, zac.Oid) Then
-                        ProcessGPI(zac.gpi_0, 0, zac, zac.Oid, FakeGroupsList)
+                    If isGPIValid(zac.ContactInput1, zac.Oid) Then
+                        ProcessGPI(zac.ContactInput1, 0, zac, zac.Oid, FakeGroupsList)
                     End If
 
-                    If isGPIValid(zac.gpi_1, zac.Oid) Then
-                        ProcessGPI(zac.gpi_1, 1, zac, zac.Oid, FakeGroupsList)
+                    If isGPIValid(zac.ContactInput2, zac.Oid) Then
+                        ProcessGPI(zac.ContactInput2, 1, zac, zac.Oid, FakeGroupsList)
                     End If
                 Next
             Next
@@ -770,15 +770,15 @@ Public Class LoopCompiler
                         Return
                     End If
 
-                    If keylist(k).key_type = 7 Or keylist(k).key_type = 8 Or keylist(k).key_type = 2 Then
-                        If keylist(k).key_type = 2 AndAlso Not isKeyValid(keylist(k), tastiere(i).Oid) Then
+                    If keylist(k).get_key_type() = 7 Or keylist(k).get_key_type() = 8 Or keylist(k).get_key_type() = 2 Then
+                        If keylist(k).get_key_type() = 2 AndAlso Not isKeyValid(keylist(k), tastiere(i).Oid) Then
                             Continue For
                         End If
 
                         ProcessKey(tastiere(i), k, keylist, FakeGroupsList)
-                    ElseIf keylist(k).key_type = 0 Then
+                    ElseIf keylist(k).get_key_type() = 0 Then
                         LoopBinaryNone(tastiere(i), k)
-                    ElseIf keylist(k).key_type = 6 AndAlso isFirstDialerInMaster Then
+                    ElseIf keylist(k).get_key_type() = 6 AndAlso isFirstDialerInMaster Then
                         LoopBinaryDialer(tastiere(i), k, keylist(k), FakeGroupsList)
                         isFirstDialerInMaster = False
                     End If
@@ -810,7 +810,7 @@ Public Class LoopCompiler
     ''' </summary>
     Public Sub LoopBinaryDialer(keyboard As tKBD, posizione_tasto_in_keyboard As Integer, Key As tKey, FakeGroupsList As List(Of tGRP))
         Try
-            Dim impianti As List(Of tPLANT) = ProjMan.plant_list
+            Dim impianti As List(Of tPLANT) = ProjMan.get_plant_list
             Dim tableDAB As List(Of Byte())
             Dim tableADDR As List(Of Byte())
             Dim entry_dab(1) As Byte
@@ -831,12 +831,12 @@ Public Class LoopCompiler
                     ' Row k of file_dab is overwritten for entry id k, so the DAB list must
                     ' already hold at least k+1 rows for every used id.
                     For k = 1 To 999
-                        Dim curDabEntry As tDABENTRY = ProjMan.dab_entries.FirstOrDefault(Function(s) s.id = k AndAlso s.isUsed())
+                        Dim curDabEntry As tDABENTRY = ProjMan.get_dab_entries().FirstOrDefault(Function(s) s.get_id() = k AndAlso s.isUsed())
 
                         ' Entries whose dest is Nothing leave their DAB row unchanged.
-                        If Not (curDabEntry.dest Is Nothing) Then
+                        If Not (curDabEntry.get_dest() Is Nothing) Then
 
-                            array_dest_dab_entry = curDabEntry.dest
+                            array_dest_dab_entry = curDabEntry.get_dest()
                             If array_dest_dab_entry.StartsWith("GL:") OrElse array_dest_dab_entry.Split(":"c)(0) <> "1" Then
                                 Dim id As Integer
 
@@ -915,8 +915,10 @@ Public Class LoopCompiler
                                             entry_dab = {0, 0}
                                             tableDAB(k) = ArrayConcat(entry_dab, addr)
                                         End If
-                                        impianti(i).file_dab = tableDAB
-                                        impianti(i).file_addr = tableADDR
+                                        Dim pl As tPLANT = impianti(i)
+                                        pl.file_dab = tableDAB
+                                        pl.file_addr = tableADDR
+                                        impianti(i) = pl
 
 
                                         If (impianti(i).IsMaster) Then
@@ -999,7 +1001,7 @@ Public Class LoopCompiler
     ''' </summary>
     Public Sub LoopBinaryNone(keyboard As tKBD, posizione_tasto_in_keyboard As Integer)
         Try
-            Dim impianti As List(Of tPLANT) = ProjMan.plant_list
+            Dim impianti As List(Of tPLANT) = ProjMan.get_plant_list
             Dim tablePKT As List(Of Byte())
             Dim tableDLV As List(Of Byte())
             Dim tableADDR As List(Of Byte())
@@ -1012,7 +1014,7 @@ Public Class LoopCompiler
             Dim indirizzo_bytes(1) As Byte
             Dim trovato = False
             ' Keyboard source byte: bus times 128 plus id, as convKBD_BUSID computes it.
-            Dim id_keyboard As Byte = convKBD_BUSID(keyboard.bus, keyboard.id)
+            Dim id_keyboard As Byte = convKBD_BUSID(keyboard.get_bus(), keyboard.get_id())
 
             Dim ref_keyboard_bytes(1) As Byte
 
@@ -1020,6 +1022,7 @@ Public Class LoopCompiler
 
 
             For i = 0 To impianti.Count - 1
+                Dim imp As tPLANT = impianti(i)
                 tablePKT = impianti(i).file_src
                 tableDLV = impianti(i).file_pe
                 tableADDR = impianti(i).file_addr
@@ -1054,7 +1057,7 @@ Public Class LoopCompiler
                             ' Removing during the loop is allowed only because the loop exits
                             ' right after.
                             tablePKT.RemoveAt(j)
-                            impianti(i).file_src = tablePKT
+                            imp.file_src = tablePKT
                             trovato = True
                             Exit For
                         End If
@@ -1070,7 +1073,7 @@ Public Class LoopCompiler
                     Dim counter As Integer = 0
                     ' The play entry row is deleted by position, which must exist in file_pe.
                     tableDLV.RemoveAt(posizione)
-                    impianti(i).file_pe = tableDLV
+                    imp.file_pe = tableDLV
 
                     If tablePKT.Count > 0 Then
                         For j = 0 To tablePKT.Count - 1
@@ -1092,7 +1095,7 @@ Public Class LoopCompiler
                             If (indirizzo >= 0) Then
                                 tableADDR.RemoveAt(indirizzo)
                                 deleteAddr = True
-                                impianti(i).file_addr = tableADDR
+                                imp.file_addr = tableADDR
                             Else
                                 deleteAddr = False
                             End If
@@ -1103,7 +1106,7 @@ Public Class LoopCompiler
                         If (indirizzo >= 0) Then
                             tableADDR.RemoveAt(indirizzo)
                             deleteAddr = True
-                            impianti(i).file_addr = tableADDR
+                            imp.file_addr = tableADDR
                         Else
                             deleteAddr = False
                         End If
@@ -1148,9 +1151,10 @@ Public Class LoopCompiler
 
                     Next
 
-                    impianti(i).file_src = tablePKT
+                    imp.file_src = tablePKT
 
                 End If
+                impianti(i) = imp
             Next
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while LoopBinaryNone :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
@@ -1166,7 +1170,7 @@ Public Class LoopCompiler
     ''' </summary>
     Public Sub ScriviStruttureInBinari()
         Try
-            Dim impianti As List(Of tPLANT) = ProjMan.plant_list
+            Dim impianti As List(Of tPLANT) = ProjMan.get_plant_list
             For i = 0 To impianti.Count - 1
                 If DownloadCancellationManager.IsCancellationRequested Then
                     Return
@@ -1319,7 +1323,7 @@ Public Class LoopCompiler
             myXmlCfg.Save(tw)
 
             Dim output As String = Encoding.ASCII.GetString(ms.ToArray())
-            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta(CRIPTO_KEY, output))
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while aggiorna_gpi_zac :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
             TORVEREX.LoggerHelper.LogError(ex.Message)
@@ -1360,7 +1364,7 @@ Public Class LoopCompiler
             myXmlCfg.Save(tw)
 
             Dim output As String = Encoding.ASCII.GetString(ms.ToArray())
-            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta(CRIPTO_KEY, output))
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while aggiorna_gpi_zac_ecu :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
             TORVEREX.LoggerHelper.LogError(ex.Message)
@@ -1392,10 +1396,10 @@ Public Class LoopCompiler
             tw.WriteStartDocument(True)
             tw.WriteStartElement("GPI_Parameter")
             tw.WriteStartElement("GPI0")
-            master.gpi0.reportXML(tw)
+            master.ContactInput1.reportXML(tw)
             tw.WriteEndElement()
             tw.WriteStartElement("GPI1")
-            master.gpi1.reportXML(tw)
+            master.ContactInput2.reportXML(tw)
             tw.WriteEndElement()
             tw.WriteEndElement()
 
@@ -1418,7 +1422,7 @@ Public Class LoopCompiler
             Dim tw1 As New XmlTextWriter(ms_1, Encoding.ASCII)
             myXmlCfg.Save(tw1)
             Dim output As String = Encoding.ASCII.GetString(ms_1.ToArray())
-            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
+            IO.File.WriteAllBytes(path_impianto, DesCipher.Cripta(CRIPTO_KEY, output))
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while aggiorna_gpi_slu :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
             TORVEREX.LoggerHelper.LogError(ex.Message)
@@ -1453,7 +1457,7 @@ Public Class LoopCompiler
         myXmlCfg.Save(tw1)
 
         Dim output As String = Encoding.ASCII.GetString(ms.ToArray())
-        File.WriteAllBytes(path_impianto, DesCipher.Cripta("<PROJECT_FILE_KEY>", output))
+        File.WriteAllBytes(path_impianto, DesCipher.Cripta(CRIPTO_KEY, output))
     End Sub
 
     ''' <summary>
@@ -1473,7 +1477,7 @@ Public Class LoopCompiler
     ''' </summary>
     Public Sub CancellaIdSlu(lista_impianti_non_usati As List(Of String))
         Dim impianto As New tPLANT
-        Dim lista_impianti As List(Of tPLANT) = ProjMan.plant_list
+        Dim lista_impianti As List(Of tPLANT) = ProjMan.get_plant_list
         For i = 0 To lista_impianti_non_usati.Count - 1
             For k = 0 To lista_impianti.Count - 1
                 If lista_impianti(k).GetName = lista_impianti_non_usati(i) Then
@@ -1497,6 +1501,47 @@ Public Class LoopCompiler
             impianto.slu_id = 0
             aggiorna_loop_id_slu(impianto.FullName, 0)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Renumbers the SLU loop ids for a loop compile: the master (CheckMaster) gets 1, as
+    ''' PlantCompiler gives it, and the other named plants 2, 3, ... in plant list order, so no two
+    ''' racks share an id whatever their plant Ids; plants not named get 0, as in CancellaIdSlu.
+    ''' The id goes into bytes 6–9 of every SLU row the plant holds, slu_id, the SLU record and
+    ''' SLU_LOOP_ID of the project file. CancellaLoop then writes tabSLU.bin.
+    ''' </summary>
+    Public Sub ModificaIdImpianti(lista_impianti_usati As List(Of String))
+        Dim lista_impianti As List(Of tPLANT) = ProjMan.get_plant_list
+        Dim progressivo As Integer = 1
+        For k = 0 To lista_impianti.Count - 1
+            Dim impianto As tPLANT = lista_impianti(k)
+            Dim idloop As Integer = 0
+            If lista_impianti_usati.Contains(impianto.GetName) Then
+                If impianto.GetName = master_plant.GetName Then
+                    idloop = 1
+                Else
+                    progressivo += 1
+                    idloop = progressivo
+                End If
+            End If
+            For Each bpks As Byte() In impianto.file_slu
+                Array.Copy(create_id_slu(idloop), 0, bpks, 6, 4)
+            Next
+            impianto.slu_id = idloop
+            impianto.plant_slu.slu_loop_id = idloop
+            lista_impianti(k) = impianto
+            aggiorna_loop_id_slu(impianto.FullName, idloop)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' No-master path of compile: no loop can be built, so every plant is left as a lone slave. All
+    ''' plants get SLU loop id 0, and CancellaLoop removes the rows of an earlier loop compile from
+    ''' every plant and writes all binaries.
+    ''' </summary>
+    Public Sub CancellaLoopSlave()
+        ModificaIdImpianti(New List(Of String))
+        CancellaLoop()
     End Sub
 
     ''' <summary>
@@ -1578,9 +1623,9 @@ Public Class LoopCompiler
                     Dim pacchetto_padre(1) As Byte
 
                     Dim nomeimpianto As String = lista_impianti_gruppo(i)
-                    For j = 0 To Funzioni.ProjMan.plant_list.Count - 1
-                        If Funzioni.ProjMan.plant_list(j).GetName() = nomeimpianto Then
-                            impianto = Funzioni.ProjMan.plant_list(j)
+                    For j = 0 To Funzioni.ProjMan.get_plant_list.Count - 1
+                        If Funzioni.ProjMan.get_plant_list()(j).GetName() = nomeimpianto Then
+                            impianto = Funzioni.ProjMan.get_plant_list()(j)
                             Exit For
                         End If
                     Next
@@ -1590,7 +1635,7 @@ Public Class LoopCompiler
                     Dim tablePKT = impianto.file_src
                     Dim tableDLV = impianto.file_pe
                     Dim tableADDR = impianto.file_addr
-                    Dim ref_keyboard As Byte = convKBD_BUSID(keyboard.bus, keyboard.id)
+                    Dim ref_keyboard As Byte = convKBD_BUSID(keyboard.get_bus(), keyboard.get_id())
                     Dim listino As Byte()
 
                     ' No plant is passed, so convID receives Nothing as plant for its repository
@@ -1699,9 +1744,9 @@ Public Class LoopCompiler
                 Next
 
                 Dim nomeimpianto As String = lista_impianti_gruppo(i)
-                For j = 0 To ProjMan.plant_list.Count - 1
-                    If ProjMan.plant_list(j).GetName = nomeimpianto Then
-                        impianto = ProjMan.plant_list(j)
+                For j = 0 To ProjMan.get_plant_list.Count - 1
+                    If ProjMan.get_plant_list()(j).GetName = nomeimpianto Then
+                        impianto = ProjMan.get_plant_list()(j)
                         Exit For
                     End If
                 Next
@@ -1918,9 +1963,9 @@ Public Class LoopCompiler
                 Next
 
                 Dim nomeimpianto As String = lista_impianti_gruppo(i)
-                For j = 0 To ProjMan.plant_list.Count - 1
-                    If ProjMan.plant_list(j).GetName = nomeimpianto Then
-                        impianto = ProjMan.plant_list(j)
+                For j = 0 To ProjMan.get_plant_list.Count - 1
+                    If ProjMan.get_plant_list()(j).GetName = nomeimpianto Then
+                        impianto = ProjMan.get_plant_list()(j)
                         Exit For
                     End If
                 Next
@@ -1936,7 +1981,7 @@ Public Class LoopCompiler
                 Dim addrEntryNum = 0
                 Dim dab_id As Byte = 6
 
-                Dim key_ref As Byte = convKBD_BUSID(keyboard.bus, keyboard.id)
+                Dim key_ref As Byte = convKBD_BUSID(keyboard.get_bus(), keyboard.get_id())
                 Dim delivery As Byte()
                 Dim key_bytes(1) As Byte
                 Dim dlv_bytes(1) As Byte
@@ -2347,7 +2392,7 @@ Public Class LoopCompiler
     Public Function convEQUALIZER(myEXPACK As exec_pack.soundPak) As Byte()
         Dim tmpEQUALIZER(lenAUDIOINFO - 1) As Byte
 
-        Buffer.BlockCopy(New SByte() {myEXPACK.treb, myEXPACK.mid, myEXPACK.bass, myEXPACK.vol}, 0, tmpEQUALIZER, 0, lenAUDIOINFO)
+        Buffer.BlockCopy(New SByte() {myEXPACK.treb, myEXPACK.mid, myEXPACK.bass, myEXPACK.Volume}, 0, tmpEQUALIZER, 0, lenAUDIOINFO)
 
         Return tmpEQUALIZER
     End Function
@@ -2471,7 +2516,7 @@ Public Class LoopCompiler
         ' keep counting across compiles on the same instance.
         Static number_loops As Integer = 0
 
-        Dim gruppi As tGRP() = ProjMan.user_groups
+        Dim gruppi As tGRP() = ProjMan.get_user_groups()
         Dim group_sel As New tGRP()
 
         For jj = 0 To gruppi.Count - 1
@@ -2515,7 +2560,7 @@ Public Class LoopCompiler
                 number_loops = number_loops + 1
                 group_sel.name = $"GRP_S{number_loops}"
                 group_sel.isLoop = True
-                group_sel.member += destinazione
+                group_sel.add_member(destinazione)
 
 
                 FakeGroupsList.Add(group_sel)
@@ -2578,7 +2623,7 @@ Public Class LoopCompiler
             End If
         Next
 
-        For Each impianto As tPLANT In ProjMan.plant_list
+        For Each impianto As tPLANT In ProjMan.get_plant_list
             If impianto.IsMaster Then
                 Dim controllo As String = impianto.GetName & "/" & "ZAC_" & 0
                 If (Not nuovalista.Contains(controllo)) Then

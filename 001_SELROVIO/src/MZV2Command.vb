@@ -195,8 +195,8 @@ Public Class MZV2Command
             For Each myzac In sortedZacList
                 ' The first oid part is the plant Id, so only zones of the chosen rack pass.
                 If myzac.Oid.Split(":")(0) = selectedPlant.Id Then
-                    If myzac.settings.is_mzv2 OrElse myzac.tipo_zac = "V2" Then
-                        If myzac.msg_0.enable OrElse myzac.msg_1.enable Then
+                    If myzac.settings.IsMzv2 OrElse myzac.tipo_zac = "V2" Then
+                        If myzac.Message1.enable OrElse myzac.Message2.enable Then
                             ' Items are shown as "oid - name". SaveState recovers the oid by
                             ' splitting this text at "-".
                             ComboBox_Zone.Properties.Items.Add(myzac.Oid & " - " & myzac.name)
@@ -268,11 +268,11 @@ Public Class MZV2Command
         Dim filepath1 As String = String.Empty
         Dim totalSize As Long = 0
 
-        If zadaifermare.msg_0.enable Then
+        If zadaifermare.Message1.enable Then
             ' msg_0 is looked up as SECURTALK_MSG_START and msg_1 as SECURTALK_MSG. The file name
             ' is the id padded to at least three digits. For example, id 7 gives "007.zac" and id
             ' 1234 gives "1234.zac".
-            filename0 = System.BitConverter.ToUInt16(convMSGID(zadaifermare.msg_0, AudioType.SECURTALK_MSG_START, Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0))), 0).ToString("D3") & ".zac"
+            filename0 = System.BitConverter.ToUInt16(convMSGID(zadaifermare.Message1, AudioType.SECURTALK_MSG_START, Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0))), 0).ToString("D3") & ".zac"
             filepath0 = Path.Combine(Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0)).AudioPath, filename0)
             ' Both sources are checked before any copy starts, so a missing file aborts before
             ' anything is written. The UI is re-enabled here because the Finally block below has
@@ -284,8 +284,8 @@ Public Class MZV2Command
             End If
             totalSize += New FileInfo(filepath0).Length
         End If
-        If zadaifermare.msg_1.enable Then
-            filename1 = System.BitConverter.ToUInt16(convMSGID(zadaifermare.msg_1, AudioType.SECURTALK_MSG, Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0))), 0).ToString("D3") & ".zac"
+        If zadaifermare.Message2.enable Then
+            filename1 = System.BitConverter.ToUInt16(convMSGID(zadaifermare.Message2, AudioType.SECURTALK_MSG, Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0))), 0).ToString("D3") & ".zac"
             filepath1 = Path.Combine(Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0)).AudioPath, filename1)
             If Not File.Exists(filepath1) Then
                 AlertHelper.Show("Error", "Message not found! Please, compile the project before use this utility.".Localize, True)
@@ -330,10 +330,10 @@ Public Class MZV2Command
         Try
             ' msg_0 is copied first. If that copy throws, msg_1 is not copied and the error flyout
             ' is shown.
-            If zadaifermare.msg_0.enable Then
+            If zadaifermare.Message1.enable Then
                 CopyFile.Invoke(filepath0, destinationPath0)
             End If
-            If zadaifermare.msg_1.enable Then
+            If zadaifermare.Message2.enable Then
                 CopyFile.Invoke(filepath1, destinationPath1)
             End If
             AlertHelper.Show("Success", "Successfully exported archive".Localize, True)

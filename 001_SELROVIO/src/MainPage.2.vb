@@ -37,7 +37,7 @@ Partial Public Class MainPage
         temp_settings.delta_v = CInt(appo_list(3).Valore)
         temp_settings.delta_load = CInt(appo_list(4).Valore)
 
-        ProjMan.default_zac_settings = temp_settings
+        ProjMan.set_default_zac_settings(temp_settings)
 
 
     End Sub
@@ -48,7 +48,7 @@ Partial Public Class MainPage
     Private Sub OnEn54changed(EN54Value As Boolean)
         ' The EN54 value itself is not used. Any change simply rebuilds the tree for the current
         ' project name.
-        ComponentTreeList.Populate(ProjMan.project_info.projname)
+        ComponentTreeList.Populate(ProjMan.get_project_info().projname)
     End Sub
 
     ''' <summary>
@@ -259,7 +259,7 @@ Partial Public Class MainPage
                 OverlayHelper.ShowProgressPanel(Me)
 
                 Dim temp As ProjectInfoModule.tINFO = DirectCast(Me._currentControl, NewProject).getINFO()
-                ProjMan.project_info = temp
+                ProjMan.set_project_info(temp)
                 ' The entered info becomes the project info, and the project is set up with a
                 ' fixed type tag. SaveAsPath is then cleared, so later saves go to the default
                 ' store.
@@ -377,7 +377,7 @@ Partial Public Class MainPage
             Else
                 ' For any other result, the tree view is restored by changeToTree only when the
                 ' project already has plants.
-                If ProjMan.plant_count > 0 Then
+                If ProjMan.get_plant_count() > 0 Then
                     changeToTree()
                     update(True)
 
@@ -408,7 +408,7 @@ Partial Public Class MainPage
             'definisci il percorso di quel progetto
 
             Dim defaultStorePath = SettingsManager.getDEFAULT_STORE_PATH()
-            Dim destFilePath As String = Path.Combine(defaultStorePath, ProjMan.project_info.projname)
+            Dim destFilePath As String = Path.Combine(defaultStorePath, ProjMan.get_project_info().projname)
             ProjMan.SaveAsPath = Nothing
             btnHome.Enabled = False
             Me._currentControl = Nothing
@@ -423,13 +423,13 @@ Partial Public Class MainPage
             ' A plant gets SetLock(False) only when it has its own non-empty password that differs
             ' from the project's; otherwise it gets SetLock(True). For example, project password X
             ' and plant password Y give False, while a plant password of "" or X gives True.
-            Dim plant_l = ProjMan.plant_list
+            Dim plant_l = ProjMan.get_plant_list()
             For i = 0 To plant_l.Count - 1
 
                 Dim p As plant.tPLANT = (plant_l(i))
                 Dim item_i As New TORVEREX.ProjectInfoModule.tINFO
                 item_i = CType(p, plant.tPLANT).GetInfo
-                If (Not String.IsNullOrEmpty(item_i.pwd) AndAlso item_i.pwd <> ProjMan.myAudio.INFO.pwd) Then
+                If (Not String.IsNullOrEmpty(item_i.Password) AndAlso item_i.Password <> ProjMan.myAudio.INFO.Password) Then
                     CType(p, plant.tPLANT).SetLock(False)
                 Else
                     CType(p, plant.tPLANT).SetLock(True)
@@ -635,14 +635,14 @@ Partial Public Class MainPage
                 Dim oldProjectPath As String = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), ProjMan.myAudio.INFO.projname)
                 Dim temp As ProjectInfoModule.tINFO = ProjMan.myAudio.INFO
                 temp.projname = newProjectName
-                ProjMan.project_info = temp
+                ProjMan.set_project_info(temp)
 
                 projectDIR = New DirectoryInfo(newProjectPath)
                 ' For example, D:\Projects with the name Hall2 gives the folder D:\Projects\Hall2
                 ' and the file D:\Projects\Hall2\Hall2.blp.
                 projectFILE = New FileInfo(newProjectPath & "\" & temp.projname & ".blp")
 
-                Dim pList = ProjMan.plant_list
+                Dim pList = ProjMan.get_plant_list()
 
                 If pList IsNot Nothing Then
                     For i = 0 To pList.Count - 1

@@ -45,7 +45,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
     Public Event ProjectOpened As ProjectOpenedEventHandler
 
     Public Sub New()
-        If TORVEREX.Funzioni.ProjMan.project_info.strictEN54 Then
+        If TORVEREX.Funzioni.ProjMan.get_project_info().strictEN54 Then
             TORVEREX.header.PRIORITY_DEFAULT = 10
         End If
         InitializeComponent()

@@ -33,7 +33,7 @@ Partial Class MainPage
         ' shown to the user as a flyout and not rethrown.
         Try
             Dim structureEcu As XmlNode = xmlDoc("BPAUDIOPROJ")("Architecture")("ECU")
-            Dim plantList As List(Of tPLANT) = Funzioni.ProjMan.plant_list
+            Dim plantList As List(Of tPLANT) = Funzioni.ProjMan.get_plant_list()
             Dim idxPlant As Integer = plantList.FindIndex(Function(p) p.Id = plantId)
             ' tPLANT is a value type, so this is a copy; it is written back into the list after
             ' the loop.
@@ -44,7 +44,7 @@ Partial Class MainPage
                 ' The ECU is built with a placeholder id and filled from the XML node, which binds
                 ' it to this plant.
                 Dim myEcu As New tECU("_DUMMY_")
-                myEcu.load_xml(ecu, plant.Id)
+                myEcu.load_xml(ecu, plant.Id, 1)
 
                 ' With VB's + on a number and a numeric string the result is numeric addition, so
                 ' n is the current ECU count plus two: a plant with 3 ECUs names the new one "...
@@ -70,7 +70,7 @@ Partial Class MainPage
                 ComponentTreeList.AddEV8Z(myEcu)
                 ' The general group is the one whose fakebus is "G:1:1" or "GL:1:1"; it is only
                 ' updated when a match with a name is found.
-                Dim GeneralGroup As GroupUtilities.Group = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+                Dim GeneralGroup As GroupUtilities.Group = Funzioni.ProjMan.get_user_groups().FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
                 If Not GeneralGroup.name Is Nothing Then
                     Dim targetPlant As tPLANT = Funzioni.ProjMan.get_plant(plant.Id)
                     ' The ECU number is the second colon-separated field of the last ECU's Oid,
@@ -80,14 +80,14 @@ Partial Class MainPage
                     Dim ecu_name As String = If(Not String.IsNullOrEmpty(targetPlant.lista_ecu.Last.name), Funzioni.ProjMan.get_plant(plant.Id).lista_ecu.Last.name, "EV8Z-VA_" & currentandValid_ecu_number)
 
                     targetPlant = Funzioni.ProjMan.get_plant(plant.Id)
-                    GeneralGroup.member += targetPlant.GetName() & "/ECU_" & currentandValid_ecu_number
+                    GeneralGroup.add_member(targetPlant.GetName() & "/ECU_" & currentandValid_ecu_number)
                     ' Only slots holding a zone card are added, each once; the group is
                     ' resynchronised after every addition so the master ZAC_0 entry and pack
                     ' updates follow each change.
                     For Each item In myEcu.slot.Values
                         If (TypeOf item Is ZacModule.ZacZone) Then
                             If Not GeneralGroup.members.Contains(item.oid) Then
-                                GeneralGroup.member += item.oid
+                                GeneralGroup.add_member(item.oid)
                                 updatALLGroup()
                             End If
                         End If
@@ -112,9 +112,9 @@ Partial Class MainPage
     ''' </summary>
     Private Sub RemoveFromAllGroup(ByVal memberName As String)
         Try
-            Dim generalGroup As GroupUtilities.Group = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+            Dim generalGroup As GroupUtilities.Group = Funzioni.ProjMan.get_user_groups().FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
             If generalGroup.fakebus IsNot Nothing AndAlso generalGroup.members IsNot Nothing AndAlso generalGroup.members.Contains(memberName) Then
-                generalGroup.member -= memberName
+                generalGroup.remove_member(memberName)
             End If
             updatALLGroup()
         Catch ex As Exception
@@ -132,7 +132,7 @@ Partial Class MainPage
 
         info.projauth = If(String.IsNullOrWhiteSpace(info.projauth), Environment.UserName, info.projauth)
         info.projdate = If(info.projdate = Date.MinValue, DateTime.Now, info.projdate)
-        info.pwd = If(String.IsNullOrWhiteSpace(info.pwd), Funzioni.ProjMan.myAudio.INFO.pwd, info.pwd)
+        info.Password = If(String.IsNullOrWhiteSpace(info.Password), Funzioni.ProjMan.myAudio.INFO.Password, info.Password)
         info.clientSoftware = If(String.IsNullOrWhiteSpace(info.clientSoftware), System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString(), info.clientSoftware)
 
         ' Client fields are always reset to empty strings, and the project name follows the id,
@@ -146,30 +146,52 @@ Partial Class MainPage
     End Function
 
     ''' <summary>
+    ''' Appends a new rack as the last entry of the plant list: the id after the last rack's (1 for
+    ''' the first), default info named after the id, its folder under the project folder, an empty
+    ''' EV6Z, unlocked. It is the master when no rack is. Racks stop at 33, as in the tree's rule.
+    ''' </summary>
+    Private Sub addRack()
+        Dim plants As List(Of tPLANT) = Funzioni.ProjMan.get_plant_list()
+        If plants.Count > 32 OrElse (plants.Count > 0 AndAlso plants.Last().Id = 33) Then
+            AlertHelper.Show("Error", "Impossible adding further racks!".Localize(), True, False)
+            Return
+        End If
+        Dim id As Integer = If(plants.Count = 0, 1, plants.Last().Id + 1)
+        Dim info As tINFO = InitializeDefaultInfo(id)
+        info.projectType = Funzioni.ProjMan.get_project_info().projectType
+        Dim rack As New tPLANT(info.projname, Nothing, id, Not plants.Any(Function(p) p.IsMaster), info)
+        rack.SetPathName(Path.Combine(Funzioni.projectDIR.FullName, rack.GetName))
+        ' The EV6Z gets the Oid that loading a rack gives it, e.g. "3:1:1" for rack 3.
+        rack.plant_slu.SetOid(id & rack.plant_slu.bus.Substring(rack.plant_slu.bus.IndexOf(":")))
+        rack.SetLock(True)
+        Funzioni.ProjMan.add_plant(rack)
+    End Sub
+
+    ''' <summary>
     ''' Resynchronises the general group after membership changes: runs the project manager's
     ''' update, refreshes its destination label, issues pack updates when the loop flag flips, and
     ''' keeps the master plant's ZAC_0 in the members.
     ''' </summary>
     Public Sub updatALLGroup()
-        Dim GeneralGroup As tGRP = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+        Dim GeneralGroup As tGRP = Funzioni.ProjMan.get_user_groups().FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
         ' Loop flag and fakebus are captured before the update because the update may change them;
         ' the later branches compare old against new.
         Dim isLoop As Boolean = GeneralGroup.isLoop
         Dim fakebus As String = GeneralGroup.fakebus
         Funzioni.ProjMan.updatALLGroup(GeneralGroup)
         ' The group is fetched again so the values after the update are read.
-        Dim allGroup As tGRP = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+        Dim allGroup As tGRP = Funzioni.ProjMan.get_user_groups().FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
 
-        Dim GeneralGroupDestination As Selection.tDABENTRY = Funzioni.ProjMan.dab_entries.Where(Function(d) d.entry = allGroup.fakebus).FirstOrDefault()
+        Dim GeneralGroupDestination As Selection.tDABENTRY = Funzioni.ProjMan.get_dab_entries().Where(Function(d) d.get_oid() = allGroup.fakebus).FirstOrDefault()
         ' The destination text becomes "<fakebus> - <name>", e.g. "G:1:1 - General", and is stored
         ' back through destById.
-        If GeneralGroupDestination.dest IsNot Nothing Then
-            GeneralGroupDestination.dest = allGroup.fakebus & " - " & allGroup.name
-            Funzioni.ProjMan.destById = GeneralGroupDestination
+        If GeneralGroupDestination.get_dest() IsNot Nothing Then
+            GeneralGroupDestination.set_dest(allGroup.fakebus & " - " & allGroup.name)
+            Funzioni.ProjMan.set_destById(GeneralGroupDestination)
         End If
         ' The master plant supplies the name used for the ZAC_0 entry at the end.
-        Dim plant As tPLANT = Funzioni.ProjMan.plant_list.Where(Function(p) p.IsMaster).FirstOrDefault()
-        Dim pend_el As Integer = Funzioni.getPElist(plant.Id)
+        Dim plant As tPLANT = Funzioni.ProjMan.get_plant_list().Where(Function(p) p.IsMaster).FirstOrDefault()
+        Dim pend_el As Hashtable = Funzioni.getPElist(plant.Id)
         Dim groupMember As List(Of String) = allGroup.members
         ' Going from loop to non-loop sends one update for plant 1 as master, passing the old and
         ' new fakebus.
@@ -196,7 +218,7 @@ Partial Class MainPage
         For Each item In allPlantIds
             If (Not isLoop) Then
                 If (allGroup.isLoop) Then
-                    Funzioni.UpdateExecPack(item, fakebus, Funzioni.ProjMan.get_plant(item).IsMaster(), allGroup.fakebus)
+                    Funzioni.UpdateExecPack(item, fakebus, Funzioni.ProjMan.get_plant(item).IsMaster, allGroup.fakebus)
                 End If
             End If
         Next
@@ -206,9 +228,9 @@ Partial Class MainPage
         If (plant.GetName IsNot Nothing) Then
             Dim mstZonItem As String = plant.GetName & "/ZAC_0"
             While allGroup.members.Contains(mstZonItem)
-                allGroup.member -= mstZonItem
+                allGroup.remove_member(mstZonItem)
             End While
-            allGroup.member += mstZonItem
+            allGroup.add_member(mstZonItem)
         End If
     End Sub
 
@@ -238,8 +260,8 @@ Partial Class MainPage
         ' # Add a Plant
         '------------------------------------------
         addRack()
-        ComponentTreeList.UpdateValue(Funzioni.ProjMan.myAudio.plant_list.Last())
-        Dim plant As tPLANT = Funzioni.ProjMan.myAudio.plant_list.Last()
+        ComponentTreeList.UpdateValue(Funzioni.ProjMan.myAudio.PLANT.Last())
+        Dim plant As tPLANT = Funzioni.ProjMan.myAudio.PLANT.Last()
 
         Dim settingSinglePlantForm As New SettingSinglePlant(plant.Id)
         ' The settings control is given the plant's primary and stock repositories so its audio
@@ -250,7 +272,7 @@ Partial Class MainPage
         _currentControl.Name = "SettingSinglePlant"
         PanelControlSettings.Controls.Clear()
         PanelControlSettings.Controls.Add(_currentControl)
-        LoggerHelper.Log.Information($"Adding plant: {Funzioni.ProjMan.plant_list.Last()} With success")
+        LoggerHelper.Log.Information($"Adding plant: {Funzioni.ProjMan.get_plant_list().Last()} With success")
 
     End Sub
 
@@ -287,15 +309,19 @@ Partial Class MainPage
                     Dim valid_kbd_id As String = idecu.ToString()
                     Dim ecu As New tECU("1:" & valid_kbd_id & ":1")
                     If (plant.HasValue) Then plant?.AddEcu(ecu)
-                    Dim GeneralGroup As GroupUtilities.Group = Funzioni.ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+                    Dim GeneralGroup As GroupUtilities.Group = Funzioni.ProjMan.get_user_groups().FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
                     If Not GeneralGroup.name Is Nothing Then
                         Dim currentandValid_ecu_number As Integer = CInt(Funzioni.ProjMan.get_plant(plant?.Id).lista_ecu.Last.Oid.Split(":")(1))
                         Dim ecu_name As String = If(Not String.IsNullOrEmpty(plant?.lista_ecu.Last.name), Funzioni.ProjMan.get_plant(plant?.Id).lista_ecu.Last.name, "EV8Z-VA_" & currentandValid_ecu_number)
-                        GeneralGroup.member += Funzioni.ProjMan.get_plant(plant?.Id).GetName() & "/ECU_" & currentandValid_ecu_number
+                        GeneralGroup.add_member(Funzioni.ProjMan.get_plant(plant?.Id).GetName() & "/ECU_" & currentandValid_ecu_number)
                     End If
                     ' The plant's ECU counter is kept equal to the list length after each
                     ' addition.
-                    If (plant.HasValue) Then plant?.ecu_number = plant?.lista_ecu.Count
+                    If (plant.HasValue) Then
+                        Dim p As tPLANT = plant.Value
+                        p.ecu_number = p.lista_ecu.Count
+                        Funzioni.ProjMan.UpdatePlant(p)
+                    End If
                     ComponentTreeList.AddEV8Z(plant?.lista_ecu.Last)
                 Else
                     ' Keyboard branch. Tests run in this order because names overlap: "VVFP" must
@@ -337,8 +363,8 @@ Partial Class MainPage
                     ' The keyboard takes the first id returned by the plant's valid-id lookup and
                     ' bus "0", then is registered with the project manager and added to the
                     ' plant's keyboard list before the tree shows it.
-                    keyboard.id = CStr(plant?.get_valid_kbd_id(0, 0)(0))
-                    keyboard.bus = "0"
+                    keyboard.set_id(CStr(plant?.get_valid_kbd_id(0, 0)(0)))
+                    keyboard.set_bus("0")
                     Funzioni.ProjMan.add_kbd(keyboard, Info.PlantId)
                     plant?.tastiere.Add(keyboard)
                     ComponentTreeList.AddKeyboard(If(plant.HasValue, plant?.tastiere.Last(), Nothing))

@@ -56,7 +56,7 @@ Partial Class MainPage
             Dim Item As ToolStripItem = CType(sender, ToolStripItem)
 
             ' Get next available ID
-            Dim listakbd As List(Of Integer) = maybePlant?.get_valid_kbd_id()
+            Dim listakbd As List(Of Integer) = maybePlant?.get_valid_kbd_id(0)
             ' The first entry of get_valid_kbd_id is used as the default id, so that list's order
             ' decides which free id a new console gets.
             Dim kbd_id As String = CStr(listakbd(0))
@@ -87,7 +87,7 @@ Partial Class MainPage
                 maybePlant?.AddEcu(newEcu)
                 ' The first user group whose fakebus is "G:1:1" or "GL:1:1" receives each new
                 ' expansion unit as a member.
-                Dim ecuGroup As GroupUtilities.Group = ProjMan.user_groups.FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
+                Dim ecuGroup As GroupUtilities.Group = ProjMan.get_user_groups().FirstOrDefault(Function(g) g.fakebus = "G:1:1" OrElse g.fakebus = "GL:1:1")
                 ' The member string is only extended when the found group has a name, so without a
                 ' matching group the unit is added but no group changes.
                 If ecuGroup.name IsNot Nothing Then
@@ -96,10 +96,12 @@ Partial Class MainPage
                     ' e.g. "3:5:1" gives 5, producing a member entry such as "<plant name>/ECU_5".
                     Dim members As Int32 = myPlant.lista_ecu.Last().Oid.Split(":")(1)
                     Dim pl As plant.tPLANT = ProjMan.get_plant(maybePlant?.Id)
-                    ecuGroup.member &= pl.GetName() + "/ECU_" + members
+                    ecuGroup.add_member(pl.GetName() + "/ECU_" + members)
                 End If
                 ' Update the ECU count
-                maybePlant?.ecu_number = maybePlant?.lista_ecu.Count()
+                Dim updatedPlant As tPLANT = maybePlant.Value
+                updatedPlant.ecu_number = updatedPlant.lista_ecu.Count()
+                ProjMan.UpdatePlant(updatedPlant)
                 ' Expansion units go to the tree through AddEV8Z and leave the Sub here, so they
                 ' never reach the keyboard steps at the end.
                 ComponentTreeList.AddEV8Z(maybePlant?.lista_ecu.Last())
@@ -184,8 +186,8 @@ Partial Class MainPage
 
             ' Every keyboard branch ends here: the chosen id is stored and the bus is set to "0"
             ' before the project and the plant list are updated.
-            nuova_kbd.id = kbd_id
-            nuova_kbd.bus = "0"
+            nuova_kbd.set_id(kbd_id)
+            nuova_kbd.set_bus("0")
 
             ' The keyboard is registered with the project manager first, then appended to the
             ' plant's tastiere list, whose last entry is what the tree and the log show.
@@ -225,8 +227,8 @@ Partial Class MainPage
             ' The next slot number is the occupied count plus 2, e.g. 3 occupied slots give slot
             ' 5; for any other node type slot_number stays 0 and slots stays Nothing.
             If focusedNode.Type = TypeComponent.EV6Z Then
-                slot_number = CType(plant.slu.slot.Count() + 2, Integer)
-                slots = CType(plant.slu.slot, Hashtable)
+                slot_number = CType(plant.plant_slu.slot.Count() + 2, Integer)
+                slots = CType(plant.plant_slu.slot, Hashtable)
             ElseIf focusedNode.Type = TypeComponent.EV8Z Then
                 ' Find the EV8Z ECU
                 Dim ectu_bus As String = focusedNode.Bus.Substring(0, focusedNode.Bus.LastIndexOf(":") + 1)
@@ -311,7 +313,7 @@ Partial Class MainPage
             Dim Item As ToolStripItem = CType(sender, ToolStripItem)
 
             ' Get next available keyboard ID
-            Dim kbd_id As String = CStr(CType(maybePlant, tPLANT).get_valid_kbd_id()(0))
+            Dim kbd_id As String = CStr(CType(maybePlant, tPLANT).get_valid_kbd_id(0)(0))
 
             ' Configure and add the CEV component
             configureCEVComponent(sender.Text, focusedNode.PlantId)
@@ -335,8 +337,8 @@ Partial Class MainPage
 
             ' The tree is updated with the last entry of plant_list, so this relies on addRack
             ' appending the new plant at the end of that list.
-            ComponentTreeList.UpdateValue(ProjMan.myAudio.plant_list.Last())
-            Dim myplant = ProjMan.myAudio.plant_list.Last()
+            ComponentTreeList.UpdateValue(ProjMan.myAudio.PLANT.Last())
+            Dim myplant = ProjMan.myAudio.PLANT.Last()
 
         Catch ex As Exception
             ' Errors from addRack or the tree update are logged and shown as a generic notice,

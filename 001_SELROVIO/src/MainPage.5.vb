@@ -26,7 +26,7 @@ Partial Public Class MainPage
                 Dim myPlantToImport As String = System.IO.Path.GetFileName(dialogOpenfile.FileName).Split(".")(0)
                 ' Plants are read by a 1-based index up to plant_count. A name match aborts the
                 ' import before any field is changed.
-                For i As Integer = 1 To ProjMan.plant_count
+                For i As Integer = 1 To ProjMan.get_plant_count()
                     If ProjMan.get_plant(i).GetName = myPlantToImport Then
                         FlyoutMessageHelper.Show(TranslationExtensions.Localize("Plant already present in the project!"), TranslationExtensions.Localize("It's not possible to add selected plant"))
                         LoggerHelper.Log.Error($"Attempted to add a plant that already exists in the project: {myPlantToImport}")
@@ -55,7 +55,7 @@ Partial Public Class MainPage
 
                     ' Wraps the .blp path as a plant with id 1 so its full path can be opened as a
                     ' raw project.
-                    Dim myPlantProject As New plant.tPLANT(fileName, bletitem, 1)
+                    Dim myPlantProject As New plant.tPLANT(fileName, bletitem, 1, False)
                     ' Walks BPLOOPAUDIOPROJ, then Architecture, then PLANT. If any element is
                     ' missing, the index yields Nothing and the next access throws, which lands in
                     ' the outer Catch.
@@ -69,7 +69,7 @@ Partial Public Class MainPage
                         If Integer.TryParse(rawplantnode.Name.Replace("PLANT_", ""), 0) Then
                             ' The id comes from the node-name suffix. For example, "PLANT_3" gives
                             ' a plant with id 3 before load_xml fills it from the node.
-                            Dim singlePlant As plant.tPLANT = New plant.tPLANT("op1", "op2", Integer.Parse(rawplantnode.Name.Replace("PLANT_", "")))
+                            Dim singlePlant As plant.tPLANT = New plant.tPLANT("op1", "op2", Integer.Parse(rawplantnode.Name.Replace("PLANT_", "")), False)
                             singlePlant.load_xml(rawplantnode)
                             importedPlants.Add(singlePlant)
                         Else
@@ -98,9 +98,9 @@ Partial Public Class MainPage
                 ' AndAlso binds tighter than OrElse. The second clause also implies a type
                 ' mismatch, so any imported type different from the open project's type is
                 ' rejected.
-                If Not impianto_info.projectType = ProjMan.project_info.projectType OrElse ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.DigitalInput AndAlso impianto_info.projectType = ProjectInfoModule.ProjectType.DigitalOutput Then
+                If Not impianto_info.projectType = ProjMan.get_project_info().projectType OrElse ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.DigitalInput AndAlso impianto_info.projectType = ProjectInfoModule.ProjectType.DigitalOutput Then
 
-                    FlyoutMessageHelper.Show("Error", TranslationExtensions.Localize("The imported rack must be of type: ") & ProjMan.project_info.projectType.ToString())
+                    FlyoutMessageHelper.Show("Error", TranslationExtensions.Localize("The imported rack must be of type: ") & ProjMan.get_project_info().projectType.ToString())
                     Exit Sub
                 End If
 
@@ -179,16 +179,16 @@ Partial Public Class MainPage
             ProjMan.myAudio.Import_Project(newFolder & "\" & myPlantToImport & ".bpp", projectDIR.FullName.Replace("LoopProjects", "Projects") & "\", True, False, importedPlant, IsBPP)
 
             ' Assumes Import_Project appended the new plant as the last entry of plant_list.
-            ComponentTreeList.UpdateValue(ProjMan.myAudio.plant_list.Last())
+            ComponentTreeList.UpdateValue(ProjMan.myAudio.PLANT.Last())
 
-            LoggerHelper.Log.Information("Plant successfully imported: " & ProjMan.myAudio.plant_list.Last().GetName)
+            LoggerHelper.Log.Information("Plant successfully imported: " & ProjMan.myAudio.PLANT.Last().GetName)
 
             ' The plant is looked up by the Id of that last entry, locked, and written back into
             ' ProjMan.plant_list at the entry with the same Id. If no entry matches, FindIndex
             ' returns -1 and the assignment throws into the Catch.
-            myImportedPlant = ProjMan.myAudio.FindPlantByPlantId(ProjMan.myAudio.plant_list.Last.Id).Value
+            myImportedPlant = ProjMan.myAudio.FindPlantByPlantId(ProjMan.myAudio.PLANT.Last.Id).Value
             myImportedPlant.SetLock(True)
-            ProjMan.plant_list(ProjMan.plant_list.FindIndex(Function(x) x.Id = myImportedPlant.Id)) = myImportedPlant
+            ProjMan.get_plant_list()(ProjMan.get_plant_list().FindIndex(Function(x) x.Id = myImportedPlant.Id)) = myImportedPlant
             ' The tree is updated with the locked plant before Refresh redraws it.
             ComponentTreeList.UpdateLock(myImportedPlant)
 
@@ -236,15 +236,15 @@ Partial Public Class MainPage
 
                 ' The list entry is replaced before SetLock runs on myUnlockedPlant, and then the
                 ' tree is given that same variable.
-                ProjMan.plant_list(ProjMan.plant_list.FindIndex(Function(x) x.Id = myUnlockedPlant.Id)) = myUnlockedPlant
+                ProjMan.get_plant_list()(ProjMan.get_plant_list().FindIndex(Function(x) x.Id = myUnlockedPlant.Id)) = myUnlockedPlant
                 myUnlockedPlant.SetLock(True)
                 ComponentTreeList.UpdateLock(myUnlockedPlant)
 
                 Dim plantInfo As New ProjectInfoModule.tINFO
                 plantInfo = ProjMan.get_plant(myUnlockedPlant.Id).GetInfo
                 ' Builds the single-plant editor from the stored info of that plant id, with the
-                ' copy flag off.
-                Dim impSettings As New SettingSinglePlant(plantInfo, False, isPlantCopy:=False, myUnlockedPlant.Id)
+                ' read-only flag off.
+                Dim impSettings As New SettingSinglePlant(plantInfo, False, False, myUnlockedPlant.Id)
 
                 'Setup tabs subcontrols
                 impSettings.AudioConfiguration.Setup(ProjMan.get_repo(header.RepoType.FIRMWARE, myUnlockedPlant), ProjMan.get_repo(header.RepoType.AUDIO, myUnlockedPlant), myUnlockedPlant)
@@ -270,7 +270,7 @@ Partial Public Class MainPage
             Dim nodeInfo = ComponentTreeList.FocusedValue()
             Dim myUnlockedPlant As plant.tPLANT = ProjMan.myAudio.FindPlantByPlantId(nodeInfo.PlantId).Value
 
-            ProjMan.plant_list(ProjMan.plant_list.FindIndex(Function(x) x.Id = myUnlockedPlant.Id)) = myUnlockedPlant
+            ProjMan.get_plant_list()(ProjMan.get_plant_list().FindIndex(Function(x) x.Id = myUnlockedPlant.Id)) = myUnlockedPlant
             myUnlockedPlant.SetLock(False)
 
         End If
@@ -344,16 +344,16 @@ Partial Public Class MainPage
 
 
             Dim plants As List(Of plant.tPLANT)
-            plants = ProjMan.plant_list
+            plants = ProjMan.get_plant_list()
 
             For i As Integer = 0 To plants.Count - 1
                 Dim myPlant = plants(i)
 
-                decPWD(myPlant.GetInfo.pwd)
+                decPWD(myPlant.GetInfo.Password)
                 Dim plantInfo As ProjectInfoModule.tINFO = myPlant.GetInfo()
                 ' The project password replaces each plant's password before saveRack writes the
                 ' plant into ProjectFILE.
-                plantInfo.pwd = ProjMan.project_info.pwd
+                plantInfo.Password = ProjMan.get_project_info().Password
                 myPlant.SetInfo(plantInfo)
                 plants(i) = myPlant
 

@@ -81,9 +81,9 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     ' The root takes its firmware version from the first plant flagged as master.
                     ' For example, with three plants where the second is master, the loop stops at
                     ' kk = 1.
-                    For kk = 0 To ProjMan.plant_list.Count - 1
-                        If ProjMan.plant_list(kk).IsMaster Then
-                            Dim rackInfo = ProjMan.plant_list(kk).GetInfo
+                    For kk = 0 To ProjMan.get_plant_list().Count - 1
+                        If ProjMan.get_plant_list()(kk).IsMaster Then
+                            Dim rackInfo = ProjMan.get_plant_list()(kk).GetInfo
                             _firmwareVersion = rackInfo.FirmwareVersion
                             Exit For
                         End If
@@ -104,7 +104,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         PanelControlSettings.Controls.Add(_currentControl)
                     Else
 
-                        _currentControl = New NewProject(s)
+                        _currentControl = New NewProject(s, False, False)
 
                         LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         ' At the root the save button reads Apply; the text is not set back in the
@@ -127,13 +127,13 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     ' A login is needed only when the rack has a non-empty password that differs
                     ' from the project's. A rack with no password, or with the same password as
                     ' the project, goes straight to the else branch further down.
-                    If Not String.IsNullOrEmpty(tmp.pwd) AndAlso tmp.pwd <> ProjMan.myAudio.INFO.pwd Then
+                    If Not String.IsNullOrEmpty(tmp.Password) AndAlso tmp.Password <> ProjMan.myAudio.INFO.Password Then
                         If Not _loggedIn Then
 
                             ' Login receives the decPWD result of the rack's stored password and
                             ' the rack Id; the outcome comes back through LockedRackLoginResult,
                             ' and a forgot-password request through ForgotPasswordRequested.
-                            Dim li As New Login(_tempInfoProj, decPWD(tmp.pwd), Nothing, ts.Id)
+                            Dim li As New Login(_tempInfoProj, decPWD(tmp.Password), Nothing, ts.Id)
 
                             AddHandler li.LockedRackLoginResult, AddressOf OnLockedRackLoginResult
                             AddHandler li.ForgotPasswordRequested, AddressOf OnForgotPasswordRequested
@@ -164,7 +164,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                                 PanelControlSettings.Controls.Add(_currentControl)
 
                             Else
-                                Dim list = ProjMan.plant_list
+                                Dim list = ProjMan.get_plant_list()
                                 ' The lock flag is set on ts, and ts is then written back into
                                 ' plant_list at the entry with the same Id, so the list holds the
                                 ' record with the flag set.
@@ -205,7 +205,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                             PanelControlSettings.Controls.Add(_currentControl)
 
                         Else
-                            Dim list = ProjMan.plant_list
+                            Dim list = ProjMan.get_plant_list()
                             ' FindIndex returns -1 when no plant in the list has ts.Id; the editor
                             ' is built only when the rack is found.
                             Dim index As Integer = list.FindIndex(Function(a) a.Id = ts.Id)
@@ -252,10 +252,10 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     Else
                         Dim keyboardID = ProjMan.get_indice_impianto(ts)
                         Dim listKBDS = ts.tastiere
-                        ' The keyboard is the entry in ts.tastiere whose info.Index equals the
+                        ' The keyboard is the entry in ts.tastiere whose address (get_id) equals the
                         ' node's kbdID; FirstOrDefault yields the type's default when none
                         ' matches.
-                        Dim kbd As Keyboards.Keyboard = listKBDS.FirstOrDefault(Function(a1) a1.info.Index = selNode.kbdID)
+                        Dim kbd As Keyboards.Keyboard = listKBDS.FirstOrDefault(Function(a1) CInt(a1.get_id()) = selNode.kbdID)
 
                         _currentControl = New KeyboardControl(kbd, ts, selNode)
                         ' Keyboard edits come back through Result to OnUpdateKeyboard.
@@ -282,7 +282,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     Else
 
                         ' The EV6Z editor works on the plant's slu and its Id.
-                        _currentControl = New Ev6zControl(ts.slu, ts.Id, selNode)
+                        _currentControl = New Ev6zControl(ts.plant_slu, ts.Id, selNode)
 
                         LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         LayoutControlBtnDiscard.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
@@ -331,14 +331,14 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         Dim mml As MmlModule.MmlBus = Nothing
                         Dim zac As ZacModule.ZacZone = Nothing
 
-                        ' Under an EV6Z, slots live on ts.slu. GetNextMML fills mml from slotPos,
+                        ' Under an EV6Z, slots live on ts.plant_slu. GetNextMML fills mml from slotPos,
                         ' and the zone module counts as an output when that mml has a slotZac.
                         If selNode.ParentType = TypeComponent.EV6Z Then
-                            ts.slu.GetNextMML(mml, slotPos)
+                            ts.plant_slu.GetNextMML(mml, slotPos)
                             If Not mml.slotZac Is Nothing Then
                                 isOutput = True
                             End If
-                            zac = ts.slu.slot(slotPos)
+                            zac = ts.plant_slu.slot(slotPos)
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             ' The parent bus is the prefix up to and including the last colon. For
                             ' "x:y:3", LastIndexOf gives 3 and Substring(0, 4) gives "x:y:", which
@@ -394,11 +394,11 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         Dim slotPos As Integer = CType(selNode.Bus.Split(":")(2), Integer)
                         Dim listMiu As New List(Of MiuModule.MiuBus)
                         If selNode.ParentType = TypeComponent.EV6Z Then
-                            listMiu = ts.slu.mius
+                            listMiu = ts.plant_slu.get_mius()
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
                             Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
-                            listMiu = ecu.mius
+                            listMiu = ecu.get_mius()
                         End If
                         ' FirstOrDefault yields the default when no MIU in the chosen list sits at
                         ' slotPos.
@@ -429,8 +429,8 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                         If selNode.ParentType = TypeComponent.EV6Z Then
                             ' The reverse of the zone-module case: the music module is the slot
                             ' itself, and GetPrevZAC fills zac with the zone module before it.
-                            mml = ts.slu.slot(slotPos)
-                            ts.slu.GetPrevZAC(zac, slotPos)
+                            mml = ts.plant_slu.slot(slotPos)
+                            ts.plant_slu.GetPrevZAC(zac, slotPos)
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
                             Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)

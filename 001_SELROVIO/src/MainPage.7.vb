@@ -179,10 +179,10 @@ Partial Public Class MainPage
     Private Sub OnUpdateKeyboard(dr As DialogResult, kbd As tKBD, node As FocusedNodeInfo)
         Try
             If dr = DialogResult.OK Then
-                ComponentTreeList.UpdateNode(node, New FocusedNodeInfo() With {.Name = kbd.name, .Bus = kbd.busid, .Oid = kbd.Oid})
+                ComponentTreeList.UpdateNode(node, New FocusedNodeInfo() With {.Name = kbd.name, .Bus = kbd.get_busid(), .Oid = kbd.Oid})
                 Dim selectedPlant = Funzioni.ProjMan.get_plant(node.PlantId)
                 selectedPlant.plant_slu.set_kbd(kbd.uniqueID, kbd)
-                LoggerHelper.LogActivity($"Keyboard updated successfully. Node Name: {kbd.name}, Bus ID: {kbd.busid}, Plant ID: {node.PlantId}")
+                LoggerHelper.LogActivity($"Keyboard updated successfully. Node Name: {kbd.name}, Bus ID: {kbd.get_busid()}, Plant ID: {node.PlantId}")
             End If
         Catch ex As Exception
             LoggerHelper.LogError($"An error occurred in OnUpdateKeyboard: {ex.Message}")
@@ -380,7 +380,7 @@ Partial Public Class MainPage
         Try
             Dim mhash As New Hashtable
             If selNode.ParentType = TypeComponent.EV6Z Then
-                mhash = targetPlant.slu.slot
+                mhash = targetPlant.plant_slu.slot
             ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                 ' The prefix runs up to and including the last colon; for example, bus "7:2:3"
                 ' gives "7:2:". If the bus has no colon, LastIndexOf returns -1 and the prefix is
@@ -416,7 +416,7 @@ Partial Public Class MainPage
                         ' change under targetPlant.Id. Each of outputs 0 to 3 that points at the
                         ' removed Oid is cleared and its bit is removed from used_out_mask. For
                         ' example, cou = 2 applies And Not 4, turning 0b0111 into 0b0011.
-                        For Each mius In Funzioni.ProjMan.all_mius
+                        For Each mius In Funzioni.ProjMan.get_all_mius()
                             For cou = 0 To 3
                                 If zac.Oid IsNot Nothing AndAlso mius.GetUsedOut(cou) = zac.Oid Then
                                     mius.SetUsedOut(cou, Nothing)
@@ -471,6 +471,84 @@ Partial Public Class MainPage
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while trying to delete the keyboard: {ex.Message}")
             LoggerHelper.Log.Error($"An error occurred while trying to delete the keyboard: {ex.ToString()}")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Removes the focused rack after confirmation: everything of it leaves the groups, the rack
+    ''' moves to the project's deleted list and its node leaves the tree. The master rack, and a
+    ''' rack whose zones the master uses, are kept.
+    ''' </summary>
+    Private Sub deleteRack()
+        Try
+            Dim rack As tPLANT = Funzioni.ProjMan.get_plant(ComponentTreeList.FocusedValue().PlantId)
+            Dim usedByMaster As Boolean = rack.IsMaster
+            For Each zac In rack.get_all_zacs()
+                Funzioni.CheckUsedDestination(rack.Id, zac.Oid, usedByMaster)
+            Next
+            If usedByMaster Then
+                AlertHelper.Show("Error", "Impossible to remove the selected rack. It's the master rack or in use in master plant.".Localize(), True, False)
+                Return
+            End If
+            If FlyoutMessageHelper.Show("Delete rack".Localize(), "Do you really want to remove the selected rack?".Localize(), FlyoutMessageHelper.FlyoutMessageType.YesNo) = DialogResult.Yes Then
+                ' Members are the rack's Oids ("<id>:..."), its name and "<name>/..." entries.
+                For Each grp In Funzioni.ProjMan.get_user_groups()
+                    grp.get_members().RemoveAll(Function(m) m.StartsWith(rack.Id & ":") OrElse m = rack.GetName OrElse m.StartsWith(rack.GetName & "/"))
+                Next
+                Funzioni.ProjMan.remove_plant(rack)
+                Funzioni.ProjMan.add_deleted_plant(rack)
+                updatALLGroup()
+                LoggerHelper.Log.Information("Remove rack :" & rack.GetName)
+                ComponentTreeList.TreeList.Nodes.Remove(ComponentTreeList.TreeList.FocusedNode)
+            End If
+        Catch ex As Exception
+            FlyoutMessageHelper.Show("Error", $"An error occurred while trying to delete the rack: {ex.Message}")
+            LoggerHelper.Log.Error($"An error occurred while trying to delete the rack: {ex.ToString()}")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Removes the focused MX8 with its modules after confirmation. New units are numbered from the
+    ''' unit count, so only the last one may go, and only when none of its zones is in use. The unit
+    ''' and its zones leave the general group and the MIU outputs they held are released.
+    ''' </summary>
+    Private Sub deleteMatrix(selNode As FocusedNodeInfo, targetPlant As tPLANT)
+        Try
+            Dim ecu As tECU = targetPlant.lista_ecu.FirstOrDefault(Function(e) e.bus = selNode.Bus)
+            If ecu.bus <> targetPlant.lista_ecu.Last().bus Then
+                AlertHelper.Show("Error", "Impossible to remove the selected module. It's not possible to leave holes in between. Remove starting from the outside.".Localize(), True, False)
+                Return
+            End If
+            For Each zac In ecu.zacs
+                Dim ud As Types.UsedDestinations = Funzioni.CheckUsedDestination(targetPlant.Id, zac.Oid)
+                If ud.isUsed Then
+                    AlertHelper.Show("Error", "Impossible to remove the selected module. It's in use by".Localize() & ": " & ud.get_text(), True, False)
+                    Return
+                End If
+            Next
+            If FlyoutMessageHelper.Show("Delete unit".Localize(), "Do you really want to remove the selected expansion unit?".Localize(), FlyoutMessageHelper.FlyoutMessageType.YesNo) = DialogResult.Yes Then
+                targetPlant.lista_ecu.Remove(ecu)
+                targetPlant.ecu_number = targetPlant.lista_ecu.Count
+                Funzioni.ProjMan.UpdatePlant(targetPlant)
+                RemoveFromAllGroup(targetPlant.GetName & "/ECU_" & ecu.Oid.Split(":")(1))
+                For Each zac In ecu.zacs
+                    RemoveFromAllGroup(zac.Oid)
+                    For Each mius In Funzioni.ProjMan.get_all_mius(targetPlant.Id)
+                        For cou = 0 To 3
+                            If mius.GetUsedOut(cou) = zac.Oid Then
+                                mius.SetUsedOut(cou, Nothing)
+                                mius.used_out_mask = mius.used_out_mask And (Not (1 << cou))
+                                Funzioni.ProjMan.save_miu(targetPlant.Id, mius)
+                            End If
+                        Next
+                    Next
+                Next
+                LoggerHelper.Log.Information("Remove expansion unit :" & ecu.name)
+                ComponentTreeList.TreeList.Nodes.Remove(ComponentTreeList.TreeList.FocusedNode)
+            End If
+        Catch ex As Exception
+            FlyoutMessageHelper.Show("Error", $"An error occurred while trying to delete the expansion unit: {ex.Message}")
+            LoggerHelper.Log.Error($"An error occurred while trying to delete the expansion unit: {ex.ToString()}")
         End Try
     End Sub
     ''' <summary>

@@ -571,7 +571,7 @@ Partial Public Class MainPage
                     Dim proj_info As ProjectInfoModule.tINFO = Funzioni.ProjMan.myAudio.INFO
                     Funzioni.ProjMan.update_project(proj_info)
                     Dim destRoot As String = SettingsManager.getDEFAULT_STORE_PATH()
-                    Dim myPlantList As List(Of plant.tPLANT) = Funzioni.ProjMan.plant_list
+                    Dim myPlantList As List(Of plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
                     If myPlantList IsNot Nothing Then
                         ' Each plant is read into a local, updated and written back into the list.
                         ' The change then reaches the list whether tPLANT is a value type or a

@@ -80,7 +80,7 @@ Partial Public Class MainPage
     Private Sub DefaultSetting_Click(sender As Object, e As EventArgs) Handles defaultSetting_btn.Click
         ' The popup is built from the project's current default-zone settings. Changes reach
         ' ProjMan only through the SaveClicked handler.
-        Dim omz As New DefaultZac(Funzioni.ProjMan.default_zac_settings, True)
+        Dim omz As New DefaultZac(Funzioni.ProjMan.get_default_zac_settings(), True)
         ' The dialog variable is declared before the handlers so the lambdas can capture it. It is
         ' assigned before ShowDialog, so it is set by the time either event can fire.
         Dim ofd As FlyoutDialog = Nothing
@@ -88,7 +88,7 @@ Partial Public Class MainPage
                                         ' Saving copies the popup's settings back into the project
                                         ' and then closes; discarding just closes and leaves the
                                         ' project unchanged.
-                                        Funzioni.ProjMan.default_zac_settings = omz.getSettings()
+                                        Funzioni.ProjMan.set_default_zac_settings(omz.getSettings())
                                         ofd.Close()
                                     End Sub
         AddHandler omz.DiscardClicked, Sub()

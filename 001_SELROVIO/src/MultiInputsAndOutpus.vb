@@ -156,9 +156,9 @@ Public Class MultiInputsAndOutpus
                 meMIU.out_4)
         ' Project type 0 shows the MIU image. Type 1 hides the picture's layout item. Any other
         ' value leaves an empty, visible picture.
-        If ProjMan.project_info.projectType = 0 Then
+        If ProjMan.get_project_info().projectType = 0 Then
             MIUPicture.Image = My.Resources.GlobalResources.MIU_130
-        ElseIf ProjMan.project_info.projectType = 1 Then
+        ElseIf ProjMan.get_project_info().projectType = 1 Then
             MIUPicture.Image = Nothing
             LayoutControlItem3.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
         End If
@@ -640,7 +640,7 @@ Public Class MultiInputsAndOutpus
             LayoutControlGroupInputs.Add(_OutputItem)
 
             ' Under the strict alarm standard the alarm-message checkbox is locked on every row.
-            If ProjMan.project_info.strictEN54 Then
+            If ProjMan.get_project_info().strictEN54 Then
                 SingleInput.meGeneralSettingInput.ckAlarmMessage.Enabled = False
 
             End If
@@ -787,7 +787,7 @@ Public Class MultiInputsAndOutpus
     Private Function checkPriority(meGPI As gpiconf) As Boolean
         Dim ret As Boolean
         With meGPI
-            If ProjMan.project_info.strictEN54 Then
+            If ProjMan.get_project_info().strictEN54 Then
                 If .exPack.isALARM And .exPack.priority >= ProjMan.GetMinAlarmPriority(_plant.id, New tZAC, meMIU) Then
                     AlertHelper.Show("Error", TranslationExtensions.Localize("The priority must be") & " < " & ProjMan.GetMinAlarmPriority(_plant.id, New tZAC, meMIU).ToString, True, False)
                     ret = False
@@ -933,9 +933,9 @@ Public Class MultiInputsAndOutpus
 
         ' Scans the SLU MIUs and each ECU's MIUs for the same bus. When several match, the last
         ' one provides used_out_mask.
-        Dim miuList As List(Of tMIU) = _plant.slu.mius
+        Dim miuList As List(Of tMIU) = _plant.get_slu().get_mius()
         For Each ecu As tECU In _plant.lista_ecu
-            miuList.AddRange(ecu.mius)
+            miuList.AddRange(ecu.get_mius())
         Next
         For Each miu As tMIU In miuList
             If String.Compare(miu.bus, meMIU.bus) = 0 Then
@@ -1173,7 +1173,7 @@ Public Class MultiInputsAndOutpus
         ' For each GPI: a copy of the source GPI when it has an exPack name, else a copy of the
         ' row's current GPI when that has a name, else the row's GPI as returned. The result is an
         ' Object assigned back late-bound.
-        Dim UD = Function(idx As Integer, srcGpi) As Object
+        Dim UD = Function(idx As Integer, srcGpi As Object) As Object
                      Dim gpi = inputControls(idx).getGPI()
                      If srcGpi?.exPack?.name IsNot Nothing Then
                          Return ComponentComparer.CopyGpi(srcGpi)

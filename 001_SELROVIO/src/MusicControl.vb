@@ -39,10 +39,10 @@ Public Class MusicControl
         Localize()
         ' Only these two project types change the picture; any other type keeps the designer's
         ' empty picture.
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.MCS_LDA_BL_SX Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.MCS_LDA_BL_SX Then
 
             musicModulePicture.Image = My.Resources.GlobalResources.MCM2_AN_130
-        ElseIf ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.MCS_LDA_LP Then
+        ElseIf ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.MCS_LDA_LP Then
             musicModulePicture.Image = Nothing
             LayoutControlItem3.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
         End If

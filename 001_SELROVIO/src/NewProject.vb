@@ -205,7 +205,7 @@ Public Class NewProject
         PROJNAME.Text = meProj.projname
         ' The stored password is decrypted for display; every save path encrypts it again with
         ' encPWD.
-        PROJPWD.Text = Funzioni.decPWD(meProj.pwd)
+        PROJPWD.Text = Funzioni.decPWD(meProj.Password)
 
         PopulateMasterCombobox()
 
@@ -360,7 +360,7 @@ Public Class NewProject
     ''' </summary>
     Public Sub PopulateMasterCombobox()
         MasterRackCombo.Properties.Items.Clear()
-        Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.plant_list
+        Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
         If plantList IsNot Nothing Then
             For i As Integer = 0 To plantList.Count - 1
                 MasterRackCombo.Properties.Items.Add(plantList(i).GetName)
@@ -420,16 +420,16 @@ Public Class NewProject
     ''' </summary>
     Private Sub btnApplyPWD_Click(sender As Object, e As EventArgs) Handles btnApplyPWD.Click
         If Funzioni.ValidatePWD(PROJPWD.Text, 5) Then
-            meProj.pwd = Funzioni.encPWD(PROJPWD.Text)
-            Funzioni.ProjMan.project_info = meProj
-            Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.plant_list
+            meProj.Password = Funzioni.encPWD(PROJPWD.Text)
+            Funzioni.ProjMan.set_project_info(meProj)
+            Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
 
             If plantList IsNot Nothing Then
                 For i As Integer = 0 To plantList.Count - 1
                     Dim plant As TORVEREX.plant.tPLANT = plantList(i)
                     If plant.LoggedIn Then
-                        plantInfo = plant.Info()
-                        plantInfo.pwd = Funzioni.encPWD(PROJPWD.Text)
+                        plantInfo = plant.Info
+                        plantInfo.Password = Funzioni.encPWD(PROJPWD.Text)
                         plant.SetInfo(plantInfo)
 
                         plantList(i) = plant
@@ -471,7 +471,7 @@ Public Class NewProject
             ' its name still leaves them in meProj.
             meProj.projauth = PROJAUTH.Text
             meProj.projname = PROJNAME.Text
-            meProj.pwd = Funzioni.encPWD(PROJPWD.Text)
+            meProj.Password = Funzioni.encPWD(PROJPWD.Text)
             meProj.projdate = PROJ_DATE.EditValue
             meProj.clientdata = CLIENTDATA.Text
 
@@ -490,7 +490,7 @@ Public Class NewProject
             If meProj.clientinfo = "" Then meProj.clientinfo = "-"
             If meProj.projauth = "" Then meProj.projauth = "-"
             If meProj.projname = "" Then meProj.projname = "New Project"
-            If meProj.pwd = "" Then meProj.pwd = "-"
+            If meProj.Password = "" Then meProj.Password = "-"
             If meProj.clientdata = "" Then meProj.clientdata = "-"
             meProj.strictEN54 = Not ckAccordingToNorm.Checked
             Dim systemTypeProj As String
@@ -514,7 +514,7 @@ Public Class NewProject
             ' May ask the user; if the change is refused, both the combo and meProj keep the
             ' baseline version.
             meProj.FirmwareVersion = ValidateFirmwareChange(FirmwareVersion.EditValue)
-            Funzioni.ProjMan.project_info = meProj
+            Funzioni.ProjMan.set_project_info(meProj)
             RaiseEvent NotifyResult(1)
         Else
             ' The edit path checks only the password and writes only strictEN54, firmware,
@@ -528,9 +528,9 @@ Public Class NewProject
             Dim oldEN54 = meProj.strictEN54
             meProj.strictEN54 = Not ckAccordingToNorm.Checked
             meProj.FirmwareVersion = ValidateFirmwareChange(FirmwareVersion.EditValue)
-            meProj.pwd = Funzioni.encPWD(PROJPWD.Text)
+            meProj.Password = Funzioni.encPWD(PROJPWD.Text)
             meProj.projdate = PROJ_DATE.EditValue
-            Funzioni.ProjMan.project_info = meProj
+            Funzioni.ProjMan.set_project_info(meProj)
 
             If oldEN54 <> Not ckAccordingToNorm.Checked Then
                 RaiseEvent EN54Changed(Not ckAccordingToNorm.Checked)
@@ -541,8 +541,8 @@ Public Class NewProject
         InitialProj = meProj
         ' Copies the saved firmware version onto the plant whose Id is 1, then writes it back into
         ' the list.
-        If Funzioni.ProjMan.plant_list.Count <> 0 Then
-            Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.plant_list
+        If Funzioni.ProjMan.get_plant_list().Count <> 0 Then
+            Dim plantList As List(Of TORVEREX.plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
             Dim rackIndex As Integer = plantList.FindIndex(Function(p) p.Id = 1)
             Dim rack As TORVEREX.plant.tPLANT = plantList(rackIndex)
             Dim rackIntegratedInfo = rack.GetInfo
@@ -620,7 +620,7 @@ Public Class NewProject
             Else
                 meProj.projauth = PROJAUTH.Text
                 meProj.projname = PROJNAME.Text
-                meProj.pwd = Funzioni.encPWD(PROJPWD.Text)
+                meProj.Password = Funzioni.encPWD(PROJPWD.Text)
                 meProj.projdate = PROJ_DATE.EditValue
                 meProj.clientdata = CLIENTDATA.Text
                 meProj.strictEN54 = Not ckAccordingToNorm.Checked
@@ -636,7 +636,7 @@ Public Class NewProject
                 End If
 
                 Return InitialProj.projname <> meProj.projname _
-                      OrElse InitialProj.pwd <> meProj.pwd _
+                      OrElse InitialProj.Password <> meProj.Password _
                       OrElse InitialProj.clientdata <> meProj.clientdata _
                       OrElse InitialProj.projauth <> meProj.projauth _
                       OrElse InitialProj.projdate <> meProj.projdate _

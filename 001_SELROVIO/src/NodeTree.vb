@@ -67,7 +67,7 @@ Public Class NodeTree
             For Each tst In element.tastiere
                 ' In Meta2 projects, KBVVF keypads are listed as slots of the main controller and
                 ' not under the keyboard group.
-                If Funzioni.ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.Meta2 AndAlso tst.type = header.KbdType.KBVVF Then
+                If Funzioni.ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.Meta2 AndAlso tst.type = header.KbdType.KBVVF Then
                     Childs.FirstOrDefault(Function(x) x.TypeComponent = Global.SELROVIO.TypeComponent.EV6Z).Childs.Add(AddKeyboard(tst, element.Id, True))
                 Else
                     ' Find-or-create of one shared "Keyboards" group node. It is made only when
@@ -132,7 +132,7 @@ Public Class NodeTree
                     .Level = TreeNodeLevel.Slot,
                     .Image = CType(NodeTree.findImage(myType), Image),
                     .ParentBus = plantId.ToString,
-                    .Bus = element?.busid,
+                    .Bus = element?.get_busid(),
                     .Name = element?.name,
                     .PlantId = plantId
                 }
@@ -142,7 +142,7 @@ Public Class NodeTree
                 .Level = TreeNodeLevel.Keyboard,
                 .Image = CType(NodeTree.findImage(myType), Image),
                 .ParentBus = plantId.ToString,
-                .Bus = element?.busid,
+                .Bus = element?.get_busid(),
                 .Name = element?.name,
                 .PlantId = plantId
                 }

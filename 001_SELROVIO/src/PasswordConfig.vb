@@ -94,7 +94,7 @@ Public Class PasswordConfig
         Try
             RackTreeList.Nodes.Clear()
 
-            For Each pl In Funzioni.ProjMan.plant_list
+            For Each pl In Funzioni.ProjMan.get_plant_list()
                 RackTreeList.Nodes.Add(pl)
                 RackTreeList.Nodes.LastNode.SetValue(0, pl.Id)
                 RackTreeList.Nodes.LastNode.SetValue(1, pl.GetName)
@@ -102,7 +102,7 @@ Public Class PasswordConfig
                 ' Empty stored passwords get a fallback: projectType 0 shows "0000" for both, and
                 ' any other type shows "2222" and "3333". For example, a rack with pwd2 "" and
                 ' pwd3 "1234" in a type-1 project shows "2222" and "1234".
-                If Funzioni.ProjMan.project_info.projectType = 0 Then
+                If Funzioni.ProjMan.get_project_info().projectType = 0 Then
                     pwd1 = If(String.IsNullOrEmpty(pl.GetPwd2()), "0000", pl.GetPwd2())
                     pwd2 = If(String.IsNullOrEmpty(pl.GetPwd3()), "0000", pl.GetPwd3())
                 Else
@@ -179,14 +179,14 @@ Public Class PasswordConfig
             Funzioni.ProjMan.myAudio.SetDefaultPwd3(TxtPwd2.Text)
             For Each node As DevExpress.XtraTreeList.Nodes.TreeListNode In RackTreeList.Nodes
                 Dim node_id As Integer = Integer.Parse(node.GetValue(0))
-                Dim idx As Integer = Funzioni.ProjMan.plant_list.FindIndex(
+                Dim idx As Integer = Funzioni.ProjMan.get_plant_list().FindIndex(
                     Function(p As TORVEREX.plant.tPLANT) p.Id = node_id)
-                Dim plant = Funzioni.ProjMan.plant_list(idx)
+                Dim plant = Funzioni.ProjMan.get_plant_list()(idx)
                 plant.SetPwd2(node.GetValue(2).ToString)
                 plant.SetPwd3(node.GetValue(3).ToString)
                 ' Stores the plant back at idx so the change lands in the list even if tPLANT is a
                 ' value type.
-                Funzioni.ProjMan.plant_list(idx) = plant
+                Funzioni.ProjMan.get_plant_list()(idx) = plant
             Next
             SetSaved()
         Catch ex As Exception

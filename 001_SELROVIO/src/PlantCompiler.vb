@@ -64,12 +64,12 @@ Public Class PlantCompiler
             ' With several plants, a non-master plant (Id other than 1) with no zones is treated
             ' as an error: the throw goes to the Catch, which logs, raises Done(False) and
             ' rethrows to the caller.
-            If Funzioni.ProjMan.plant_list.Count > 1 Then
+            If Funzioni.ProjMan.get_plant_list.Count > 1 Then
                 If plant.Id <> 1 AndAlso Not Funzioni.ProjMan.ProjectHasZAC(plant.Id) Then
                     RaiseEvent Increase(LogInfo.ProcedureError, "No zones in " & plant.GetName.Localize)
                     Throw New Exception
                 End If
-            ElseIf Funzioni.ProjMan.plant_list.Count = 1 Then
+            ElseIf Funzioni.ProjMan.get_plant_list.Count = 1 Then
                 ' With a single plant, having no zones ends the run quietly: Done(False) is raised
                 ' and no exception reaches the caller.
                 If Not Funzioni.ProjMan.ProjectHasZAC(plant.Id) Then
@@ -99,13 +99,13 @@ Public Class PlantCompiler
 
             ' Each analyze call returns False on failure, and that is turned into an exception so
             ' the shared Catch reports it.
-            If Not compilerSYSTEM.analyzeMANUALMSG(_plant.slu, cod_slu) Then
+            If Not compilerSYSTEM.analyzeMANUALMSG(_plant.plant_slu, cod_slu) Then
                 Throw New Exception("Error during analyzeMANUALMSG analysis")
             End If
 
             ' Host modules are analyzed in the order zones, MML, MIU, before any ECU, so their
             ' entries come first in the shared tables.
-            If Not compilerSLOT.analyzeZAC(_plant.slu.zacs, cod_slu) Then
+            If Not compilerSLOT.analyzeZAC(_plant.plant_slu.get_zacs(), cod_slu) Then
                 Throw New Exception("Error during ZAC analysis")
             End If
             RaiseEvent Increase(LogInfo.ProcedureDone, "MZA/AB " & "analysis".Localize)
@@ -115,7 +115,7 @@ Public Class PlantCompiler
                 Return
             End If
 
-            If Not compilerSLOT.analyzeMML(_plant.slu.mmls, cod_slu) Then
+            If Not compilerSLOT.analyzeMML(_plant.plant_slu.get_mmls(), cod_slu) Then
                 Throw New Exception("Error during MML analysis")
             End If
             RaiseEvent Increase(LogInfo.ProcedureDone, "MML " & "analysis".Localize)
@@ -124,7 +124,7 @@ Public Class PlantCompiler
                 Return
             End If
 
-            If Not compilerSLOT.analyzeMIU(_plant.slu.mius, cod_slu) Then
+            If Not compilerSLOT.analyzeMIU(_plant.plant_slu.get_mius(), cod_slu) Then
                 Throw New Exception("Error during MIU analysis")
             End If
             RaiseEvent Increase(LogInfo.ProcedureDone, "MIU " & "analysis".Localize)
@@ -145,7 +145,7 @@ Public Class PlantCompiler
                     Return
                 End If
 
-                If Not compilerSLOT.analyzeMIU(ecu.mius, cod_slu) Then
+                If Not compilerSLOT.analyzeMIU(ecu.get_mius(), cod_slu) Then
                     Throw New Exception("Error during MIU analysis")
                 End If
                 RaiseEvent Increase(LogInfo.ProcedureDone, "MIU-EV8Z " & "analysis".Localize)
@@ -177,7 +177,7 @@ Public Class PlantCompiler
                 Return
             End If
 
-            If Not compilerSYSTEM.analyzeSLU(_plant.slu, cod_slu) Then
+            If Not compilerSYSTEM.analyzeSLU(_plant.plant_slu, cod_slu) Then
                 Throw New Exception("Error during slu analysis")
             End If
             RaiseEvent Increase(LogInfo.ProcedureDone, "System".Localize & " " & "analysis".Localize)
@@ -188,7 +188,7 @@ Public Class PlantCompiler
 
             ' The address book takes the project-wide entries, together with this plant and
             ' whether it is the master.
-            If Not compilerSYSTEM.analyzeDAB(Funzioni.ProjMan.dab_entries, _plant, _plant.IsMaster) Then
+            If Not compilerSYSTEM.analyzeDAB(Funzioni.ProjMan.get_dab_entries(), _plant, _plant.IsMaster) Then
                 Throw New Exception("Error during DAB analysis")
             End If
             RaiseEvent Increase(LogInfo.ProcedureDone, "Address book".Localize & " " & "analysis".Localize)

@@ -24,7 +24,7 @@ Public Class SelectFimware
         Me._plantId = plantId
 
         ' UX1AND2 projects are offered only 1.3.X and 1.4.X, replacing the designer's list.
-        If ProjMan.project_info.projectType = ProjectInfoModule.ProjectType.UX1AND2 Then
+        If ProjMan.get_project_info().projectType = ProjectInfoModule.ProjectType.UX1AND2 Then
             Me.FirmwareVersion.Properties.Items.Clear()
             Me.FirmwareVersion.Properties.Items.AddRange(New String() {"1.3.X", "1.4.X"})
         End If
@@ -39,7 +39,7 @@ Public Class SelectFimware
 
     Private Sub OK_Click(sender As Object, e As EventArgs) Handles btnOk.Click
 
-        Dim plant_list = ProjMan.plant_list
+        Dim plant_list = ProjMan.get_plant_list()
 
         '// Check if the user is creatine new project
         Dim index As Integer
@@ -50,7 +50,7 @@ Public Class SelectFimware
             Dim inf As New ProjectInfoModule.tINFO
             ProjMan.get_project_info(inf)
             inf.FirmwareVersion = Me.FirmwareVersion.SelectedItem
-            ProjMan.project_info = inf
+            ProjMan.set_project_info(inf)
 
         Else
             index = plant_list.FindIndex(Function(p) p.Id = Me._plantId)

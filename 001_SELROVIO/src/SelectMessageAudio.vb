@@ -815,7 +815,7 @@ ApplyAudioPak:
     ''' ZoneHasInternalMessage2 does the same check with msg_1.
     ''' </summary>
     Public Function ZoneHasInternalMessage1(zoneKey As String) As Boolean
-        If (ProjMan.GetZacByOid(zoneKey).msg_0.msgfile <> Nothing) Then
+        If (ProjMan.GetZacByOid(zoneKey).Message1.msgfile <> Nothing) Then
             Return True
         Else
             Return False
@@ -823,7 +823,7 @@ ApplyAudioPak:
     End Function
 
     Public Function ZoneHasInternalMessage2(zoneKey As String) As Boolean
-        If (ProjMan.GetZacByOid(zoneKey).msg_1.msgfile <> Nothing) Then
+        If (ProjMan.GetZacByOid(zoneKey).Message2.msgfile <> Nothing) Then
             Return True
         Else
             Return False
@@ -890,7 +890,7 @@ ApplyAudioPak:
             ProcessAudioRepoZones(file)
         Next
 
-        Dim groups As GroupUtilities.Group() = ProjMan.user_groups
+        Dim groups As GroupUtilities.Group() = ProjMan.get_user_groups
 
         For Each g As GroupUtilities.Group In groups
             ' A group applies when its fakebus text appears anywhere in Destination.
@@ -944,7 +944,7 @@ ApplyAudioPak:
         Dim ZonePlantList As Dictionary(Of String, Tuple(Of String, String)) = New Dictionary(Of String, Tuple(Of String, String))
 
         ' Process AudioRepoPlant zones to check which zones have the internal audio message
-        For i As Integer = 1 To ProjMan.plant_count
+        For i As Integer = 1 To ProjMan.get_plant_count
             ' If a zone key appears in several plants, the first plant in index order keeps it,
             ' recorded with its index as text.
             Dim updatedZones = ProjMan.UpdatedZones
@@ -1165,7 +1165,7 @@ ApplyAudioPak:
     ''' it skips plants with no updated-zone entry and keys the zones by plant name.
     ''' </summary>
     Private Sub ProcessInternalMessages(messageName As String, ByRef missingZones As List(Of String), ByRef allWithInternalMessage As Boolean)
-        Dim groups As GroupUtilities.Group() = ProjMan.user_groups
+        Dim groups As GroupUtilities.Group() = ProjMan.get_user_groups
 
         For Each g As GroupUtilities.Group In groups
             If Me.Destination.Contains(g.fakebus) Then
@@ -1174,7 +1174,7 @@ ApplyAudioPak:
 
                 Dim updatedZones = ProjMan.UpdatedZones
                 If updatedZones IsNot Nothing Then
-                    For Each plant As plant.tPLANT In ProjMan.plant_list
+                    For Each plant As plant.tPLANT In ProjMan.get_plant_list
                         Dim plantName = plant.GetName
                         If updatedZones.ContainsKey(plantName) Then
                             Dim zonesOfPlant = updatedZones(plantName)

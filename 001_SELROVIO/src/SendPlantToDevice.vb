@@ -55,7 +55,7 @@ Class SendPlantToDevice
                     ' The first four bytes of the reply to command 62 are read as a UInt32 in the
                     ' machine's byte order; this value becomes the plant's UId in
                     ' UpdateXmlProject.
-                    sector = BitConverter.ToUInt32(Funzioni.UsbManager.usb_rx_data, 0)
+                    sector = BitConverter.ToUInt32(Funzioni.UsbManager.get_usb_rx_data(), 0)
                     If sector IsNot Nothing Then
                         Dim plantName As String = String.Empty
                         If Funzioni.ProjMan IsNot Nothing Then
@@ -67,7 +67,7 @@ Class SendPlantToDevice
                             FlyoutMessageHelper.Show("Error", "No plant selected!".Localize(), FlyoutMessageHelper.FlyoutMessageType.Warning)
                             Exit Sub
                         End If
-                        Dim current_plant = Funzioni.ProjMan.plant_list.FirstOrDefault(Function(p) p.GetName = plantName)
+                        Dim current_plant = Funzioni.ProjMan.get_plant_list().FirstOrDefault(Function(p) p.GetName = plantName)
                         ' The ID is saved only when a plant with the selected name is found in
                         ' plant_list; otherwise the download continues without updating the
                         ' project.
@@ -95,7 +95,7 @@ Class SendPlantToDevice
             Dim firmwareVersion = info.FirmwareVersion
             ' The enum is kept as its numeric text, for example "2", and each telemetry call
             ' converts it back with CType so the event shows the enum name.
-            Dim projectTypeStr As String = CInt(ProjectInfoModule.ProjectType)
+            Dim projectTypeStr As String = CInt(info.projectType)
             ' If command 49 does not return 0, success stays True and the SD card step is skipped
             ' entirely, so the tables are still sent.
             If Funzioni.UsbManager.send_to_usb(49, Nothing) = 0 Then
@@ -184,12 +184,12 @@ Class SendPlantToDevice
     ''' the same index, and rewrites the whole project file so the ID persists.
     ''' </summary>
     Private Sub UpdateXmlProject(plantId As Integer, response As Integer)
-        Dim index As Integer = Funzioni.ProjMan.plant_list.FindIndex(Function(p) p.Id = plantId)
-        Dim current_plant As plant.tPLANT = Funzioni.ProjMan.plant_list(index)
+        Dim index As Integer = Funzioni.ProjMan.get_plant_list().FindIndex(Function(p) p.Id = plantId)
+        Dim current_plant As plant.tPLANT = Funzioni.ProjMan.get_plant_list()(index)
         current_plant.SetUId(CUInt(response))
         ' Writing the element back into plant_list is what makes the SetUId change visible in the
         ' list that save_project writes.
-        Funzioni.ProjMan.plant_list(index) = current_plant    'Aggiorna le info nella lista 
+        Funzioni.ProjMan.get_plant_list()(index) = current_plant    'Aggiorna le info nella lista 
         Dim xmlplant As plant.tPLANT = Funzioni.ProjMan.get_plant(plantId) 'qua al momento non mi serve
         Funzioni.ProjMan.save_project(Funzioni.projectFILE.FullName)
     End Sub
@@ -213,7 +213,7 @@ Class SendPlantToDevice
             ' Only the first byte of the reply is examined; its eight bits are copied into a local
             ' BitArray one position at a time.
             If Funzioni.UsbManager.send_to_usb(36, Nothing) = 0 Then ' dai target otteniamo un uint16 le < 256 definiscono le capabilities e quelle > 256 le options
-                Dim options = Funzioni.UsbManager.usb_rx_data(0)
+                Dim options = Funzioni.UsbManager.get_usb_rx_data()(0)
                 Dim bits As BitArray = New BitArray(8, False)
 
                 For b As Integer = 0 To 7
@@ -306,7 +306,7 @@ Class SendPlantToDevice
             ' reading; the outer Using then closes the stream left open by the True flag.
             Using archive As New ZipArchive(zipfs, ZipArchiveMode.Create, True)
 
-                Dim selectedRack As List(Of plant.tPLANT) = Funzioni.ProjMan.plant_list
+                Dim selectedRack As List(Of plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
                 Dim rackData As New List(Of Object)
 
                 For Each rack In selectedRack
@@ -489,7 +489,7 @@ Class SendPlantToDevice
         ' Returns the first four reply bytes as a UInt32 after command 54 succeeds; sendZipFile
         ' compares this with the local archive length.
         If Funzioni.UsbManager.send_to_usb(54, Nothing) = 0 Then
-            res = BitConverter.ToUInt32(Funzioni.UsbManager.usb_rx_data, 0)
+            res = BitConverter.ToUInt32(Funzioni.UsbManager.get_usb_rx_data(), 0)
         End If
 
         Return res
@@ -505,7 +505,7 @@ Class SendPlantToDevice
         ' Same reply handling as the size query, but for command 56; the value is compared with
         ' the local byte sum built in sendZipFile.
         If Funzioni.UsbManager.send_to_usb(56, Nothing) = 0 Then
-            res = BitConverter.ToUInt32(Funzioni.UsbManager.usb_rx_data, 0)
+            res = BitConverter.ToUInt32(Funzioni.UsbManager.get_usb_rx_data(), 0)
         End If
 
         Return res
@@ -522,7 +522,7 @@ Class SendPlantToDevice
             Dim answer As Boolean = True
             Dim outmsg As String = "OK"
 
-            Dim plant_list = Funzioni.ProjMan.plant_list
+            Dim plant_list = Funzioni.ProjMan.get_plant_list()
             Dim plant_to_programm = Funzioni.ProjMan.impianto_da_programmare
 
             Dim where = ""
@@ -623,6 +623,22 @@ Class SendPlantToDevice
     End Function
 
     ''' <summary>
+    ''' Sends one table: with eraseFirst, the table's erase command, then each rowLEN-byte row of data
+    ''' in its own report with the save command. False at the first failed command or on cancellation.
+    ''' </summary>
+    Private Function store_tab(table As LoopCompiler.tBINTABLE, data() As Byte, eraseFirst As Boolean) As Boolean
+        RaiseEvent AddLog(LoggerHelper.Info.Information, table.tabLAB.Localize())
+        If eraseFirst AndAlso Funzioni.UsbManager.send_to_usb(table.cmdERASE, Nothing) <> 0 Then Return False
+        For i As Integer = 0 To data.Length - 1 Step table.rowLEN
+            If DownloadCancellationManager.IsCancellationRequested Then Return False
+            Dim row(Math.Min(table.rowLEN, data.Length - i) - 1) As Byte
+            Array.Copy(data, i, row, 0, row.Length)
+            If Funzioni.UsbManager.send_to_usb_BP(table.cmdSAVE, row) <> 0 Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Returns True only when the selected plant's folder is found and every table named in
     ''' checklist has a .bin file in its bin subfolder; cancellation or a missing plant gives False,
     ''' and an exception gives the default False.
@@ -630,7 +646,7 @@ Class SendPlantToDevice
     Private Function check_files(checklist() As String) As Boolean
         Try
             Dim ans As Boolean = True
-            Dim plant_list = Funzioni.ProjMan.plant_list
+            Dim plant_list = Funzioni.ProjMan.get_plant_list()
             Dim where = ""
             Dim plant_to_programm = Funzioni.ProjMan.impianto_da_programmare
 

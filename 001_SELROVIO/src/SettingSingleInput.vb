@@ -202,7 +202,7 @@ Public Class SettingSingleInput
     ''' reads them back through getEQ.
     ''' </summary>
     Public Sub edit_volume_equalizer(ByVal sndpack As exec_pack.soundPak)
-        EqualizerComboBox.Setup(sndpack.vol, sndpack.bass, sndpack.mid, sndpack.treb, "Equalizer", 15)
+        EqualizerComboBox.Setup(sndpack.Volume, sndpack.bass, sndpack.mid, sndpack.treb, "Equalizer", 15)
     End Sub
 
     ''' <summary>
@@ -300,6 +300,21 @@ Public Class SettingSingleInput
     End Sub
 
     ''' <summary>
+    ''' Reverse of save_state: loads the stored pack of meGPI into the child editors. Ethernet is set
+    ''' before the destination, so the loop rules raised by the destination have the last word.
+    ''' </summary>
+    Private Sub configure_soundpack()
+        Dim snd As exec_pack.soundPak = meGPI.exPack.payload
+        meGeneralSettingInput.InputName = meGPI.exPack.name
+        meGeneralSettingInput.Alarm = meGPI.exPack.isALARM
+        meSelectMessageAudio.Ethernet = meGPI.exPack.isEthernet
+        edit_destination_list()
+        edit_priority_radio()
+        edit_volume_equalizer(snd)
+        edit_playmode(snd.playmode)
+    End Sub
+
+    ''' <summary>
     ''' Starts from the sound pack built by the audio selector, then overwrites the equalizer
     ''' values, the contact address and mask, and the play mode with the current values of the other
     ''' child controls.
@@ -307,7 +322,7 @@ Public Class SettingSingleInput
     Public Function get_sound_pack() As exec_pack.soundPak
         Dim snd As exec_pack.soundPak = meSelectMessageAudio.SoundPak()
         Dim eq = EqualizerComboBox.getEQ()
-        snd.vol = eq.vol
+        snd.Volume = eq.vol
         snd.bass = eq.bass
         snd.mid = eq.mid
         snd.treb = eq.treb
@@ -517,7 +532,7 @@ Public Class SettingSingleInput
         meGPI.exPack.isALARM = meGeneralSettingInput.Alarm
         meGPI.exPack.isEthernet = meSelectMessageAudio.Ethernet
         meGPI.exPack.name = meGeneralSettingInput.InputName
-        Dim is_strict = ProjMan.project_info.strictEN54
+        Dim is_strict = ProjMan.get_project_info().strictEN54
         If meGeneralSettingInput.DefaultDestination = "" Then Return False
 
         meGPI.exPack.destination = meGeneralSettingInput.DefaultDestination.Split("-")(0).Replace(" ", "")

@@ -91,6 +91,8 @@ Public Class SettingSingleKey
         meKEY = cfgK
         loop_configuration = loop_c
         Me._plant = imp
+        ' TypeComponent names its keyboard types as KbdType does; get_key_type reads meKBD.type.
+        meKBD.type = [Enum].Parse(GetType(KbdType), kbdType.ToString)
         ' Priority is shown before any of the panel setup calls below run.
         Priority.Value = meKEY.exPACK.priority
         GeneralSettingInput.SetupKeyboard()
@@ -128,7 +130,7 @@ Public Class SettingSingleKey
 
         ' With strict EN54 the alarm checkbox is always locked: KBVVF and KBVVFP keys are forced
         ' to alarm, all others to not alarm, replacing what the rules above set.
-        If TORVEREX.Funzioni.ProjMan.project_info.strictEN54 Then
+        If TORVEREX.Funzioni.ProjMan.get_project_info().strictEN54 Then
             GeneralSettingInput.ckAlarmMessage.Enabled = False
 
             If Not kbdType = TypeComponent.KBVVF And Not kbdType = TypeComponent.KBVVFP Then
@@ -280,6 +282,16 @@ Public Class SettingSingleKey
         End If
     End Sub
     ''' <summary>
+    ''' Reads the stored key into the general panel: name, alarm flag, destination, and repeat and
+    ''' duration, the fields that checkPACK and getPACK write back.
+    ''' </summary>
+    Private Sub configure_soundpack()
+        GeneralSettingInput.InputName = meKEY.exPACK.name
+        GeneralSettingInput.Alarm = meKEY.exPACK.isALARM
+        edit_destination_list()
+        edit_playmode(meKEY.exPACK.payload.playmode, meKEY.DURATION)
+    End Sub
+    ''' <summary>
     ''' Validates and stores the key with no bus id, so the name passed on a failed check is "Key ."
     ''' followed by KeyId + 1. On success the shared counter Funzioni.totPEID goes up by one; on
     ''' failure only an alert is shown.
@@ -328,7 +340,7 @@ Public Class SettingSingleKey
 
             ' True here means the priority passed the strict check; without strict EN54 the
             ' variable keeps its initial True.
-            If TORVEREX.Funzioni.ProjMan.project_info.strictEN54 Then
+            If TORVEREX.Funzioni.ProjMan.get_project_info().strictEN54 Then
                 IsPriorityWrong = ValidateStrictEN54(result)
             End If
 
@@ -704,6 +716,13 @@ Public Class SettingSingleKey
             End If
         End If
         Return result
+    End Function
+
+    ''' <summary>
+    ''' Key type for the panels' current state on this key's keyboard type.
+    ''' </summary>
+    Private Function get_key_type(isLoop As Boolean) As TORVEREX.header.KeyType
+        Return find_key_type(meKBD.type, isLoop)
     End Function
 
     ''' <summary>

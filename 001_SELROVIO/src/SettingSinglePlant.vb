@@ -106,10 +106,10 @@ Public Class SettingSinglePlant
 
         ' With no rack password, the field shows the decoded project-level password from the audio
         ' INFO record, so a later save stores that password on the rack too.
-        If MeProj.pwd Is Nothing OrElse String.IsNullOrWhiteSpace(MeProj.pwd) Then
-            Me.txtPassword.Text = Funzioni.decPWD(Funzioni.ProjMan.myAudio.INFO.pwd)
+        If MeProj.Password Is Nothing OrElse String.IsNullOrWhiteSpace(MeProj.Password) Then
+            Me.txtPassword.Text = Funzioni.decPWD(Funzioni.ProjMan.myAudio.INFO.Password)
         Else
-            Me.txtPassword.Text = Funzioni.decPWD(MeProj.pwd)                     ' Visualizza la password decodificata
+            Me.txtPassword.Text = Funzioni.decPWD(MeProj.Password)                     ' Visualizza la password decodificata
         End If
 
         Me.TextBoxUser.Text = MeProj.clientUser
@@ -303,7 +303,7 @@ Public Class SettingSinglePlant
     Private Function CheckRackName() As Boolean
         ' Rejects a name already used by another plant. The rack's own Id is excluded, so saving
         ' without renaming passes. The comparison is exact and case-sensitive.
-        If Funzioni.ProjMan.myAudio.plant_list.Any(Function(p) p.GetName = txtName.Text AndAlso p.Id <> plantID) Then
+        If Funzioni.ProjMan.myAudio.PLANT.Any(Function(p) p.GetName = txtName.Text AndAlso p.Id <> plantID) Then
             Return False
         End If
         Return True
@@ -373,8 +373,9 @@ Public Class SettingSinglePlant
                     ' "OldRack/Mic1" becomes "NewRack/Mic1". Members without exactly one slash are
                     ' left untouched.
                     If Not _rackName.Equals(MeProj.projname) Then
-                        For i = 0 To Funzioni.ProjMan.myAudio.GRP.user_groups.Count - 1
-                            Dim mygroup = Funzioni.ProjMan.myAudio.GRP.user_groups(i)
+                        Dim userGroups = Funzioni.ProjMan.myAudio.Groups.get_user_groups()
+                        For i = 0 To userGroups.Count - 1
+                            Dim mygroup = userGroups(i)
                             Dim groupmembers = mygroup.members
                             If groupmembers IsNot Nothing Then
                                 For j = 0 To groupmembers.Count - 1
@@ -387,15 +388,15 @@ Public Class SettingSinglePlant
                                     End If
                                 Next
                                 ' The edited member list is pushed back through update_members,
-                                ' and the group is stored again at the same index in user_groups.
+                                ' and the group is stored again under its address.
                                 mygroup.update_members(groupmembers)
-                                Funzioni.ProjMan.myAudio.GRP.user_groups(i) = mygroup
+                                Funzioni.ProjMan.myAudio.Groups.set_user_group(mygroup)
                             End If
                         Next
                     End If
                     ' The password is stored only in its encoded form, and decPWD reverses it when
                     ' the panel loads.
-                    MeProj.pwd = Funzioni.encPWD(Me.txtPassword.Text)
+                    MeProj.Password = Funzioni.encPWD(Me.txtPassword.Text)
                     MeProj.projdate = CDate(PROJ_DATE.EditValue)
                     ' The embedded audio settings are saved in the same step as the rack info.
                     Me.AudioConfiguration.Save()
@@ -410,8 +411,8 @@ Public Class SettingSinglePlant
                                 MeProj.projname = "New Project"
                             End If
 
-                            If MeProj.pwd = "" Then
-                                MeProj.pwd = "-"
+                            If MeProj.Password = "" Then
+                                MeProj.Password = "-"
                             End If
                         End If
                         Exit Sub
@@ -431,8 +432,8 @@ Public Class SettingSinglePlant
                         MeProj.projname = "New Project"
                     End If
 
-                    If MeProj.pwd = "" Then
-                        MeProj.pwd = "-"
+                    If MeProj.Password = "" Then
+                        MeProj.Password = "-"
                     End If
                 End If
             End If
@@ -440,20 +441,20 @@ Public Class SettingSinglePlant
 
             ' The rack is located by Id in the plant list. If no plant has that Id, FindIndex
             ' gives -1, and the indexer throws into the Catch below.
-            Dim rackIndx = Funzioni.ProjMan.plant_list.FindIndex(Function(p) p.Id = plantID)
-            Dim rack = Funzioni.ProjMan.plant_list(rackIndx)
+            Dim rackIndx = Funzioni.ProjMan.get_plant_list().FindIndex(Function(p) p.Id = plantID)
+            Dim rack = Funzioni.ProjMan.get_plant_list()(rackIndx)
             ' The master flag is copied from the stored rack, because this panel has no editor for
             ' it and would otherwise overwrite it.
             MeProj.IsMaster = rack.IsMaster
             rack.SetInfo(MeProj)
-            Funzioni.ProjMan.plant_list(rackIndx) = rack
+            Funzioni.ProjMan.get_plant_list()(rackIndx) = rack
             If Not txtName.Text.Equals(_rackName) Then
 
 
                 ' Rack folders live at store path\project name\rack name. Both the old and new
                 ' paths are built this way.
-                Dim olddir = SettingsManager.getDEFAULT_STORE_PATH() & "\" & Funzioni.ProjMan.project_info.projname & "\" & _rackName
-                Dim newdir = SettingsManager.getDEFAULT_STORE_PATH() & "\" & Funzioni.ProjMan.project_info.projname & "\" & txtName.Text
+                Dim olddir = SettingsManager.getDEFAULT_STORE_PATH() & "\" & Funzioni.ProjMan.get_project_info().projname & "\" & _rackName
+                Dim newdir = SettingsManager.getDEFAULT_STORE_PATH() & "\" & Funzioni.ProjMan.get_project_info().projname & "\" & txtName.Text
                 If Directory.Exists(newdir) Then Directory.Delete(newdir)
                 If (Directory.Exists(olddir) And Not olddir.Equals(newdir)) Then
                     'if no rack with this name exist we can change folder name
@@ -483,10 +484,10 @@ Public Class SettingSinglePlant
             ' record.
             If rack.Id = 1 Then
                 'master update project firmware version
-                Dim projInfo = Funzioni.ProjMan.project_info
+                Dim projInfo = Funzioni.ProjMan.get_project_info()
                 If rack.GetInfo.FirmwareVersion <> projInfo.FirmwareVersion Then
                     projInfo.FirmwareVersion = rack.GetInfo.FirmwareVersion
-                    Funzioni.ProjMan.project_info = projInfo
+                    Funzioni.ProjMan.set_project_info(projInfo)
                 End If
             End If
             ' Rebuilds the combo from the version just saved, so versions older than it are no
@@ -537,7 +538,7 @@ Public Class SettingSinglePlant
             End If
             If TextBoxSoftware.Text.Trim() <> InitialProj.clientSoftware.Trim() Then
                 Return True
-            ElseIf txtPassword.Text.Trim() <> Funzioni.decPWD(InitialProj.pwd).Trim() Then
+            ElseIf txtPassword.Text.Trim() <> Funzioni.decPWD(InitialProj.Password).Trim() Then
                 Return True
             ElseIf TextBoxPlant.Text.Trim() <> InitialProj.clientPlant.Trim() Then
                 Return True

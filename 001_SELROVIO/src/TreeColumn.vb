@@ -45,4 +45,9 @@ Public Enum TreeColumn
 
     DeleteNode
 
+    ''' <summary>
+    ''' NodeTree's child list
+    ''' </summary>
+    Childs
+
 End Enum

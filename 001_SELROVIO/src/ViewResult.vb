@@ -10,4 +10,6 @@ Public Enum ViewResult
     Cancel
 
     OpenFailed
+
+    Done = Ok
 End Enum

@@ -78,9 +78,9 @@ Partial Public Class ZacControl
 
 		' The amplifier picture appears only in plant projects. Configuration projects hide its
 		' layout cell entirely so the space collapses.
-		If (ProjMan.project_info.projectType = ProjectType.PLANT) Then
+		If (ProjMan.get_project_info().projectType = ProjectType.PLANT) Then
 			ZacPicture.Image = My.Resources.GlobalResources.MZAB_VA
-		ElseIf (ProjMan.project_info.projectType = ProjectType.CONFIGURATION) Then
+		ElseIf (ProjMan.get_project_info().projectType = ProjectType.CONFIGURATION) Then
 			ZacPicture.Image = Nothing
 			LayoutControlItem2.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
 		End If
@@ -126,7 +126,7 @@ Partial Public Class ZacControl
 		' replace them.
 		If zac_settings.line_test_window < 0 Then
 			'300411 non dovrebbe esserci lo 0
-			zac_settings = ProjMan.default_zac_settings
+			zac_settings = ProjMan.get_default_zac_settings()
 		End If
 		' Settings with every monitoring value at zero are treated as never configured and also
 		' fall back to the project defaults.
@@ -135,7 +135,7 @@ Partial Public Class ZacControl
 				zac_settings.line_v = 0 AndAlso
 				zac_settings.delta_v = 0 AndAlso
 				zac_settings.delta_load = 0 Then
-			zac_settings = ProjMan.default_zac_settings
+			zac_settings = ProjMan.get_default_zac_settings()
 		End If
 
 		' Type "A" hides the second-line and auto-volume rows. "V2" keeps the second-line row but
@@ -180,11 +180,11 @@ Partial Public Class ZacControl
 		' Fills the list with the valid ids, then selects the id of the first used address-book
 		' entry whose oid equals this ZAC's Oid. If nothing matches, no id is selected.
 		comboBox.Properties.Items.AddRange(ProjMan.GetValidDabIdList())
-		For Each dabEntry In ProjMan.dab_entries.Where(Function(x) x.isUsed())
-			Dim dest = dabEntry.dest
-			Dim entryId = dabEntry.id
-			If cfgZAC.Oid = dabEntry.oid Then
-				Dim id = dabEntry.id.ToString
+		For Each dabEntry In ProjMan.get_dab_entries().Where(Function(x) x.isUsed())
+			Dim dest = dabEntry.get_dest()
+			Dim entryId = dabEntry.get_id()
+			If cfgZAC.Oid = dabEntry.get_oid() Then
+				Dim id = dabEntry.get_id().ToString
 				comboBox.EditValue = id
 				Exit For
 			End If
@@ -225,16 +225,16 @@ Partial Public Class ZacControl
 		copiedZac.line2_ctrl = source.line2_ctrl
 		copiedZac.aux1 = source.aux1
 		copiedZac.aux2 = source.aux2
-		copiedZac.auxl = source.auxl
+		copiedZac.MusicAuxL = source.MusicAuxL
 		copiedZac.en_mml = source.en_mml
 		copiedZac.abilita_box_mml = source.abilita_box_mml
 		copiedZac.Oid = source.Oid
 		copiedZac.tipo_zac = source.tipo_zac
 		copiedZac.Notes = source.Notes
-		copiedZac.mmsg_0 = source.mmsg_0
-		copiedZac.mmsg_1 = source.mmsg_1
-		copiedZac.msg_0 = source.msg_0
-		copiedZac.msg_1 = source.msg_1
+		copiedZac.MasterMessage1 = source.MasterMessage1
+		copiedZac.MasterMessage2 = source.MasterMessage2
+		copiedZac.Message1 = source.Message1
+		copiedZac.Message2 = source.Message2
 
 		' settings is assigned as it is. No field-by-field copy is made here.
 		copiedZac.settings = source.settings
@@ -242,19 +242,19 @@ Partial Public Class ZacControl
 		' A GPI whose pack has a name is copied with ComponentComparer. Otherwise the value is
 		' read from the matching input control, which must already have been added by
 		' update_buttons. getPack runs before getGPI in this path.
-		If source.gpi_0.exPack.name IsNot Nothing Then
-			copiedZac.setGPI0((ComponentComparer.CopyGpi(source.gpi_0)))
+		If source.ContactInput1.exPack.name IsNot Nothing Then
+			copiedZac.setGPI0((ComponentComparer.CopyGpi(source.ContactInput1)))
 		Else
 			DirectCast(DirectCast(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getPack()
-			copiedZac.gpi_0 = DirectCast(DirectCast(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI
+			copiedZac.ContactInput1 = DirectCast(DirectCast(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI
 
 		End If
 
-		If source.gpi_1.exPack.name IsNot Nothing Then
-			copiedZac.setGPI1(ComponentComparer.CopyGpi(source.gpi_1))
+		If source.ContactInput2.exPack.name IsNot Nothing Then
+			copiedZac.setGPI1(ComponentComparer.CopyGpi(source.ContactInput2))
 		Else
 			DirectCast(DirectCast(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getPack()
-			copiedZac.gpi_1 = DirectCast(DirectCast(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI
+			copiedZac.ContactInput2 = DirectCast(DirectCast(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput).getGPI
 
 		End If
 
@@ -326,7 +326,7 @@ Partial Public Class ZacControl
 				Me.MusicEquilazer.AuxMCM = False
 				Me.MusicEquilazer.Volume.SelectedValue = meZAC.music_vol
 			End If
-			If meZAC.auxl Then
+			If meZAC.MusicAuxL Then
 				Me.MusicEquilazer.Aux1 = False
 				Me.MusicEquilazer.Aux2 = False
 				Me.MusicEquilazer.AuxMCM = True
@@ -347,7 +347,7 @@ Partial Public Class ZacControl
 	Sub SaveMusicAux()
 		meZAC.aux1 = Me.MusicEquilazer.Aux1
 		meZAC.aux2 = Me.MusicEquilazer.Aux2
-		meZAC.auxl = Me.MusicEquilazer.AuxMCM
+		meZAC.MusicAuxL = Me.MusicEquilazer.AuxMCM
 
 		meZAC.music = Me.MusicEquilazer.IsChecked
 		meZAC.music_vol = Me.MusicEquilazer.Volume.SelectedValue
@@ -460,20 +460,20 @@ Partial Public Class ZacControl
 		meZAC.vol = eq.vol
 
 
-		meZAC.gpi_0 = saveGPI(0)
-		meZAC.gpi_1 = saveGPI(1)
+		meZAC.ContactInput1 = saveGPI(0)
+		meZAC.ContactInput2 = saveGPI(1)
 
 		' An enabled input whose priority breaks the rules is reset to its initial GPIOtoZAC
 		' state. Its control is reset to match, so the invalid setting is not stored.
-		If meZAC.gpi_0.ENABLE <> 0 AndAlso Not checkPriority(meZAC.gpi_0) Then
-			meZAC.gpi_0.init_gpi(header.PackType.GPIOtoZAC, False)
+		If meZAC.ContactInput1.ENABLE <> 0 AndAlso Not checkPriority(meZAC.ContactInput1) Then
+			meZAC.ContactInput1.init_gpi(header.PackType.GPIOtoZAC, False)
 			Dim ctrl = DirectCast(DirectCast(LayoutControlGroupInputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
 			ctrl.setGPI()
 			ctrl.getGPI()
 			ctrl.ResetInput()
 		End If
-		If meZAC.gpi_1.ENABLE <> 0 AndAlso Not checkPriority(meZAC.gpi_1) Then
-			meZAC.gpi_1.init_gpi(header.PackType.GPIOtoZAC, False)
+		If meZAC.ContactInput2.ENABLE <> 0 AndAlso Not checkPriority(meZAC.ContactInput2) Then
+			meZAC.ContactInput2.init_gpi(header.PackType.GPIOtoZAC, False)
 			Dim ctrl = DirectCast(DirectCast(LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
 			ctrl.setGPI()
 			ctrl.getGPI()
@@ -497,6 +497,23 @@ Partial Public Class ZacControl
 	End Sub
 
 	''' <summary>
+	''' Stores the address-book number chosen in comboBox as an entry "Oid - name", the form the
+	''' address book gives zones, and removes this zone's entries under other numbers. An empty
+	''' choice leaves the address book as it is, as HasUnsavedChanges treats it as unchanged.
+	''' </summary>
+	Private Sub ProcessAndAddDabEntries()
+		If comboBox.EditValue Is Nothing OrElse comboBox.EditValue.ToString() = "" Then Return
+		Dim selId = CInt(comboBox.EditValue)
+		For Each oldEntry In ProjMan.get_dab_entries().Where(Function(x) x.get_oid() = meZAC.Oid AndAlso x.get_id() <> selId).ToList()
+			ProjMan.remove_dab_entry(oldEntry)
+		Next
+		Dim entry As New Selection.tDABENTRY
+		entry.init(selId)
+		entry.set_dest(meZAC.Oid & " - " & meZAC.name)
+		ProjMan.set_destById(entry)
+	End Sub
+
+	''' <summary>
 	''' Applies only to strict EN54 projects. An alarm input must have a priority below the plant's
 	''' minimum alarm priority. A non-alarm input must be above the maximum non-alarm priority. For
 	''' example, if the minimum alarm priority is 5, an alarm input at 5 fails and one at 4 passes.
@@ -504,7 +521,7 @@ Partial Public Class ZacControl
 	''' </summary>
 	Private Function checkPriority(meGPI As Types.gpiconf) As Boolean
 
-		If ProjMan.project_info.strictEN54 Then
+		If ProjMan.get_project_info().strictEN54 Then
 			If meGPI.exPack.isALARM And meGPI.exPack.priority >= ProjMan.GetMinAlarmPriority(_plantId, meZAC, Nothing) Then
 				AlertHelper.Show("Error", TranslationExtensions.Localize("The priority must be") & " < " & ProjMan.GetMinAlarmPriority(_plantId, meZAC, Nothing).ToString, True, False)
 				Return False
@@ -619,7 +636,7 @@ Partial Public Class ZacControl
 		' output.
 		_contactOutput1 = ssiInput1.ContactOutput
 		' Called only after the item is added, because setupGPI finds the control by position.
-		Me.setupGPI(meZAC.Oid, meZAC.gpi_0, 1, True, False)
+		Me.setupGPI(meZAC.Oid, meZAC.ContactInput1, 1, True, False)
 
 		Dim lciInput2 = New DevExpress.XtraLayout.LayoutControlItem()
 		lciInput2.Name = "layoutControlInput2"
@@ -637,7 +654,7 @@ Partial Public Class ZacControl
 
 		AddHandler ssiInput2.NotifyExpanded, AddressOf OnNotifyExpanded
 		_contactOutput2 = ssiInput2.ContactOutput
-		Me.setupGPI(meZAC.Oid, meZAC.gpi_1, 2, True, False)
+		Me.setupGPI(meZAC.Oid, meZAC.ContactInput2, 2, True, False)
 
 	End Sub
 
@@ -852,7 +869,7 @@ Partial Public Class ZacControl
 
 			tmpZac.aux1 = Me.MusicEquilazer.Aux1
 			tmpZac.aux2 = Me.MusicEquilazer.Aux2
-			tmpZac.auxl = Me.MusicEquilazer.AuxMCM
+			tmpZac.MusicAuxL = Me.MusicEquilazer.AuxMCM
 
 			tmpZac.music = Me.MusicEquilazer.IsChecked
 			tmpZac.music_vol = Me.MusicEquilazer.Volume.SelectedValue
@@ -879,8 +896,8 @@ Partial Public Class ZacControl
 			Dim ssi2 As SettingSingleInput = DirectCast(DirectCast(Me.LayoutControlGroupInputs.Items(1), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
 			ssi2.getPack()
 
-			tmpZac.gpi_0 = ssi1.getGPI
-			tmpZac.gpi_1 = ssi2.getGPI
+			tmpZac.ContactInput1 = ssi1.getGPI
+			tmpZac.ContactInput2 = ssi2.getGPI
 
 			Dim areSame As Boolean = ZacComparer.AreEqual(tmpZac, OrginalZac)
 

@@ -32,8 +32,8 @@ Public Class ZoneHelper
     Public Shared Function GetMMLandZAC(src As ZacModule.ZacZone, plant As plant.tPLANT, slotINT As Integer, ByRef MML As MmlModule.MmlBus) As ZacModule.ZacZone
         Dim zac As New ZacModule.ZacZone
         If CType(src.bus.Split(":")(1), Integer) = 1 Then
-            plant.slu.GetNextMML(MML, slotINT)
-            Return CType(plant.slu.slot(slotINT), ZacModule.ZacZone)
+            plant.plant_slu.GetNextMML(MML, slotINT)
+            Return CType(plant.plant_slu.slot(slotINT), ZacModule.ZacZone)
         Else
             Dim ecu As EcuModule.Ecu = plant.lista_ecu.FirstOrDefault(Function(x) x.bus.Contains(src.bus.Substring(0, src.bus.LastIndexOf(":") + 1)))
             ' An ECU with a blank bus counts as no match: an empty tZAC is returned and MML keeps
@@ -64,31 +64,31 @@ Public Class ZoneHelper
             ' plant other than dest's. Example: src 1:4, dest 2:7 and gpi_0 destination 1:4 give
             ' prefix 1, not 2, so the check runs.
             If src.Oid.Split(":")(0) <> dest.Oid.Split(":")(0) AndAlso (
-                    (src.gpi_0.exPack.destination IsNot Nothing AndAlso src.gpi_0.exPack.destination.Split(":")(0) <> dest.Oid.Split(":")(0)) OrElse
-                    (src.gpi_1.exPack.destination IsNot Nothing AndAlso src.gpi_1.exPack.destination.Split(":")(0) <> dest.Oid.Split(":")(0))
+                    (src.ContactInput1.exPack.destination IsNot Nothing AndAlso src.ContactInput1.exPack.destination.Split(":")(0) <> dest.Oid.Split(":")(0)) OrElse
+                    (src.ContactInput2.exPack.destination IsNot Nothing AndAlso src.ContactInput2.exPack.destination.Split(":")(0) <> dest.Oid.Split(":")(0))
                     ) Then
                 Dim check As Boolean = False
                 Dim groups = Funzioni.GetUserGroupsByPlantId(dest.Oid.Split(":")(0))
                 ' A destination starting with G must be a user-group key of the destination plant.
                 ' For gpi_0 this path also needs ENABLE. A disabled gpi_0 with a group destination
                 ' falls to Else, where any destination other than the source Oid blocks the copy.
-                If src.gpi_0.ENABLE AndAlso src.gpi_0.exPack.destination IsNot Nothing AndAlso src.gpi_0.exPack.destination.StartsWith("G") Then
-                    If Not groups.Any(Function(g) g.key = src.gpi_0.exPack.destination) Then
+                If src.ContactInput1.ENABLE AndAlso src.ContactInput1.exPack.destination IsNot Nothing AndAlso src.ContactInput1.exPack.destination.StartsWith("G") Then
+                    If Not groups.Any(Function(g) g.key = src.ContactInput1.exPack.destination) Then
                         check = True
                     End If
                 Else
                     ' A destination equal to the source Oid is allowed, because it is remapped to
                     ' dest.Oid further down.
-                    If src.gpi_0.exPack.destination IsNot Nothing AndAlso src.Oid <> src.gpi_0.exPack.destination Then
+                    If src.ContactInput1.exPack.destination IsNot Nothing AndAlso src.Oid <> src.ContactInput1.exPack.destination Then
                         check = True
                     End If
                 End If
-                If src.gpi_1.exPack.destination IsNot Nothing AndAlso src.gpi_1.exPack.destination.StartsWith("G") Then
-                    If Not groups.Any(Function(g) g.key = src.gpi_1.exPack.destination) Then
+                If src.ContactInput2.exPack.destination IsNot Nothing AndAlso src.ContactInput2.exPack.destination.StartsWith("G") Then
+                    If Not groups.Any(Function(g) g.key = src.ContactInput2.exPack.destination) Then
                         check = True
                     End If
                 Else
-                    If src.gpi_1.exPack.destination IsNot Nothing AndAlso src.Oid <> src.gpi_1.exPack.destination Then
+                    If src.ContactInput2.exPack.destination IsNot Nothing AndAlso src.Oid <> src.ContactInput2.exPack.destination Then
                         check = True
                     End If
                 End If
@@ -132,17 +132,17 @@ Public Class ZoneHelper
             End If
 
             ' Clone the ZAC GPIs
-            dest.gpi_1 = ComponentComparer.CopyGpi(src.gpi_1)
-            dest.gpi_0 = ComponentComparer.CopyGpi(src.gpi_0)
+            dest.ContactInput2 = ComponentComparer.CopyGpi(src.ContactInput2)
+            dest.ContactInput1 = ComponentComparer.CopyGpi(src.ContactInput1)
 
             ' A GPI that points at its own zone keeps doing so. With src 1:4 and destination 1:4,
             ' dest 2:7 gets destination 2:7.
-            If src.Oid = src.gpi_1.exPack.destination Then
-                dest.gpi_1.exPack.destination = dest.Oid
+            If src.Oid = src.ContactInput2.exPack.destination Then
+                dest.ContactInput2.exPack.destination = dest.Oid
             End If
 
-            If src.Oid = src.gpi_0.exPack.destination Then
-                dest.gpi_0.exPack.destination = dest.Oid
+            If src.Oid = src.ContactInput1.exPack.destination Then
+                dest.ContactInput1.exPack.destination = dest.Oid
             End If
 
 
@@ -193,7 +193,7 @@ Public Class ZoneHelper
 
             ' Clone ZAC amplifier and remaining settings
             dest.amp_ctrl = src.amp_ctrl
-            dest.auxl = src.auxl
+            dest.MusicAuxL = src.MusicAuxL
 
             ' After an MML error the result is False. CopyZoneParameters then skips save_zac,
             ' although dest already holds the copied values.
@@ -204,6 +204,30 @@ Public Class ZoneHelper
             Return False
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' Lists why source's contact inputs cannot be pasted onto destination. CloneZac points an
+    ''' input aimed at the source zone at the destination zone, so each internal message such an
+    ''' enabled input plays (MSG_ZAC_0 or MSG_ZAC_1) must be set there as Message1 or Message2. An
+    ''' empty list lets the copy go on.
+    ''' </summary>
+    Public Shared Function ValidateInternalMessages(source As tZAC, destination As tZAC) As List(Of String)
+        Dim errors As New List(Of String)
+        Dim inputs = {source.ContactInput1, source.ContactInput2}
+        For i = 0 To inputs.Length - 1
+            Dim gpi = inputs(i)
+            If gpi.ENABLE <> header.GPIEN.ENABLED OrElse gpi.exPack.destination <> source.Oid OrElse Not TypeOf gpi.exPack.payload Is exec_pack.soundPak Then Continue For
+            Dim pak As exec_pack.soundPak = gpi.exPack.payload
+            If pak.seq Is Nothing Then Continue For
+            For Each slot In pak.seq
+                Dim msgNumber = If(slot.type = header.AudioType.MSG_ZAC_0, 1, If(slot.type = header.AudioType.MSG_ZAC_1, 2, 0))
+                If msgNumber > 0 AndAlso String.IsNullOrEmpty(If(msgNumber = 1, destination.Message1, destination.Message2).msgfile) Then
+                    errors.Add(String.Format("Contact input {0} plays internal message {1}, which the destination zone does not have".Localize(), i + 1, msgNumber))
+                End If
+            Next
+        Next
+        Return errors
     End Function
 
 End Class

@@ -22,14 +22,14 @@ Public Class PrinPhonebooktHelper
     ''' printing system is ever created for an empty phonebook.
     ''' </summary>
     Public Shared Sub PrintPhonebook()
-        Dim items As List(Of Selection.tDABENTRY) = ProjMan.dab_entries
+        Dim items As List(Of Selection.tDABENTRY) = ProjMan.get_dab_entries()
         If items Is Nothing OrElse items.Count = 0 Then
             AlertHelper.Show("Information", "No phonebook entries to print", True, False)
             Return
         End If
 
         ' Filter only destinations with "-" symbol in format "plant:zone - name"
-        items = items.Where(Function(x) x.dest IsNot Nothing AndAlso x.dest.Contains("-")).ToList()
+        items = items.Where(Function(x) x.get_dest() IsNot Nothing AndAlso x.get_dest().Contains("-")).ToList()
 
         ' Separate items with zones and groups
         Dim zonesData As New List(Of Object)
@@ -37,9 +37,9 @@ Public Class PrinPhonebooktHelper
         For Each item In items
             ' For "3:12 - Hall" this gives "3:12 " and " Hall". Only the text between the first
             ' and second hyphen is kept as the name, so "3:1 - A-B" prints as "A".
-            Dim parts = item.dest.Split("-")
+            Dim parts = item.get_dest().Split("-")
             If parts.Length >= 2 Then
-                Dim number = item.id.ToString()
+                Dim number = item.get_id().ToString()
                 Dim name = parts(1).Trim()
                 ' Only the text before the first colon decides the section. "3:12" yields "3",
                 ' which is parsed below as a rack index, while "G5:..." yields "G5" and goes to
@@ -59,7 +59,7 @@ Public Class PrinPhonebooktHelper
                         ' The parsed number indexes ProjMan.plant directly. A GetName result of
                         ' Nothing falls back to "Unknown", so every zone row has a non-null Rack
                         ' to sort and group on.
-                        rackName = If(ProjMan.plant(rack).GetName, "Unknown")
+                        rackName = If(ProjMan.get_plant(rack).GetName, "Unknown")
                     Else
                         rackName = "Unknown"
                     End If
@@ -207,35 +207,35 @@ Public Class SluHelper
 
         ' Bus equality uses only vol, bass, treb and mid. Any other bus fields are ignored when
         ' deciding whether two units match.
-        If Not AreAudioBusEqual(a.kbd, b.kbd) Then Return False
-        If Not AreAudioBusEqual(a.aux, b.aux) Then Return False
-        If Not AreAudioBusEqual(a.aux2, b.aux2) Then Return False
+        If Not AreAudioBusEqual(a.KeyboardAudio, b.KeyboardAudio) Then Return False
+        If Not AreAudioBusEqual(a.AuxAudio, b.AuxAudio) Then Return False
+        If Not AreAudioBusEqual(a.SecondAuxAudio, b.SecondAuxAudio) Then Return False
 
         ' Compare hasBCK and hasSHR flags
         If a.hasBCK <> b.hasBCK Then Return False
         If a.hasSHR <> b.hasSHR Then Return False
 
         ' Compare GPI
-        If Not ComponentComparer.AreGpiEqual(a.gpi0, b.gpi0) Then Return False
-        If Not ComponentComparer.AreGpiEqual(a.gpi1, b.gpi1) Then Return False
+        If Not ComponentComparer.AreGpiEqual(a.ContactInput1, b.ContactInput1) Then Return False
+        If Not ComponentComparer.AreGpiEqual(a.ContactInput2, b.ContactInput2) Then Return False
 
         ' Compare MMsg
         If Not AreMsgEqual(a.mmsg_zone1, b.mmsg_zone1) Then Return False
         If Not AreMsgEqual(a.mmsg_zone2, b.mmsg_zone2) Then Return False
 
         ' Compare KBDS
-        If Not AreHashtablesEqual(a.KBDS, b.KBDS) Then Return False
+        If Not AreHashtablesEqual(a.Keyboards, b.Keyboards) Then Return False
 
         ' Compare xPOS, yPOS, aux2
         If a.xPOS <> b.xPOS Then Return False
         If a.yPOS <> b.yPOS Then Return False
 
-        If Not AreAudioBusEqual(a.aux2, b.aux2) Then Return False
+        If Not AreAudioBusEqual(a.SecondAuxAudio, b.SecondAuxAudio) Then Return False
 
         ' Compare additional properties
         If a.slu_loop_id <> b.slu_loop_id Then Return False
         If a.terminal_mode <> b.terminal_mode Then Return False
-        If a.c_ver <> b.c_ver Then Return False
+        If a.CountryVersion <> b.CountryVersion Then Return False
         If a.low_power_test_period <> b.low_power_test_period Then Return False
         If a.low_power_test_duration <> b.low_power_test_duration Then Return False
         If a.manual_msg <> b.manual_msg Then Return False
@@ -317,12 +317,12 @@ Public Class ZacComparer
         If Not ComponentComparer.AreStringsEqual(a.name, b.name) Then Return False
 
         ' Compare Msgs
-        If Not ComponentComparer.AreMsgEqual(a.msg_0, b.msg_0) Then Return False
-        If Not ComponentComparer.AreMsgEqual(a.msg_1, b.msg_1) Then Return False
+        If Not ComponentComparer.AreMsgEqual(a.Message1, b.Message1) Then Return False
+        If Not ComponentComparer.AreMsgEqual(a.Message2, b.Message2) Then Return False
 
         ' Compare GPIs
-        If Not ComponentComparer.AreGpiEqual(a.gpi_0, b.gpi_0) Then Return False
-        If Not ComponentComparer.AreGpiEqual(a.gpi_1, b.gpi_1) Then Return False
+        If Not ComponentComparer.AreGpiEqual(a.ContactInput1, b.ContactInput1) Then Return False
+        If Not ComponentComparer.AreGpiEqual(a.ContactInput2, b.ContactInput2) Then Return False
 
         ' Compare audio settings
         If Not ComponentComparer.AreIntegersEqual(a.bass, b.bass) Then Return False
@@ -347,7 +347,7 @@ Public Class ZacComparer
         ' levels above.
         If Not ComponentComparer.AreStringsEqual(a.music_vol, b.music_vol) Then Return False
 
-        If Not ComponentComparer.AreBooleansEqual(a.auxl, b.auxl) Then Return False
+        If Not ComponentComparer.AreBooleansEqual(a.MusicAuxL, b.MusicAuxL) Then Return False
         If Not ComponentComparer.AreBooleansEqual(a.en_mml, b.en_mml) Then Return False
         If Not ComponentComparer.AreBooleansEqual(a.abilita_box_mml, b.abilita_box_mml) Then Return False
 
@@ -360,10 +360,10 @@ Public Class ZacComparer
         If Not ComponentComparer.AreStringsEqual(a.Notes, b.Notes) Then Return False
 
         'compare MMsg
-        If Not ComponentComparer.AreMsgEqual(a.mmsg_0, b.mmsg_0) Then Return False
+        If Not ComponentComparer.AreMsgEqual(a.MasterMessage1, b.MasterMessage1) Then Return False
         ' Both mmsg fields are checked in addition to msg_0 and msg_1, so a difference in either
         ' message pair makes the controllers unequal.
-        If Not ComponentComparer.AreMsgEqual(a.mmsg_1, b.mmsg_1) Then Return False
+        If Not ComponentComparer.AreMsgEqual(a.MasterMessage2, b.MasterMessage2) Then Return False
 
         ' Compare ZacSettings
         If Not ZacSettings.AreZacSettingsEqual(a.settings, b.settings) Then Return False

@@ -12,6 +12,30 @@ Module compilerKBD
         _plant = plant
     End Sub
     '---------------------------------------------------------------
+    Public Function analyzeKBD(coll As List(Of tKBD), bIMP As Byte) As Boolean
+        ' As compilerSLOT.analyzeMIU: one event per enabled key with a destination compiled here,
+        ' then the keypad record. Key events are type 6, numbered from 1 and flagged as keys, the
+        ' form LoopCompiler's LoopBinaryWrite and LoopBinaryNone look for.
+        Dim k_data_bits(1) As Byte
+        Try
+            For Each kb As tKBD In coll
+                Dim k_bid As Byte = convKBD_BUSID(kb.get_bus(), kb.get_id())
+                Dim kKS As List(Of tKey) = kb.get_keys()
+                For i = 0 To kKS.Count - 1
+                    Dim ep = kKS(i).exPACK
+                    If kKS(i).ENABLE = KEYEN.ENABLED AndAlso Not String.IsNullOrEmpty(ep.destination) AndAlso (Not kb.Oid.StartsWith("1") OrElse ep.destination.StartsWith("1") OrElse ep.destination.StartsWith("G")) Then
+                        compileEVENT(bIMP, SOURCE_TYPE.busMNL_AUDIO, k_bid, i + 1, setOPT_EV(ep), setEP_ID(compilePE(ep)), setDT_ID(compileADDR(ep.destination, ep.destination)), k_data_bits, True)
+                    End If
+                Next
+                convKBD(kb)
+            Next
+            Return True
+        Catch ex As Exception
+            TORVEREX.FlyoutMessageHelper.Show("Error", "An error occurred while analyseKbd :." + ex.Message, TORVEREX.FlyoutMessageHelper.FlyoutMessageType.Error)
+            Return False
+        End Try
+    End Function
+    '---------------------------------------------------------------
     Public Sub convKBD(KBD As tKBD)
         ' Each call appends one 32-byte record produced by convK to the shared tableKBD, so the
         ' order in which keypads are passed decides their order in the table.
@@ -84,7 +108,7 @@ Module compilerKBD
         Dim bK(0 To 31) As Byte
         Dim bC(0 To 15) As Byte
 
-        Dim bBUSID As Byte = convKBD_BUSID(k.bus, k.id)
+        Dim bBUSID As Byte = convKBD_BUSID(k.get_bus(), k.get_id())
         Dim bNAME() As Byte = convNAME(k.name)
         Dim bKeyCONF(0 To 2 * k.keys.Count - 1) As Byte
         Dim bKTYPE As Byte

@@ -94,12 +94,12 @@ Public Module compilerLIB
 
     '----------------------------------------------------------
     'INIT TABLE 
-    Public tabSRC As New LoopCompiler.tBINTABLE(lenSRC, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_ADDRESS, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_DID, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_EID, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_SOURCE)
+    Public tabSRC As New LoopCompiler.tBINTABLE(lenSRC, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_ADDRESS, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_DID, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_EID, USB_IO.USB_COMMAND_ID.ASET_SRC_BUS_SOURCE, "eventi")
     ''' <summary>
     ''' The first argument is the row length. So tabADDR rows are 32 bytes, the size convADDR
     ''' produces, and tabSLU rows are lenSLUBRICK bytes.
     ''' </summary>
-    Public tabSLU As New LoopCompiler.tBINTABLE(lenSLUBRICK, USB_IO.USB_COMMAND_ID.ASET_ZAC_ADDRESS, USB_IO.USB_COMMAND_ID.ASET_ZAC_DID, USB_IO.USB_COMMAND_ID.ASET_ZAC_EID)
+    Public tabSLU As New LoopCompiler.tBINTABLE(lenSLUBRICK, USB_IO.USB_COMMAND_ID.ASET_ZAC_ADDRESS, USB_IO.USB_COMMAND_ID.ASET_ZAC_DID, USB_IO.USB_COMMAND_ID.ASET_ZAC_EID, USB_IO.USB_COMMAND_ID.ID_ERR, "sistema")
     Public tabSLOTS As New LoopCompiler.tBINTABLE(lenSLOT, USB_IO.USB_COMMAND_ID.ASET_SLOT_GROUP_MEMBERS, USB_IO.USB_COMMAND_ID.ASET_SLOT_GROUP_TYPE, USB_IO.USB_COMMAND_ID.ASET_SLOT_GROUP_DID, USB_IO.USB_COMMAND_ID.ASET_SLOT_GROUP_MASK, "slot")
     Public tabPE As New LoopCompiler.tBINTABLE(lenPE, USB_IO.USB_COMMAND_ID.ASET_EXEC_PACK_SMODE, USB_IO.USB_COMMAND_ID.ASET_EXEC_PACK_JVAL, USB_IO.USB_COMMAND_ID.ASET_EXEC_PACK_JON, USB_IO.USB_COMMAND_ID.ASET_EXEC_PACK_NEXT, "pacchetti esecutivi")
     Public tabKBD As New LoopCompiler.tBINTABLE(lenKBD, USB_IO.USB_COMMAND_ID.ASET_KBD_FUNCTION, USB_IO.USB_COMMAND_ID.ASET_KBD_LED_QUOTE, USB_IO.USB_COMMAND_ID.ASET_KBD_EXEC_PACK, USB_IO.USB_COMMAND_ID.ASET_KBD_UEXEC_PACK, "tastiere")
@@ -308,7 +308,7 @@ Public Module compilerLIB
         ' Stores treble, mid, bass and volume in that order. Each is narrowed to a signed byte
         ' and stored as its two's complement, so -3 becomes 253. Values outside -128..127 make
         ' CSByte throw.
-        Buffer.BlockCopy(New SByte() {CSByte(myEXPACK.treb), CSByte(myEXPACK.mid), CSByte(myEXPACK.bass), CSByte(myEXPACK.vol)}, 0, seq, 0, 4)
+        Buffer.BlockCopy(New SByte() {CSByte(myEXPACK.treb), CSByte(myEXPACK.mid), CSByte(myEXPACK.bass), CSByte(myEXPACK.Volume)}, 0, seq, 0, 4)
         Return seq
     End Function
     Public Function convEQUALIZER(ByVal a As Types.audioBUS) As Byte()
@@ -585,11 +585,11 @@ Public Module compilerLIB
         Return True
     End Function
     Public Function checkEXIST(ByVal table As List(Of Byte()), ByVal item() As Byte) As Object
-        ' True when Funzioni.TSTeq matches any row. The result is returned boxed as Object,
+        ' True when Funzioni.ArraysEqual matches any row. The result is returned boxed as Object,
         ' and callers compare it with False.
         Dim checkRESULT As Boolean = False
         For Each itm As Byte() In table
-            If Funzioni.TSTeq(itm, item) = True Then
+            If Funzioni.ArraysEqual(itm, item) = True Then
                 checkRESULT = True
                 Exit For
             End If

@@ -120,31 +120,31 @@ Module compilerSLOT
                 ' For V2 amplifiers the suffix _MZV2AUDIO is appended to each non-empty message
                 ' file name before the message IDs and CRCs are computed from msg_0 and msg_1. The
                 ' change is written into the tZAC object passed in.
-                If (Not String.IsNullOrEmpty(z.msg_0.msgfile)) Then
-                    z.msg_0.msgfile += _MZV2AUDIO
+                If (Not String.IsNullOrEmpty(z.Message1.msgfile)) Then
+                    z.Message1.msgfile += _MZV2AUDIO
                 End If
-                If (Not String.IsNullOrEmpty(z.msg_1.msgfile)) Then
-                    z.msg_1.msgfile += _MZV2AUDIO
+                If (Not String.IsNullOrEmpty(z.Message2.msgfile)) Then
+                    z.Message2.msgfile += _MZV2AUDIO
                 End If
             End If
 
 
             'allarme
-            msg00 = convMSGID(z.msg_0, header.AudioType.SYST)
+            msg00 = convMSGID(z.Message1, header.AudioType.SYST)
             'interfonico
-            msg01 = convMSGID(z.msg_1, header.AudioType.MSG)
+            msg01 = convMSGID(z.Message2, header.AudioType.MSG)
             'equalizzatore
             eql = convEQUALIZER(z)
             'zac info
-            zinfo = convZACINFO(z.line_ctrl, z.amp_ctrl, z.auto_vol, z.music, z.msg_0.enable, z.msg_1.enable, z.line2_ctrl, z.en_seconda_linea)
+            zinfo = convZACINFO(z.line_ctrl, z.amp_ctrl, z.auto_vol, z.music, z.Message1.enable, z.Message2.enable, z.line2_ctrl, z.en_seconda_linea)
             'remote auto vol
             remAutoVol = CType(z.auto_vol, Byte)
             'crc della musica
-            crc0 = calculate_crc(z.msg_0, header.RepoType.msg, z.settings.is_mzv2()).bytes
+            crc0 = calculate_crc(z.Message1, header.RepoType.msg, z.settings.IsMzv2()).bytes
             ' Both CRCs use the message repository type and the is_mzv2 flag from the amplifier
             ' settings. They are packed after the equaliser and info bytes, not next to the
             ' message IDs.
-            crc1 = calculate_crc(z.msg_1, header.RepoType.msg, z.settings.is_mzv2()).bytes
+            crc1 = calculate_crc(z.Message2, header.RepoType.msg, z.settings.IsMzv2()).bytes
 
             'parametri custom hardware
             Dim zgpio_ind() As Byte = set_hw_settings(z.settings)
@@ -155,14 +155,14 @@ Module compilerSLOT
             If z.tipo_zac = "AB" OrElse z.tipo_zac = "V2" Then
                 ' AB and V2 amplifiers share the base type 2; every other tipo_zac value gets base
                 ' type 1. The aux music flags are added in the high nibble.
-                ztype = convSlotTypeZAC(True, z.aux1, z.aux2, z.auxl)
+                ztype = convSlotTypeZAC(True, z.aux1, z.aux2, z.MusicAuxL)
             Else
-                ztype = convSlotTypeZAC(False, z.aux1, z.aux2, z.auxl)
+                ztype = convSlotTypeZAC(False, z.aux1, z.aux2, z.MusicAuxL)
             End If
 
 
             'contatto gpi
-            gpi = conv2GPIC(z.gpi_0, z.gpi_1)
+            gpi = conv2GPIC(z.ContactInput1, z.ContactInput2)
 
             'volume rem
 
@@ -379,6 +379,35 @@ Module compilerSLOT
         Return CType(&H4, Byte)
     End Function
 
+
+    ''' <summary>
+    ''' crea array di byte pdu di tipo zac
+    ''' </summary>
+    ''' <param name="coll">collezione oggetti zac</param>
+    ''' <param name="bIMP">byte di importanza allarme</param>
+    ''' <returns>true or false</returns>
+    Public Function analyzeZAC(ByVal coll As List(Of tZAC), ByVal bIMP As Byte) As Boolean
+        ' As analyzeMIU: one event per enabled contact input (numbered 0 and 1, as LoopCompiler
+        ' numbers them) that has a destination compiled here, then the slot descriptor.
+        Dim z_data_bits(1) As Byte
+        Try
+            For Each z As tZAC In coll
+                Dim z_bid As Byte = convZAC_SLU_BUSID(z.bus)
+                Dim gpis() As Types.gpiconf = {z.ContactInput1, z.ContactInput2}
+                For g As Integer = 0 To 1
+                    Dim ep = gpis(g).exPack
+                    If gpis(g).ENABLE = header.GPIEN.ENABLED AndAlso Not String.IsNullOrEmpty(ep.destination) AndAlso (Not z.Oid.StartsWith("1") OrElse ep.destination.StartsWith("1") OrElse ep.destination.StartsWith("G")) Then
+                        compileEVENT(bIMP, SOURCE_TYPE.busZAC_GPI, z_bid, g, setOPT_EV(ep), setEP_ID(compilePE(ep)), setDT_ID(compileADDR(ep.destination, ep.destination)), z_data_bits, False)
+                    End If
+                Next
+                convSLOT(z)
+            Next
+            analyzeZAC = True
+        Catch ex As Exception
+            FlyoutMessageHelper.Show("Error", "An error occurred while analyseZac :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+            analyzeZAC = False
+        End Try
+    End Function
 
     ''' <summary>
     ''' crea array di byte pdu di tipo miu

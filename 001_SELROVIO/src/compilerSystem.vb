@@ -24,7 +24,7 @@ Module compilerSYSTEM
         Try
 
 
-            Dim tempSLU As SluDevice.SluRecord = _plant.slu
+            Dim tempSLU As SluDevice.SluRecord = _plant.plant_slu
             Dim tempZAC As ZacModule.ZacZone = New ZacModule.ZacZone()
             Dim tempSLU2 = New SluDevice.SluRecord()
             Dim tempECU As EcuModule.Ecu = New EcuModule.Ecu()
@@ -41,7 +41,7 @@ Module compilerSYSTEM
             ' _plant.slu.slot, so the enumerated collection is not modified during the loop.
             tempSLU2.slot = tempSLU.slot.Clone()
 
-            For Each tempZAC In _plant.slu.slot.Values.OfType(Of ZacModule.ZacZone)
+            For Each tempZAC In _plant.plant_slu.slot.Values.OfType(Of ZacModule.ZacZone)
                 ' The slot key is the third colon-separated field of bus. For example, bus "0:1:5"
                 ' gives key 5. A bus with fewer than three fields throws, and the outer Catch
                 ' reports it.
@@ -51,25 +51,25 @@ Module compilerSYSTEM
                 ' disabled, only the enable flags are cleared, and the other stored settings stay
                 ' in place.
                 If MZABGPI0Enabled Then
-                    tempSLU.mzonegpi1.ENABLE = 1
-                    tempZAC.mgpi_0 = _mmMZABGPI0
-                    tempZAC.mmsg_0 = _zone0_filemsg
-                    tempZAC.mmsg_0 = _zone0_filemsg
+                    tempSLU.MultiZoneContactInput1.ENABLE = 1
+                    tempZAC.MasterContactInput1 = _mmMZABGPI0
+                    tempZAC.MasterMessage1 = _zone0_filemsg
+                    tempZAC.MasterMessage1 = _zone0_filemsg
                 Else
-                    tempSLU.mzonegpi1.ENABLE = 0
-                    tempZAC.mgpi_0.ENABLE = 0
-                    tempZAC.mmsg_0.enable = False
+                    tempSLU.MultiZoneContactInput1.ENABLE = 0
+                    tempZAC.MasterContactInput1.ENABLE = 0
+                    tempZAC.MasterMessage1.enable = False
                 End If
 
                 If MZABGPI1Enabled Then
-                    tempSLU.mzonegpi2.ENABLE = 1
-                    tempZAC.mgpi_1 = _mmMZABGPI1
-                    tempZAC.mmsg_1 = _zone1_filemsg
-                    tempZAC.mmsg_1 = _zone1_filemsg
+                    tempSLU.MultiZoneContactInput2.ENABLE = 1
+                    tempZAC.MasterContactInput2 = _mmMZABGPI1
+                    tempZAC.MasterMessage2 = _zone1_filemsg
+                    tempZAC.MasterMessage2 = _zone1_filemsg
                 Else
-                    tempSLU.mzonegpi2.ENABLE = 0
-                    tempZAC.mgpi_1.ENABLE = 0
-                    tempZAC.mmsg_1.enable = False
+                    tempSLU.MultiZoneContactInput2.ENABLE = 0
+                    tempZAC.MasterContactInput2.ENABLE = 0
+                    tempZAC.MasterMessage2.enable = False
                 End If
 
                 ' Remove comes before Add so that key i ends up holding the updated ZacModule.ZacZone
@@ -93,25 +93,25 @@ Module compilerSYSTEM
                         Dim j As Integer = CInt(tempZAC.bus.Split(":")(2))
 
                         If MZABGPI0Enabled Then
-                            tempSLU.mzonegpi1.ENABLE = 1
-                            tempZAC.mgpi_0 = _mmMZABGPI0
-                            tempZAC.mmsg_0 = _zone0_filemsg
-                            tempZAC.mmsg_0 = _zone0_filemsg
+                            tempSLU.MultiZoneContactInput1.ENABLE = 1
+                            tempZAC.MasterContactInput1 = _mmMZABGPI0
+                            tempZAC.MasterMessage1 = _zone0_filemsg
+                            tempZAC.MasterMessage1 = _zone0_filemsg
                         Else
-                            tempSLU.mzonegpi1.ENABLE = 0
-                            tempZAC.mgpi_0.ENABLE = 0
-                            tempZAC.mmsg_0.enable = False
+                            tempSLU.MultiZoneContactInput1.ENABLE = 0
+                            tempZAC.MasterContactInput1.ENABLE = 0
+                            tempZAC.MasterMessage1.enable = False
                         End If
 
                         If MZABGPI1Enabled Then
-                            tempSLU.mzonegpi2.ENABLE = 1
-                            tempZAC.mgpi_1 = _mmMZABGPI1
-                            tempZAC.mmsg_1 = _zone1_filemsg
-                            tempZAC.mmsg_1 = _zone1_filemsg
+                            tempSLU.MultiZoneContactInput2.ENABLE = 1
+                            tempZAC.MasterContactInput2 = _mmMZABGPI1
+                            tempZAC.MasterMessage2 = _zone1_filemsg
+                            tempZAC.MasterMessage2 = _zone1_filemsg
                         Else
-                            tempSLU.mzonegpi2.ENABLE = 0
-                            tempZAC.mgpi_1.ENABLE = 0
-                            tempZAC.mmsg_1.enable = False
+                            tempSLU.MultiZoneContactInput2.ENABLE = 0
+                            tempZAC.MasterContactInput2.ENABLE = 0
+                            tempZAC.MasterMessage2.enable = False
                         End If
 
                         tempECU.slot.Remove(j)
@@ -148,7 +148,7 @@ Module compilerSYSTEM
     Function analyzeMANUALMSG(ByVal slu As SluDevice.SluRecord, ByVal bIMP As Byte) As Boolean
 
         Try
-            _compile_manual_msg(slu.mgpi1, slu.mgpi2, slu.mzonegpi1, slu.mzonegpi2, slu.mmsg_zone1,
+            _compile_manual_msg(slu.MultiContactInput1, slu.MultiContactInput2, slu.MultiZoneContactInput1, slu.MultiZoneContactInput2, slu.mmsg_zone1,
                                 slu.mmsg_zone2)
             Return True
         Catch ex As Exception
@@ -267,6 +267,60 @@ Module compilerSYSTEM
     End Function
 
     ''' <summary>
+    ''' Adds one event per enabled contact input of the SLU, as compilerSLOT.analyzeZAC does for a
+    ''' zone, then sets tableSLU to the lenSLU-byte system record, zero after its last field. Bytes
+    ''' 6-9 hold the loop id, most significant byte first, where LoopCompiler.CancellaIdSlu writes it.
+    ''' </summary>
+    Function analyzeSLU(ByVal slu As SluDevice.SluRecord, ByVal bIMP As Byte) As Boolean
+        Try
+            Dim bid As Byte = compilerLIB.convZAC_SLU_BUSID(slu.bus)
+            Dim gpis() As Types.gpiconf = {slu.ContactInput1, slu.ContactInput2}
+            For g As Integer = 0 To 1
+                Dim ep = gpis(g).exPack
+                If gpis(g).ENABLE = header.GPIEN.ENABLED AndAlso Not String.IsNullOrEmpty(ep.destination) AndAlso (Not slu.oid.StartsWith("1") OrElse ep.destination.StartsWith("1") OrElse ep.destination.StartsWith("G")) Then
+                    compilerLIB.compileEVENT(bIMP, compilerLIB.SOURCE_TYPE.busSLU_GPI, bid, g, compilerLIB.setOPT_EV(ep), compilerLIB.setEP_ID(compilerLIB.compilePE(ep)), compilerLIB.setDT_ID(compilerLIB.compileADDR(ep.destination, ep.destination)), New Byte(1) {}, False)
+                End If
+            Next
+
+            Dim loopID As Byte() = BitConverter.GetBytes(slu.slu_loop_id)
+            Array.Reverse(loopID)
+            Dim rec As Byte() = New Byte(compilerLIB.lenSLU - 1) {}
+            Dim ind As Integer = 0
+            compilerLIB.PackBytes(rec, bid, ind)
+            compilerLIB.PackBytes(rec, convSPARE(slu.hasBCK, slu.hasSHR), ind)
+            compilerLIB.PackBytes(rec, compilerLIB.convCRCL(), ind)
+            compilerLIB.PackBytes(rec, loopID, ind)
+            compilerLIB.PackBytes(rec, compilerLIB.convNAME(slu.name), ind)
+            compilerLIB.PackBytes(rec, convTERM(slu.terminal_mode), ind)
+            compilerLIB.PackBytes(rec, CByte(slu.CountryVersion), ind)
+            compilerLIB.PackBytes(rec, convCheckGPI(slu.checkGPI), ind)
+            compilerLIB.PackBytes(rec, convCheckLPSV(slu.LPSmartVolume), ind)
+            compilerLIB.PackBytes(rec, CByte(slu.low_power_test_period), ind)
+            compilerLIB.PackBytes(rec, CByte(slu.low_power_test_duration), ind)
+            compilerLIB.PackBytes(rec, convMANUALMSG(slu.manual_msg), ind)
+            compilerLIB.PackBytes(rec, Funzioni.convNUM(slu.manual_msg_time), ind)
+            ' The input packs must already be in tablePE (events above) for conv2GPIP to find them.
+            compilerLIB.PackBytes(rec, compilerLIB.conv2GPIC(slu.ContactInput1, slu.ContactInput2), ind)
+            compilerLIB.PackBytes(rec, compilerLIB.conv2GPIP(slu.ContactInput1.exPack, slu.ContactInput2.exPack), ind)
+            compilerLIB.PackBytes(rec, compilerLIB.conv2MANUALMSG(slu.MultiContactInput1, slu.MultiContactInput2, slu.MultiZoneContactInput1, slu.MultiZoneContactInput2), ind)
+            compilerLIB.PackBytes(rec, compilerLIB.conv2MSGC(slu.mmsg_zone1.enable, slu.mmsg_zone2.enable), ind)
+            compilerLIB.PackBytes(rec, compilerLIB.convMSGID(slu.mmsg_zone1, header.AudioType.MSG_ZAC), ind)
+            compilerLIB.PackBytes(rec, compilerLIB.convMSGID(slu.mmsg_zone2, header.AudioType.MSG_ZAC), ind)
+            For Each a As Types.audioBUS In {slu.KeyboardAudio, slu.AuxAudio, slu.SecondAuxAudio}
+                compilerLIB.PackBytes(rec, CByte(If(a.en, 1, 0)), ind)
+                compilerLIB.PackBytes(rec, compilerLIB.convEQUALIZER(a), ind)
+            Next
+            compilerLIB.PackBytes(rec, convAUTH(), ind)
+            compilerLIB.PackBytes(rec, convECUS(_plant.lista_ecu), ind)
+            compilerLIB.tableSLU = rec
+            Return True
+        Catch ex As Exception
+            FlyoutMessageHelper.Show("Error", "An error occurred while analyzeSLU :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Appends to compilerLIB.tableDAB a header row, then one row for each id from 1 to 999, giving
     ''' 1000 rows per call without clearing earlier rows. Each row is two xRFUx bytes followed by a
     ''' 2-byte address, or FF FF when the id has no usable entry.
@@ -280,34 +334,34 @@ Module compilerSYSTEM
             For i = 1 To 999
 
                 ' When several used entries share an id, First picks the earliest one in the list.
-                If myDAB.Any(Function(s) s.id = i AndAlso s.isUsed) Then
-                    Dim tmp As Selection.tDABENTRY = myDAB.First(Function(s) s.id = i AndAlso s.isUsed)
+                If myDAB.Any(Function(s) s.get_id() = i AndAlso s.isUsed) Then
+                    Dim tmp As Selection.tDABENTRY = myDAB.First(Function(s) s.get_id() = i AndAlso s.isUsed)
 
                     Dim groups = Funzioni.GetUserGroupsByPlantId(plant.Id)
 
-                    If tmp.oid.StartsWith("G") Then
+                    If tmp.get_oid().StartsWith("G") Then
 
                         ' On a master, oids starting with GL are written as {0, 0, FF, FF}. Other
                         ' group oids must match a key among the plant's user groups, or they get
                         ' the same row.
-                        If isMaster And tmp.oid.StartsWith("GL") Then
+                        If isMaster And tmp.get_oid().StartsWith("GL") Then
                             compilerLIB.tableDAB.Add({0, 0, &HFF, &HFF})
                             Continue For
                         End If
 
-                        If Not groups.Any(Function(g) g.key = tmp.oid) Then
+                        If Not groups.Any(Function(g) g.key = tmp.get_oid()) Then
                             compilerLIB.tableDAB.Add({0, 0, &HFF, &HFF})
                             Continue For
                         End If
 
-                        div = compilerLIB.setDT_ID(compilerLIB.convADDR(tmp.addr, tmp.oid))
+                        div = compilerLIB.setDT_ID(compilerLIB.convADDR(tmp.get_addr(), tmp.get_oid()))
 
                     Else
                         ' A non-group oid gets an address only when its first colon-separated
                         ' field equals plant.Id. For example, oid "7:3" matches a plant whose Id
                         ' is "7".
-                        If plant.Id = tmp.oid.Split(":")(0).ToString() Then
-                            div = compilerLIB.setDT_ID(compilerLIB.convADDR(tmp.addr, tmp.oid))
+                        If plant.Id = tmp.get_oid().Split(":")(0).ToString() Then
+                            div = compilerLIB.setDT_ID(compilerLIB.convADDR(tmp.get_addr(), tmp.get_oid()))
                         Else
                             div = {&HFF, &HFF}
                         End If

@@ -27,6 +27,19 @@ Public Module FlyoutMessageHelper
         OK
         YesAndNot
         YesNoCancel
+        ' Other names: the kinds that only inform show OK; the questions offer Yes and No.
+        [Error] = OK
+        Warning = OK
+        Info = OK
+        Danger = OK
+        Failure = OK
+        Type_Error = OK
+        ERROR_MESSAGE = OK
+        WARNING_MESSAGE = OK
+        Critical = OK
+        YesNo = YesAndNot
+        WARNING_YES_NO_MESSAGE = YesAndNot
+        Question = YesNoCancel
     End Enum
 
     ''' <summary>

@@ -105,7 +105,7 @@ Public Module GroupUtilities
         ''' The member list starts as Nothing on a default Group; init_group or one of its variants
         ''' must run before members are added, listed or cleared.
         ''' </summary>
-        Private members As List(Of String)
+        Public members As List(Of String)
         Dim desc As String
         Dim isLoop As Boolean
         Dim addressBook As String

@@ -103,16 +103,16 @@ Public Module Keyboards
                 exPACK.loadXML(myOpKEY("EXEC_PACK"))
 
                 ' KEYEN is compared with the enum member names that save_xml writes through
-                ' ToString. "ENABLED" gives ENABLED and "DISABLED" gives DISABLED. Any other text,
+                ' NameOf. "ENABLED" gives ENABLED and "DISABLED" gives DISABLED. Any other text,
                 ' or a missing element, falls through to ENABLED at the end.
                 If Not (myOpKEY("KEYEN") Is Nothing) Then
-                    If myOpKEY("KEYEN").InnerText = KEYEN.ENABLED.ToString Then
+                    If myOpKEY("KEYEN").InnerText = NameOf(KEYEN.ENABLED) Then
                         ENABLE = KEYEN.ENABLED
                         Exit Sub
                     End If
                 End If
                 If Not (myOpKEY("KEYEN") Is Nothing) Then
-                    If myOpKEY("KEYEN").InnerText = KEYEN.DISABLED.ToString Then
+                    If myOpKEY("KEYEN").InnerText = NameOf(KEYEN.DISABLED) Then
                         ENABLE = KEYEN.DISABLED
                         Exit Sub
                     End If
@@ -127,7 +127,7 @@ Public Module Keyboards
             writer.WriteEndElement()
 
             writer.WriteStartElement("KEYEN")
-            writer.WriteString(ENABLE.ToString)
+            writer.WriteString(If(ENABLE = KEYEN.DISABLED, NameOf(KEYEN.DISABLED), NameOf(KEYEN.ENABLED)))
             writer.WriteEndElement()
             ' Duration and pack are written only when both the key type and the pack type are set,
             ' which is why load_xml treats both as optional.
@@ -222,7 +222,7 @@ Public Module Keyboards
         ''' Slots in hardware order. Slot i is shown as "Key i+1" and saved as "K"+i. The number of
         ''' slots and the special slots are fixed per model by init_keys.
         ''' </summary>
-        Private keys As List(Of tKey)
+        Public keys As List(Of tKey)
         Private ID As String
 
         ''' <summary>

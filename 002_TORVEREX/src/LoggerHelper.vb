@@ -15,6 +15,10 @@ Public Module LoggerHelper
         SomeErrors
         Done
         Start
+        [Error] = SomeErrors
+        Success = Done
+        Information = Done
+        Warning = Start
     End Enum
 
     Public Sub Setup(projectFolderPath As String)

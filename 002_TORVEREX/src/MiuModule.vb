@@ -40,6 +40,15 @@ Public Module MiuModule
 		Public Oid As String
 		Public Notes As String
 
+		''' <summary>
+		''' Slot of the module in its unit: the third field of bus, so "1:2:3" gives 3.
+		''' </summary>
+		Public ReadOnly Property MiuPos As Integer
+			Get
+				Return CInt(bus.Split(":")(2))
+			End Get
+		End Property
+
 		' Nome personalizzato per le uscite (array di 4 stringhe)
 		Private _OutputNames() As String
 

@@ -6,7 +6,27 @@ Public Module ProjectInfoModule
 
         EV1000
         CEV
+        IMPIANTO
+        APL
+        PLANT
+        CONFIGURATION
+        DAC
+        PAC
+        Desktop
+        DigitalInput
+        DigitalOutput
+        MCS_LDA_BL_SX
+        MCS_LDA_LP
+        UX1AND2
+        UniPLC
+        Meta2
+        ComeliTracking
+        WALLY2
+        ' 0 also means "the project's own type" to UsbHelper.InitUsb; CEV is offered as VAS1000.
         BLUEPRINT = EV1000
+        PT_INDIVIDUAL = EV1000
+        Project = CEV
+        project2 = CEV
 
     End Enum
 
@@ -112,7 +132,7 @@ Public Module ProjectInfoModule
 
 
             writer.WriteStartElement("ProjectType")
-            writer.WriteString(projectType.ToString)
+            writer.WriteString(If(projectType = ProjectType.CEV, NameOf(ProjectType.CEV), If(projectType = ProjectType.EV1000, NameOf(ProjectType.EV1000), projectType.ToString)))
             writer.WriteEndElement()
 
 

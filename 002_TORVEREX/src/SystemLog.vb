@@ -164,7 +164,7 @@ Public Module SystemLog
     ''' </summary>
     Public Structure tLog
 
-        Private type As LogType
+        Public type As LogType
         Private device As String
         ''' <summary>
         ''' Two-byte event code. Index 0 is printed as the low byte and index 1 as the high byte of

@@ -94,9 +94,44 @@ Public Class USB_IO
         ID_CMD_BKP_TEST = 60
         ID_API_LVL3 = 61
         ID_READ_UID = 62
+        ' Table transfers of compilerLIB's tBINTABLE list.
+        ASET_SRC_BUS_ADDRESS = 100
+        ASET_SRC_BUS_DID
+        ASET_SRC_BUS_EID
+        ASET_SRC_BUS_SOURCE
+        ASET_ZAC_ADDRESS
+        ASET_ZAC_DID
+        ASET_ZAC_EID
+        ASET_SLOT_GROUP_MEMBERS
+        ASET_SLOT_GROUP_TYPE
+        ASET_SLOT_GROUP_DID
+        ASET_SLOT_GROUP_MASK
+        ASET_EXEC_PACK_SMODE
+        ASET_EXEC_PACK_JVAL
+        ASET_EXEC_PACK_JON
+        ASET_EXEC_PACK_NEXT
+        ASET_KBD_FUNCTION
+        ASET_KBD_LED_QUOTE
+        ASET_KBD_EXEC_PACK
+        ASET_KBD_UEXEC_PACK
+        ASET_DAB_ADDRESS
+        ASET_DAB_REAL_ID
+        ASET_DAB_MAC_B1
+        ASET_BUS_MASK
+        ASET_BUS_GROUP_ID
+        ASET_BUS_MEMBER
+        ASET_BUS_GROUP_NAME
         ID_ERR = 65535
 
     End Enum
+
+    ''' <summary>
+    ''' The device log: LOG_SIZE 32-byte entries, one read per READ_USB_DATA_FLASH with the entry
+    ''' index; a transfer went through when send_to_usb returns USB_TX_STATE.
+    ''' </summary>
+    Public Const LOG_SIZE As UInt16 = 1024
+    Public Const READ_USB_DATA_FLASH As Short = USB_COMMAND_ID.ID_GET_LOG_PAGE
+    Public Const USB_TX_STATE As USB_LIB.USB_CTL.USB_RX_STATE = USB_LIB.USB_CTL.USB_RX_STATE._EOK
 
     Public Event updateStatus(ByVal stat As Boolean)
 

@@ -36,7 +36,7 @@ Public Module ZacModule
         Dim MasterContactInput2 As Types.gpiconf
         Dim Notes As String
 
-        Private settings As ZacSettings
+        Public settings As ZacSettings
         Public Function get_settings() As ZacSettings
             Return settings
         End Function
@@ -480,11 +480,11 @@ Public Module ZacModule
     ''' a value from get_settings must be changed and then passed back through set_settings.
     ''' </summary>
     Public Structure ZacSettings
-        Private line_test_window As Integer
-        Private line_fail_threshold As Integer
-        Private line_v As Integer
-        Private delta_v As Integer
-        Private delta_load As Integer
+        Public line_test_window As Integer
+        Public line_fail_threshold As Integer
+        Public line_v As Integer
+        Public delta_v As Integer
+        Public delta_load As Integer
 
         ''' <summary>
         ''' Compares four of the five values; line_test_window is not compared, so settings that

@@ -83,7 +83,7 @@ Public Module exec_pack
                 Case header.AudioType.WAVE_ETH
                     Return "AUDIO ETHERNET"
                 Case header.AudioType.MIC
-                    Return header.AudioType.MIC.ToString
+                    Return NameOf(header.AudioType.MIC)
                 Case header.AudioType.ETH
                     Return "ETHERNET"
                 Case header.AudioType.MUSIC

@@ -23,6 +23,21 @@ Public Module header
         DIALER_KEY
         ETH_KEY
         CMD_KEY
+        F
+        A
+        output
+        ALM_LOOP_F0
+        ALM_LOOP_F1
+        ' Other names of the values above: the loop keys (ETH_KEY, CMD_KEY) are the PRELOOP ones.
+        MUSIC = MUSIC_KEY
+        GENERIC = ALARM_KEY
+        NORMAL = MESSAGE_KEY
+        PTT = MIC_KEY
+        Everybody = ALL_KEY
+        Dialer = DIALER_KEY
+        BELL = DIALER_KEY
+        PTT_PRELOOP = ETH_KEY
+        PRELOOP = CMD_KEY
     End Enum
 
 
@@ -35,6 +50,22 @@ Public Module header
         ''' </summary>
         COMBINED_REPO = 99
         REPO_ERROR = 100
+        ' Other names: the SLU repository holds the .slu audio files, the ZAC one the zone messages.
+        SLU_TYPE = SLU_REPO
+        kbd_repo = SLU_REPO
+        repo1 = SLU_REPO
+        PRIMARY = SLU_REPO
+        Source = SLU_REPO
+        FIRMWARE = SLU_REPO
+        AUDIO_REPO = SLU_REPO
+        ZAC_TYPE = ZAC_REPO
+        mml_repo = ZAC_REPO
+        repo2 = ZAC_REPO
+        STOCK = ZAC_REPO
+        Dest = ZAC_REPO
+        MSG = ZAC_REPO
+        SOUND = ZAC_REPO
+        AUDIO = ZAC_REPO
     End Enum
 
     ''' <summary>
@@ -44,24 +75,34 @@ Public Module header
     Public Enum KEYEN
         DISABLED = &H0
         ENABLED = &H1
+        OFF = DISABLED
+        disable = DISABLED
+        [On] = ENABLED
+        enable = ENABLED
     End Enum
 
 
     Public Enum GPIEN
         DISABLED = &H0
         ENABLED = &H1
+        OFF = DISABLED
+        [On] = ENABLED
+        ENABLE = ENABLED
     End Enum
 
 
     Public Enum GPIMODE
         PTT = &H0
         ON_OFF = &H1
+        PULSE = ON_OFF
+        OUTPUT = ON_OFF
     End Enum
 
 
     Public Enum GPITRIG
         FALLING_EDGE = &H0
         RISING_EDGE = &H1
+        HIGH_LEVEL = RISING_EDGE
     End Enum
 
 
@@ -81,6 +122,41 @@ Public Module header
         BM1V2
         BMD2
         BM7V2
+        AP101G
+        BMD110
+        B1C101
+        B1C107
+        IPS100
+        MVF101
+        ENTRANCE_TINY
+        VIDEO
+        DIALER10413
+        DIALER10425
+        DIALER10430
+        ' Other names of the models above, as the device type codes of compilerKBD tell them.
+        BM1_TOUCH = KBD1
+        CMP_ESP32 = KBD1
+        BM_TOUCH = KBD6
+        CMP_ESP32_OLD = KBD6
+        BM2 = KBDD
+        BPT7V2 = KBDD
+        DEVICE_AUDIO = KBDD
+        VVF = KBVVF
+        VVF_EXP = KBVVF
+        VVF_VA = KBVVF
+        ATT = KBVVF
+        VIMAR_SMARTWIFI_RELAY_1 = KBVVF
+        VVFP_EXP = KBVVFP
+        GE = KBVVFP
+        VIMAR_SMARTWIFI_RELAY_2 = KBVVFP
+        TMA_1000 = KBISP1000
+        VIMAR_SMARTWIFI_LIGHT = KBISP1000
+        ATI_1000 = KBATI1000
+        ATI1000R = KBATI1000
+        VIMAR_SMARTWIFI_SHUTTER = KBATI1000
+        VALUE_BTN = BM1V2
+        VALUE_IND = BMD2
+        BM7_TOUCH_V2 = BM7V2
     End Enum
 
 
@@ -88,6 +164,10 @@ Public Module header
         SLU_WAVE
         ZAC_WAVE
         ZAC_MP3
+        NONE = SLU_WAVE
+        SD = SLU_WAVE
+        ZAC = ZAC_WAVE
+        MP3 = ZAC_MP3
     End Enum
 
     Public Enum AudioType
@@ -106,12 +186,60 @@ Public Module header
         CMD_MUSIC
         MANUAL_MSG_ZAC_0
         MANUAL_MSG_ZAC_1
+        ''' <summary>
+        ''' A zone's own message file, looked up in the message repository by convMSGID.
+        ''' </summary>
+        MSG_ZAC
+        SECURTALK_MSG_START
+        SECURTALK_MSG
+        SOUND_MSG
+        CHANGE_VOLUME
+        CMD_MSG_EV6Z
+        MSG_VA_M2
+        BEEP
+        TTS_BEEP
+        UNKNOWN
+        ' Other names of the values above; the loop (CMD_, ETH) ones are what the compilers map them to.
+        no_audio = NONE
+        [Default] = WAVE_FILE
+        WAVE = WAVE_FILE
+        DEFAULT_LOOP = CMD_WAV_FILE
+        AT_CMD_MUSIC = CMD_WAV_FILE
+        GATE_PLAY_WAV_FILE = CMD_WAV_FILE
+        PC_mic = MIC
+        MIC_KEY = MIC
+        MONITOR = MIC
+        Viva_Voce = MIC
+        Microfone = ETH
+        ETH_ZNTD_000 = ETH
+        MIC_LOOP = ETH
+        ViVa_voceLoop = ETH
+        Noise = WAVE_ETH
+        MUSIC_LOOP = CMD_MUSIC
+        Mex1 = MSG_ZAC_0
+        AudioFile = MSG_ZAC_0
+        TEMP_MSG_ZAC_0 = MSG_ZAC_0
+        Mex2 = MSG_ZAC_1
+        LiveMessage = MSG_ZAC_1
+        TEMP_MSG_ZAC_1 = MSG_ZAC_1
+        Mex1Loop = CMD_MSG_ZAC_0
+        AT_MICROFONE = CMD_MSG_ZAC_0
+        Mex2Loop = CMD_MSG_ZAC_1
+        AT_CMD_LIVE = CMD_MSG_ZAC_1
+        MSG = MSG_ZAC
+        SYST = MSG_ZAC
     End Enum
 
 
     Public Enum PackType
         NONE
         SOUND_PACKET
+        AUTO = NONE
+        SOUND = SOUND_PACKET
+        EP_TYPE_SOUNDPACK = SOUND_PACKET
+        GPI = SOUND_PACKET
+        GPIOtoZAC = SOUND_PACKET
+        TYPE_INPUT = SOUND_PACKET
     End Enum
 
 

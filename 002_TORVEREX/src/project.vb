@@ -2,9 +2,9 @@ Imports System.Xml
 
 Public Class project
     Public myAudio As ProjectRepository.ProjectState
-    Dim impianto_da_programmare As String
+    Public impianto_da_programmare As String
 
-    Private SaveAsPath As String
+    Public SaveAsPath As String
     Sub New()
 
     End Sub
