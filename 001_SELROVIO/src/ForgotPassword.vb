@@ -42,7 +42,7 @@ Public Class ForgotPassword
         ' captions follow the current language.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
 
-        info_progetto = Info_progetto
+        Me.info_progetto = Info_progetto
     End Sub
 
     Private Sub OnCultureChanged()

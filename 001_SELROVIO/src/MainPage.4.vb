@@ -96,7 +96,7 @@ Partial Class MainPage
                     ' e.g. "3:5:1" gives 5, producing a member entry such as "<plant name>/ECU_5".
                     Dim members As Int32 = myPlant.lista_ecu.Last().Oid.Split(":")(1)
                     Dim pl As plant.tPLANT = ProjMan.get_plant(maybePlant?.Id)
-                    ecuGroup.add_member(pl.GetName() + "/ECU_" + members)
+                    ecuGroup.add_member(pl.GetName() + "/ECU_" & members)
                 End If
                 ' Update the ECU count
                 Dim updatedPlant As tPLANT = maybePlant.Value

@@ -234,10 +234,10 @@ Partial Public Class MainPage
                 Dim nodeInfo = ComponentTreeList.FocusedValue()
                 Dim myUnlockedPlant As plant.tPLANT = ProjMan.myAudio.FindPlantByPlantId(nodeInfo.PlantId).Value
 
-                ' The list entry is replaced before SetLock runs on myUnlockedPlant, and then the
-                ' tree is given that same variable.
-                ProjMan.get_plant_list()(ProjMan.get_plant_list().FindIndex(Function(x) x.Id = myUnlockedPlant.Id)) = myUnlockedPlant
+                ' The plant is a copy: it is unlocked before it replaces the list entry, and the tree
+                ' is then given that same variable.
                 myUnlockedPlant.SetLock(True)
+                ProjMan.get_plant_list()(ProjMan.get_plant_list().FindIndex(Function(x) x.Id = myUnlockedPlant.Id)) = myUnlockedPlant
                 ComponentTreeList.UpdateLock(myUnlockedPlant)
 
                 Dim plantInfo As New ProjectInfoModule.tINFO

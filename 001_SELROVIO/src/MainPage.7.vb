@@ -443,12 +443,12 @@ Partial Public Class MainPage
     End Function
 
     ''' <summary>
-    ''' The keyboard is looked up by Oid before confirmation. The project, tree and MIU references
+    ''' The keyboard is found by bus id before confirmation. The project, tree and MIU references
     ''' are changed only if the user answers Yes.
     ''' </summary>
     Private Sub deleteKbd(selNode As FocusedNodeInfo, targetPlant As tPLANT)
         Try
-            Dim myKeyboard As tKBD = targetPlant.tastiere.FirstOrDefault(Function(kbd) kbd.Oid = selNode.Oid)
+            Dim myKeyboard As tKBD = targetPlant.tastiere.FirstOrDefault(Function(kbd) kbd.get_busid() = selNode.Bus)
 
             If FlyoutMessageHelper.Show("Delete keyboard".Localize(), "Do you really want to remove the selected keyboard?".Localize(), FlyoutMessageHelper.FlyoutMessageType.YesNo) = DialogResult.Yes Then
                 Funzioni.ProjMan.Remove_kbd_from_project(myKeyboard, selNode.PlantId)

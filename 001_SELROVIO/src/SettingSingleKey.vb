@@ -283,9 +283,11 @@ Public Class SettingSingleKey
     End Sub
     ''' <summary>
     ''' Reads the stored key into the general panel: name, alarm flag, destination, and repeat and
-    ''' duration, the fields that checkPACK and getPACK write back.
+    ''' duration, the fields that checkPACK and getPACK write back. A key as init_keys lays it out
+    ''' has no sequence yet and gets the empty sound pack first, as DeleteKey_AfterUncheck gives.
     ''' </summary>
     Private Sub configure_soundpack()
+        If meKEY.exPACK.payload Is Nothing OrElse meKEY.exPACK.payload.seq Is Nothing Then meKEY.exPACK.init_pack(PackType.SOUND_PACKET, False, meKEY.exPACK.isALARM, True, meKEY.exPACK.name)
         GeneralSettingInput.InputName = meKEY.exPACK.name
         GeneralSettingInput.Alarm = meKEY.exPACK.isALARM
         edit_destination_list()

@@ -1284,7 +1284,7 @@ Public Class ProjectRepository
 
                     ' se cambia il percorso ( se si apre un progetto inizialmente nel project path cart da apirre in projects  torna pathname originale)
 
-                    tmpPath.Substring(0, tmpPath.LastIndexOf("\"))
+                    IO.Path.GetDirectoryName(tmpPath)
 
                     plant.SetPathName(tmpPath & "\" & plant.GetName)
                     ProjMan.UpdatePlant(plant)

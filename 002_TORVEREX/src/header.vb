@@ -210,11 +210,11 @@ Public Module header
         MIC_KEY = MIC
         MONITOR = MIC
         Viva_Voce = MIC
-        Microfone = ETH
+        Microfone = WAVE_ETH
         ETH_ZNTD_000 = ETH
         MIC_LOOP = ETH
         ViVa_voceLoop = ETH
-        Noise = WAVE_ETH
+        Noise = ETH
         MUSIC_LOOP = CMD_MUSIC
         Mex1 = MSG_ZAC_0
         AudioFile = MSG_ZAC_0

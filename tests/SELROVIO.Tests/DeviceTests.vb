@@ -1,25 +1,36 @@
 ''' <summary>
-''' The device stand-in, reached through USB_IO with the commands that the download sends.
+''' What the download and the reboot do when the device answers an error (_EINVAL) or nothing
+''' (TIMEOUT).
 ''' </summary>
 Public Class DeviceTests
 
     <Fact>
-    Public Sub FileWrittenInBlocksReadsBackAsItsLengthAndChecksum()
-        Dim data = Enumerable.Range(0, 200).Select(Function(i) CByte(i * 7 Mod 256)).ToArray()
-        Dim usb = TestDevice.Attach()
-        Assert.Equal(0, CInt(usb.send_to_usb(41, Text.Encoding.ASCII.GetBytes("LOOPPRJ.BLP"))))
-        For offset = 0 To 124 Step 62
-            Assert.Equal(0, CInt(usb.send_to_usb_BP(42, data.Skip(offset).Take(62).ToArray())))
-        Next
-        Dim tail = data.Skip(186).ToArray()
-        usb.send_to_usb_techlab(48, Text.Encoding.ASCII.GetBytes(CStr(62 - tail.Length)))
-        usb.send_to_usb_techlab(42, tail)
+    Public Sub DownloadAndRebootReportTheDevicesErrorAnswers()
+        Dim device = UsbJobs.Attach()
+        Dim main = UsbJobs.NewHall()
 
-        Assert.Equal(0, CInt(usb.send_to_usb(54)))
-        Assert.Equal(200UI, BitConverter.ToUInt32(usb.get_usb_rx_data(), 0))
-        Assert.Equal(0, CInt(usb.send_to_usb(56)))
-        Assert.Equal(CUInt(data.Sum(Function(b) CInt(b))), BitConverter.ToUInt32(usb.get_usb_rx_data(), 0))
-        usb.send_to_usb_techlab(47)
-        usb.Dispose()
+        ' The device refuses the tables (its table store is a file): the archive is written, the
+        ' download fails.
+        File.WriteAllText(Path.Combine(device, "tables"), "")
+        Assert.Equal("Error during USB programming", UsbJobs.Download(main).Last())
+        Assert.True(File.Exists(Path.Combine(device, "sd", "LOOPPRJ.BLP")))
+
+        ' The device refuses the SD card commands: the tables are stored without the archive.
+        File.Delete(Path.Combine(device, "tables"))
+        Directory.Delete(Path.Combine(device, "sd"), True)
+        File.WriteAllText(Path.Combine(device, "sd"), "")
+        Assert.Equal("Successfully programmed!", UsbJobs.Download(main).Last())
+        Assert.True(File.Exists(Path.Combine(device, "tables", CInt(compilerLIB.tabSRC.cmdSAVE) & ".bin")))
+
+        ' The device is unplugged: every command times out.
+        Dim stored = Directory.GetFiles(Path.Combine(device, "tables")).Sum(Function(f) New FileInfo(f).Length)
+        Funzioni.UsbManager.disconnect()
+        Dim log = UsbJobs.Download(main)
+        Assert.Contains("System programming impossible! USB connection error!!!", log)
+        Assert.Equal("Error during USB programming", log.Last())
+        Assert.Equal(stored, Directory.GetFiles(Path.Combine(device, "tables")).Sum(Function(f) New FileInfo(f).Length))
+        Funzioni.UsbManager.disconnect()
+        Assert.Contains(Dialogs.Run(Sub() TestApp.Raise(main, "tbnReboot_Click")), Function(s) s.Contains("Reboot Error - Timeout"))
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
     End Sub
 End Class

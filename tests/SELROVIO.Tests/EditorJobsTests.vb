@@ -1,27 +1,247 @@
+''' <summary>
+''' Editing a node: select it in the tree, change a value in its editor, Apply (btnSaveSettings),
+''' then Save and reopen, and find the value.
+''' </summary>
 Public Class EditorJobsTests
-    Private Shared Function Nodes(tree As DevExpress.XtraTreeList.TreeList) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
-        Dim all As New List(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
-        Dim walk As Action(Of DevExpress.XtraTreeList.Nodes.TreeListNodes) = Sub(ns)
-                                                                                  For Each n In ns
-                                                                                      all.Add(n)
-                                                                                      walk(n.Nodes)
-                                                                                  Next
-                                                                              End Sub
-        walk(tree.Nodes)
-        Return all
-    End Function
 
     <Fact>
-    Public Sub Explore()
-        Dim main = TestApp.Start()
-        TestApp.NewProject(main, "Hall")
-        Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(TestApp.Field(Of ComponentsTreeList)(main, "ComponentTreeList"), "TreeList")
-        For Each n In Nodes(tree)
-            Dim r = CType(tree.GetDataRecordByNode(n), NodeTree)
-            Dim said = Dialogs.Run(Sub() tree.FocusedNode = n)
-            Dim c = TestApp.Field(Of Control)(main, "_currentControl")
-            Console.WriteLine($"{r.Level} {r.TypeComponent} {r.Name} bus={r.Bus} parent={r.ParentBus} -> {If(c Is Nothing, "-", c.GetType().Name)} {String.Join("/", said)}")
-        Next
-        main.Close()
+    Public Sub ProjectPasswordAppliedToAllRacksOpensTheProject()
+        Dim main = StartProject()
+        ' After New project the root shows the firmware picker; selected again it shows the editor.
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Root)
+        Dim editor = Shown(Of NewProject)(main)
+        TestApp.Field(Of Control)(editor, "PROJPWD").Text = "67890"
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(editor, "btnApplyPWD_Click")))
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main, "67890")
+        Assert.Equal("67890", Funzioni.decPWD(Rack().GetInfo.Password))
+        Close(main)
     End Sub
+
+    <Fact>
+    Public Sub FirmwareChosenForTheNewProjectIsKept()
+        Dim main = StartProject()
+        Dim picker = Shown(Of SelectFimware)(main)
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(picker, "FirmwareVersion").SelectedItem = "1.4.X"
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(picker, "OK_Click")))
+        Shown(Of NewProject)(main)
+
+        TestApp.Reopen(main)
+        Assert.Equal("1.4.X", Rack().GetInfo.FirmwareVersion)
+        Assert.Equal("1.4.X", Funzioni.ProjMan.get_project_info().FirmwareVersion)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub RackSettingsAreKeptAndRenameMovesTheFolder()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Dim editor = Shown(Of SettingSinglePlant)(main)
+        For Each f In {"txtName=Stage", "txtAuthor=Ann", "TextBoxUser=Bob", "TextBoxSystem=PA", "TextBoxPlant=North", "txtPassword=54321"}
+            TestApp.Field(Of Control)(editor, f.Split("="c)(0)).Text = f.Split("="c)(1)
+        Next
+        Assert.Empty(Apply(main))
+        Dim hall = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall")
+        Assert.True(Directory.Exists(Path.Combine(hall, "Stage")))
+        Assert.False(Directory.Exists(Path.Combine(hall, "Rack 1")))
+
+        TestApp.Reopen(main)
+        Dim info = Rack().GetInfo
+        Assert.Equal({"Stage", "Ann", "Bob", "PA", "North", "54321"}, {Rack().GetName, info.projauth, info.clientUser, info.clientSystem, info.clientPlant, Funzioni.decPWD(info.Password)})
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub RackEditorRefusesATakenNameAShortPasswordAndAnUnconfirmedFirmware()
+        Dim main = StartProject()
+        Assert.Empty(TestApp.Menu(main, "ToolStripMenuItem5"))
+        TestApp.Focus(main, Function(n) n.Name = "Rack 2")
+        Dim picker = Shown(Of SelectFimware)(main)
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(picker, "FirmwareVersion").SelectedItem = "1.3.X"
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(picker, "OK_Click")))
+        Dim editor = Shown(Of SettingSinglePlant)(main)
+        Dim name = TestApp.Field(Of Control)(editor, "txtName")
+        Dim password = TestApp.Field(Of Control)(editor, "txtPassword")
+
+        name.Text = "Rack 1"
+        Assert.Empty(Apply(main))
+        name.Text = "Stage"
+        password.Text = "123"
+        Assert.Empty(Apply(main))
+        Assert.Equal({"Rack 1", "Rack 2"}, Funzioni.ProjMan.get_plant_list().Select(Function(p) p.GetName))
+        name.Text = "Rack 2"
+        password.Text = "12345"
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(editor, "firmwareVersion").EditValue = "1.4.X"
+        Assert.Contains("firmware version has been changed", Assert.Single(Apply(main, DialogResult.Cancel)))
+        Assert.Equal("1.3.X", Funzioni.ProjMan.get_plant(2).GetInfo.FirmwareVersion)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub AudioMessageIsConvertedForTheSdCardAndTheZone()
+        Dim wav = Path.Combine(TestStore.Create(), "chime.wav")
+        Using w As New BinaryWriter(File.Create(wav))
+            w.Write("RIFF".ToCharArray()) : w.Write(36 + 8000) : w.Write("WAVEfmt ".ToCharArray()) : w.Write(16)
+            w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(8000) : w.Write(CShort(1)) : w.Write(CShort(8))
+            w.Write("data".ToCharArray()) : w.Write(8000)
+            For i = 0 To 7999 : w.Write(CByte(128 + 100 * Math.Sin(i / 4))) : Next
+        End Using
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddMZA"))
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Dim audio = TestApp.Field(Of AudioConfiguration)(Shown(Of SettingSinglePlant)(main), "AudioConfiguration")
+        Dim args As New DevExpress.XtraEditors.Controls.ButtonPressedEventArgs(Nothing)
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(audio, "ADD_FILE_BUT_ButtonClick", args), path:=wav))
+        Dim grid = TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "GridViewFileList")
+        grid.SetRowCellValue(0, "SavedSD", True)
+        grid.SetRowCellValue(0, "ZonesMex1", TestApp.Field(Of DataTable)(audio, "_zoneSourceTable").Rows(0)("ZoneName"))
+        Assert.Contains("recompiled", Assert.Single(Apply(main)))
+
+        TestApp.Reopen(main)
+        Dim conf = XDocument.Load(Rack().AudioPath & "msg_slu.conf").Descendants("Key").Single(Function(k) k.Value = "chime.wav").Parent
+        Assert.Equal("1", conf.Element("AudioLen").Value)
+        ' Converted for the SD card, at 32 kHz.
+        Assert.Equal(32000, BitConverter.ToInt32(File.ReadAllBytes(Rack().AudioPath & conf.Element("Value").Value & ".slu"), 24))
+        Assert.True(Rack().AudioRepo.Single().SavedSD)
+        Assert.Equal("chime.wav", Rack().get_all_zacs().Single().Message1.msgfile)
+        Dim zac = XDocument.Load(Rack().AudioPath & "msg_zac.conf").Descendants("Key").ToDictionary(Function(k) k.Value, Function(k) k.Parent.Element("Value").Value)
+        Assert.Equal({"chime.wav", "chime.wav (MZv2)"}, zac.Keys.OrderBy(Function(k) k))
+        Assert.All(zac.Values, Sub(v) Assert.True(File.Exists(Rack().AudioPath & v & ".zac")))
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub KeyboardRenamedInItsEditorIsKept()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddBM1T"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.KBD1)
+        Dim editor = Shown(Of KeyboardControl)(main)
+        TestApp.Field(Of Control)(TestApp.Field(Of Object)(editor, "KeyboardGeneralSettingsControl"), "KBD_NAME").Text = "Desk"
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        ' The editor puts the keyboard's address after its name.
+        Assert.Equal({"Desk 1"}, Rack().tastiere.Select(Function(k) k.name))
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub BaseMatrixRenamedInItsEditorIsKept()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        TestApp.Field(Of Control)(Shown(Of Ev6zControl)(main), "lblName").Text = "Foyer"
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        Assert.Equal("Foyer", Rack().plant_slu.name)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub ExpansionUnitBackupAmplifierIsKept()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddEV8Z"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
+        Dim spare = TestApp.Field(Of DevExpress.XtraEditors.CheckEdit)(Shown(Of Ev8zControl)(main), "EN_SPARE")
+        Assert.True(spare.Checked)
+        spare.Checked = False
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        Assert.False(Rack().lista_ecu.Single().hasBCK)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub NoteWrittenInTheNotebookIsKept()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddEV8Z"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
+        TestApp.Raise(Shown(Of Ev8zControl)(main), "PictureEdit1_Click")
+        Dim notebook = NoteManager.PopupForm.Controls.OfType(Of NotebookControl)().Single()
+        notebook.NotesText = "check cables"
+        TestApp.Field(Of Button)(notebook, "OKButton").PerformClick()
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        Assert.Equal("check cables", Rack().lista_ecu.Single().Notes)
+        Close(main)
+    End Sub
+
+    <Theory>
+    <InlineData("TsmItemAddMZA", TypeComponent.MZA)>
+    <InlineData("TsmItemAddMZAB", TypeComponent.MZAB)>
+    <InlineData("TsmItemAddMZV2", TypeComponent.MZV2)>
+    Public Sub ZoneRenamedInItsEditorIsKept(item As String, type As TypeComponent)
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Assert.Empty(TestApp.Menu(main, item))
+        TestApp.Focus(main, Function(n) n.TypeComponent = type)
+        TestApp.Field(Of ZacInfo)(Shown(Of ZacControl)(main), "ZacInfo1").Description = "Lobby"
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        Assert.Equal({"Lobby"}, Rack().get_all_zacs().Select(Function(z) z.name))
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub MultiInterfaceOutputChosenInItsEditorIsKept()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddMIU"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MIU)
+        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(Shown(Of MultiInputsAndOutpus)(main), "cklOutput").Items(1).CheckState = CheckState.Checked
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        Assert.Equal(&H2, Funzioni.ProjMan.get_all_mius(1).Single().out_mask)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub MusicModuleRenamedInItsEditorIsKept()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddMZA"))
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddMCM"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MCM)
+        TestApp.Field(Of ZacInfo)(Shown(Of MusicControl)(main), "ZacInfo2").Description = "Radio"
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        Assert.Equal({"Radio"}, Rack().get_all_mmls().Select(Function(m) m.name))
+        Close(main)
+    End Sub
+
+    Private Shared Function StartProject() As MainPage
+        Dim main = TestApp.Start()
+        Assert.Empty(TestApp.NewProject(main, "Hall"))
+        Return main
+    End Function
+
+    ''' <summary>Closes the window without saving again.</summary>
+    Private Shared Sub Close(main As MainPage)
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
+    End Sub
+
+    Private Shared Function Rack() As plant.tPLANT
+        Return Funzioni.ProjMan.get_plant_list().Single()
+    End Function
+
+    ''' <summary>The editor shown in the main area, which must be of type T.</summary>
+    Private Shared Function Shown(Of T As Control)(main As MainPage) As T
+        Return Assert.IsType(Of T)(TestApp.Field(Of Control)(main, "_currentControl"))
+    End Function
+
+    ''' <summary>Apply; returns what the dialogs said.</summary>
+    Private Shared Function Apply(main As MainPage, Optional answer As DialogResult = DialogResult.OK) As List(Of String)
+        Return Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"), answer)
+    End Function
 End Class

@@ -45,4 +45,43 @@ Public Module TestApp
                 Raise(main, "btnSaveSettings_Click")
             End Sub)
     End Function
+
+    ''' <summary>Focuses the first tree node whose record matches, as a click on it does.</summary>
+    Public Function Focus(main As MainPage, match As Func(Of NodeTree, Boolean), Optional answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim t = Field(Of DevExpress.XtraTreeList.TreeList)(Field(Of ComponentsTreeList)(main, "ComponentTreeList"), "TreeList")
+        Dim all As New List(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
+        Dim walk As Action(Of DevExpress.XtraTreeList.Nodes.TreeListNodes) =
+            Sub(ns)
+                For Each n In ns
+                    all.Add(n)
+                    walk(n.Nodes)
+                Next
+            End Sub
+        walk(t.Nodes)
+        Dim node = all.First(Function(n) match(DirectCast(t.GetDataRecordByNode(n), NodeTree)))
+        Return Dialogs.Run(Sub() t.FocusedNode = node, answer)
+    End Function
+
+    ''' <summary>Opens the tree menu on the focused node and clicks the item, which must be offered.</summary>
+    Public Function Menu(main As MainPage, item As String, Optional answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim t = Field(Of ComponentsTreeList)(main, "ComponentTreeList")
+        Return Dialogs.Run(
+            Sub()
+                t.AddChildClicked()
+                Dim it = Field(Of ToolStripItem)(t, item)
+                Assert.True(it.Available, item & " is not offered")
+                it.PerformClick()
+            End Sub, answer)
+    End Function
+
+    ''' <summary>Saves the project (btnSave) and opens it again through Open's login.</summary>
+    Public Sub Reopen(main As MainPage, Optional password As String = "12345")
+        Dialogs.Run(Sub() Raise(main, "btnSave_Click"))
+        Dim blp = Funzioni.projectFILE.FullName
+        Dialogs.Run(Sub() main.OpenBlpFile(blp, Nothing), DialogResult.No)
+        Dim login = Field(Of Login)(main, "_currentControl")
+        Field(Of Control)(login, "PasswordTextBox").Text = password
+        Dim said = Dialogs.Run(Sub() Raise(login, "OK_Click"))
+        Assert.True(said.Count = 0, String.Join(vbLf, said))
+    End Sub
 End Module

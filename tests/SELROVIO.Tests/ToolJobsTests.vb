@@ -1,36 +1,135 @@
+Imports DevExpress.XtraTreeList.Nodes
+
+''' <summary>
+''' The jobs of the Tool menu: groups, address book and its print, report, zone parameter copy and
+''' device passwords, on a project with one rack and two MZA zones (1:1:2 "Zone 1", 1:1:3 "Zone 2").
+''' </summary>
 Public Class ToolJobsTests
+
     <Fact>
-    Public Sub Probe()
+    Public Sub GroupWithATickedZoneIsKeptAfterSaveAndReopen()
+        Dim main = StartHall()
+        Dim page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
+        TestApp.Raise(page, "new_group")
+        Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "GroupTreeList")
+        Dim group = tree.Nodes.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(1)) = "GROUP 1")
+        Dim zones = group.Nodes(0).Nodes(0).Nodes
+        zones.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(2)) = "1:1:3").SetValue(0, True)
+        Apply(main)
+
+        TestApp.Reopen(main)
+        Dim saved = Funzioni.ProjMan.get_user_groups().Single(Function(g) g.name = "GROUP 1")
+        Assert.Equal({"1:1:3"}, saved.get_members())
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub AddressBookEntriesAreKeptAfterSaveAndReopen()
+        Dim main = StartHall()
+        Dim page = Open(Of AddressBookConfig)(main, "tbtnAddressBook_Click")
+        Dialogs.Run(Sub() TestApp.Raise(page, "AutomaticSetBtn_Click"), DialogResult.Yes)
+        TestApp.Raise(page, "AddItemBtn_Click")
+        Dim added = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList").Nodes.LastNode
+        added.SetValue(0, 9)
+        added.SetValue(1, "1:1:2 - Zone 1")
+        Apply(main)
+
+        TestApp.Reopen(main)
+        Assert.Equal({"1=1:1:2 - Zone 1", "2=1:1:3 - Zone 2", "3=G:1:1 - ALL", "9=1:1:2 - Zone 1"},
+                     Funzioni.ProjMan.get_dab_entries().Select(Function(d) d.get_id() & "=" & d.get_dest()))
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub PhonebookPrintListsZonesByRackAndGroups()
+        Dim main = StartHall()
+        Dim page = Open(Of AddressBookConfig)(main, "tbtnAddressBook_Click")
+        Dialogs.Run(Sub() TestApp.Raise(page, "AutomaticSetBtn_Click"), DialogResult.Yes)
+        Apply(main)
+        Dim grids As New List(Of String)
+        Dim pages = 0
+        ' While the modal preview is open: its pages, and the rows of the grids on the host form.
+        Dialogs.Run(Sub() TestApp.Raise(page, "PrintPhonebook_Click"),
+                    fill:=Sub(preview)
+                              pages = preview.Controls(0).Controls.Count
+                              For Each grid In Application.OpenForms.Cast(Of Form).SelectMany(Function(f) f.Controls.OfType(Of DevExpress.XtraGrid.GridControl))
+                                  grids.Add(String.Join(";", CType(grid.DataSource, IEnumerable).Cast(Of Object).Select(Function(r) String.Join("/", r.GetType().GetProperties().Select(Function(p) p.GetValue(r))))))
+                              Next
+                          End Sub)
+        Assert.Equal(1, pages)
+        Assert.Equal({"1/Zone 1/Rack 1;2/Zone 2/Rack 1", "3/ALL"}, grids)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub ReportIsSavedAsPdf()
+        Dim main = StartHall()
+        Dialogs.Run(Sub() TestApp.Raise(main, "tBtnReport_Click"))
+        Dim report = TestApp.Field(Of ReportControl)(main, "_currentControl")
+        Dim pdf = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall.pdf")
+        Dim said = Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"), path:=pdf)
+        Assert.True(said.Count = 0, String.Join(vbLf, said))
+        Assert.Contains("Zone 2", TestApp.Field(Of Control)(report, "RichEditControl").Controls(0).Text)
+        Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(pdf), 0, 4))
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub ZoneParametersAreCopiedToTheTickedZone()
+        Dim main = StartHall()
+        Dim source = Funzioni.ProjMan.GetZacByOid("1:1:2")
+        source.vol = 7
+        source.treb = 3
+        Funzioni.ProjMan.save_zac(1, source)
+        Dim page = Open(Of CommandCopyZoneParameters)(main, "tbtnCopyZone_Click")
+        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(page, "lstSourceZone").SetItemChecked(0, True)
+        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(page, "lstDestinationZone").SetItemChecked(1, True)
+        Dim said = Apply(main)
+        Assert.Contains(said, Function(s) s.Contains("Parameters copied from"))
+
+        Dim copy = Funzioni.ProjMan.GetZacByOid("1:1:3")
+        Assert.Equal({7, 3}, {CInt(copy.vol), CInt(copy.treb)})
+        Assert.Equal("Zone 2", copy.name)
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub DevicePasswordsAreSetAndTheRacksKeepThemAfterSaveAndReopen()
+        Dim main = StartHall()
+        Dim page = Open(Of PasswordConfig)(main, "tbtnPassword_Click")
+        TestApp.Field(Of Control)(page, "TxtPwd1").Text = "1234"
+        TestApp.Field(Of Control)(page, "TxtPwd2").Text = "4321"
+        TestApp.Raise(page, "ApplyAllBtn_Click")
+        Apply(main)
+        Assert.Equal({"1234", "4321"}, {Funzioni.ProjMan.myAudio.GetDefaultPwd2, Funzioni.ProjMan.myAudio.GetDefaultPwd3})
+
+        TestApp.Reopen(main)
+        Dim rack = Funzioni.ProjMan.get_plant_list().Single()
+        Assert.Equal({"1234", "4321"}, {rack.GetPwd2(), rack.GetPwd3()})
+        Close(main)
+    End Sub
+
+    ''' <summary>New project "Hall" with two MZA zones added through the tree.</summary>
+    Private Shared Function StartHall() As MainPage
         Dim main = TestApp.Start()
         TestApp.NewProject(main, "Hall")
-        Dim tree = TestApp.Field(Of ComponentsTreeList)(main, "ComponentTreeList")
-        Dim all As New List(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
-        Dim walk As Action(Of DevExpress.XtraTreeList.Nodes.TreeListNodes) = Sub(ns)
-                                                                                 For Each n In ns
-                                                                                     all.Add(n)
-                                                                                     walk(n.Nodes)
-                                                                                 Next
-                                                                             End Sub
-        walk(tree.TreeList.Nodes)
-        Dim log As New List(Of String)
-        For Each n In all
-            Dim r = CType(tree.TreeList.GetDataRecordByNode(n), NodeTree)
-            log.Add($"{n.Level} {r.Name} {r.TypeComponent} {r.Bus} {r.PlantId}")
-        Next
-        Dim ev6z = all.First(Function(n) CType(tree.TreeList.GetDataRecordByNode(n), NodeTree).TypeComponent = TypeComponent.EV6Z)
-        tree.TreeList.FocusedNode = ev6z
-        Dim item = TestApp.Field(Of ToolStripMenuItem)(tree, "TsmItemAddMZA")
-        Dim said = Dialogs.Run(Sub() main.GetType().GetMethod("AddModulesToTree", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {item, EventArgs.Empty}))
-        log.AddRange(said)
-        For Each kv As DictionaryEntry In Funzioni.ProjMan.UpdatedZones()
-            For Each z In CType(kv.Value, Dictionary(Of String, String))
-                log.Add($"{kv.Key}: {z.Key} = {z.Value}")
-            Next
-        Next
-        log.Add("groups " & String.Join(",", Funzioni.ProjMan.get_user_groups().Select(Function(g) g.name & "/" & g.fakebus & "/" & String.Join(";", g.get_members()))))
-        log.Add("dabs " & String.Join(",", Funzioni.ProjMan.get_dab_entries().Select(Function(d) d.get_id() & "=" & d.get_dest())))
-        log.Add("pwd " & Funzioni.ProjMan.myAudio.GetDefaultPwd2 & " " & Funzioni.ProjMan.myAudio.GetDefaultPwd3)
-        File.WriteAllLines("/tmp/tooltests-probe/log.txt", log)
-        main.Close()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        TestApp.Menu(main, "TsmItemAddMZA")
+        TestApp.Menu(main, "TsmItemAddMZA")
+        Return main
+    End Function
+
+    ''' <summary>Clicks the Tool menu button and returns the page it shows.</summary>
+    Private Shared Function Open(Of T)(main As MainPage, handler As String) As T
+        Dialogs.Run(Sub() TestApp.Raise(main, handler), DialogResult.No)
+        Return TestApp.Field(Of T)(main, "_currentControl")
+    End Function
+
+    Private Shared Function Apply(main As MainPage) As List(Of String)
+        Return Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"))
+    End Function
+
+    Private Shared Sub Close(main As MainPage)
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
     End Sub
 End Class

@@ -1,35 +1,165 @@
+''' <summary>
+''' The Verify and USB jobs of the main window: compile, download to the device stand-in, reboot,
+''' event log.
+''' </summary>
 Public Class UsbJobsTests
+
     <Fact>
-    Public Sub Explore()
-        TestDevice.Attach()
-        Dim main = TestApp.Start()
-        Dim said = TestApp.NewProject(main, "Hall")
-        Console.WriteLine("said: " & String.Join(vbLf, said))
-        Dim treeC = TestApp.Field(Of ComponentsTreeList)(main, "ComponentTreeList")
-        Dim tree = New With {.TreeList = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(treeC, "TreeList")}
-        For Each n In AllNodes(tree.TreeList.Nodes)
-            Dim r = CType(tree.TreeList.GetDataRecordByNode(n), NodeTree)
-            Console.WriteLine(New String(" "c, n.Level * 2) & r.Name & " " & r.TypeComponent.ToString() & " " & r.Bus & " " & r.PlantId)
-        Next
-        Dim ev6z = AllNodes(tree.TreeList.Nodes).First(Function(n) CType(tree.TreeList.GetDataRecordByNode(n), NodeTree).TypeComponent = TypeComponent.EV6Z)
-        tree.TreeList.FocusedNode = ev6z
-        said = Dialogs.Run(Sub() TestApp.Field(Of ToolStripMenuItem)(treeC, "TsmItemAddMZA").PerformClick())
-        Console.WriteLine("said: " & String.Join(vbLf, said))
-        said = Dialogs.Run(Sub() TestApp.Raise(main, "tbtnComp_Click"))
-        Console.WriteLine("said: " & String.Join(vbLf, said))
-        Dim comp = TestApp.Field(Of CompilerProgressControl)(main, "_currentControl")
-        For Each it As ListViewItem In TestApp.Field(Of ListView)(comp, "StatusListView").Items
-            Console.WriteLine("log: " & it.Text)
-        Next
-        Dim rack = Funzioni.ProjMan.get_plant_list()(0)
-        Console.WriteLine(rack.GetPathName)
-        For Each f In Directory.GetFiles(rack.GetPathName.Replace("\", "/"), "*", SearchOption.AllDirectories)
-            Console.WriteLine(f & " " & New FileInfo(f).Length)
-        Next
-        main.Close()
+    Public Sub VerifyCompilesTheRacksZoneKeyboardAndKeyIntoItsTables()
+        Dim main = UsbJobs.NewHall()
+        Assert.Equal("Rack 1 : Successfully compiled!", UsbJobs.Verify(main).Last())
+        Dim slots = UsbJobs.Table(0, "tabSLOTS"), kbd = UsbJobs.Table(0, "tabKBD"), src = UsbJobs.Table(0, "tabSRC")
+        Assert.Equal({32, 32, 16, 32, 32, 204, 4000}, {slots, kbd, src, UsbJobs.Table(0, "tabPE"), UsbJobs.Table(0, "tabADDR"), UsbJobs.Table(0, "tabSLU"), UsbJobs.Table(0, "tabDAB")}.Select(Function(t) t.Length))
+        Assert.Equal("Zone 1    ", UsbJobs.Text(slots, 2))
+        Assert.Equal("VVF 54    ", UsbJobs.Text(kbd, 2))
+        ' The key's event: from keyboard 54 (bus 0), key 1, to play entry 0 and address row 0.
+        Assert.Equal({54, 1, 0, 0, 0, 0}, src.Skip(3).Take(2).Concat(src.Skip(6).Take(4)).Select(Function(b) CInt(b)))
+        Assert.Equal("Key 54.1  ", UsbJobs.Text(UsbJobs.Table(0, "tabPE"), 22))
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
     End Sub
 
-    Private Function AllNodes(ns As DevExpress.XtraTreeList.Nodes.TreeListNodes) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
-        Return ns.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode).SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
+    <Fact>
+    Public Sub VerifyCompilesALoopRoutingTheMastersKeyToTheOtherRack()
+        Dim main = UsbJobs.NewHall(2)
+        Assert.Equal("Successfully compiled!", UsbJobs.Verify(main).Last())
+        ' Loop ids, big-endian in the system row: 1 for the master, the rack's id for the other.
+        Assert.Equal({0, 0, 0, 1}, UsbJobs.Table(0, "tabSLU").Skip(6).Take(4).Select(Function(b) CInt(b)))
+        Assert.Equal({0, 0, 0, 2}, UsbJobs.Table(1, "tabSLU").Skip(6).Take(4).Select(Function(b) CInt(b)))
+        ' Rack 2 has no keyboard: its one event is the master's key 54.1, with loop (external) id 1.
+        Dim src = UsbJobs.Table(1, "tabSRC")
+        Assert.Equal({16, 54, 1, 1}, {src.Length, src(3), src(4), src(10)})
+        Assert.Equal("Key 54.1  ", UsbJobs.Text(UsbJobs.Table(1, "tabPE"), 22))
+        Assert.Equal(32, UsbJobs.Table(1, "tabADDR").Length)
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadProgramsTheDeviceWithTheRacksTablesAndTheProjectArchive()
+        Dim device = UsbJobs.Attach("uid=4660")
+        Dim main = UsbJobs.NewHall()
+        Assert.Equal("Successfully programmed!", UsbJobs.Download(main).Last())
+
+        Dim sent As New Dictionary(Of String, LoopCompiler.tBINTABLE) From {
+            {"tabSRC", compilerLIB.tabSRC}, {"tabPE", compilerLIB.tabPE}, {"tabSLOTS", compilerLIB.tabSLOTS}, {"tabSLU", compilerLIB.tabSLU},
+            {"tabKBD", compilerLIB.tabKBD}, {"tabADDR", compilerLIB.tabADDR}, {"tabDAB", compilerLIB.tabDAB}}
+        For Each t In sent
+            Assert.Equal(UsbJobs.Table(0, t.Key), File.ReadAllBytes(Path.Combine(device, "tables", CInt(t.Value.cmdSAVE) & ".bin")))
+        Next
+        Dim archive = File.ReadAllBytes(Path.Combine(device, "sd", "LOOPPRJ.BLP"))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Path.GetTempPath(), "LOOPPRJ.BLP")), archive)
+        ' The zip holds the rack list, the rack file and the project file (its names are plain text).
+        Assert.All({"rack_metadata.json", "Rack 1.bpp", "Hall.blp"}, Sub(n) Assert.Contains(n, System.Text.Encoding.ASCII.GetString(archive)))
+        Assert.Equal(8, File.ReadAllBytes(Path.Combine(device, "clock.bin")).Length)
+        Assert.Equal(4660UI, Funzioni.ProjMan.get_plant_list()(0).RackUID)
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
+    End Sub
+
+    <Fact>
+    Public Sub RebootResetsTheDeviceAndConnectsAgain()
+        UsbJobs.Attach()
+        Dim main = TestApp.Start()
+        TestApp.NewProject(main, "Hall")
+        Dim old = Funzioni.UsbManager
+        Dim sent As New List(Of Short)
+        AddHandler old.USB.USB_RX_CMD, Sub(c) sent.Add(BitConverter.ToInt16(c, 0))
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(main, "tbnReboot_Click")))
+
+        Assert.Equal({57S}, sent)
+        Assert.False(old.IsConnected)
+        Assert.NotSame(old, Funzioni.UsbManager)
+        Assert.True(Funzioni.UsbManager.IsConnected)
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
+    End Sub
+
+    <Fact>
+    Public Sub EventLogIsReadFromTheDeviceAndExportedNewestFirst()
+        Dim device = UsbJobs.Attach()
+        File.WriteAllBytes(Path.Combine(device, "log.bin"), LogEntry(SystemLog.LogType.LOG_SYS_POWER_ON, 18).Concat(LogEntry(SystemLog.LogType.LOG_SYS_POWER_OFF, 19)).ToArray())
+        Dim main = TestApp.Start()
+        TestApp.NewProject(main, "Hall")
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(main, "btnReadSystem_Click")))
+        Dim csv = Path.Combine(device, "log.csv")
+        Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"), path:=csv)
+
+        Assert.Equal({"ID,Date/Time,Log Type,Device,Log Payload",
+                      "0,12/19/2024 3:04:05 AM,System power off,0x11,0x1234",
+                      "1,12/18/2024 3:04:05 AM,System power on,1:1,0x1234"}, File.ReadAllLines(csv))
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
+    End Sub
+
+    ''' <summary>A 32-byte device log entry from bus 0x11, code 0x1234, at 03:04:05 on the day of December 2024.</summary>
+    Private Shared Function LogEntry(type As SystemLog.LogType, day As Byte) As Byte()
+        Dim e(31) As Byte
+        Dim head() As Byte = {type, &H11, &H34, &H12, 5, 4, 3, 0, day, 12, &HE8, 7}
+        head.CopyTo(e, 0)
+        Return e
+    End Function
+End Class
+
+''' <summary>Steps and readings shared by the USB job and device tests.</summary>
+Friend NotInheritable Class UsbJobs
+    ''' <summary>Attaches the device stand-in with the given device.ini lines; returns its folder.</summary>
+    Shared Function Attach(ParamArray ini() As String) As String
+        TestDevice.Attach().Dispose()
+        Dim folder = Environment.GetEnvironmentVariable("USB_LIB_DEVICE_DIR")
+        File.WriteAllLines(Path.Combine(folder, "device.ini"), ini)
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' New project Hall on firmware 1.4.X (its downloads carry the project archive), a zone on each
+    ''' rack and a VVF keyboard, with its default key, on the first; all through the tree.
+    ''' </summary>
+    Shared Function NewHall(Optional racks As Integer = 1) As MainPage
+        Dim main = TestApp.Start()
+        Dialogs.Run(
+            Sub()
+                TestApp.Raise(main, "btnNew_Click")
+                Dim form = TestApp.Field(Of NewProject)(main, "_currentControl")
+                TestApp.Field(Of Control)(form, "PROJNAME").Text = "Hall"
+                TestApp.Field(Of Control)(form, "PROJPWD").Text = "12345"
+                TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(form, "FirmwareVersion").EditValue = "1.4.X"
+                TestApp.Raise(main, "btnSaveSettings_Click")
+            End Sub)
+        For id = 1 To racks
+            If id > 1 Then
+                TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.Root)
+                TestApp.Menu(main, "ToolStripMenuItem5")
+            End If
+            TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z AndAlso n.PlantId = id)
+            TestApp.Menu(main, "TsmItemAddMZA")
+        Next
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.Rack AndAlso n.PlantId = 1)
+        TestApp.Menu(main, "TsmItemAddVVF")
+        Return main
+    End Function
+
+    ''' <summary>Verify, which must open no dialog; returns the progress log.</summary>
+    Shared Function Verify(main As MainPage) As List(Of String)
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(main, "tbtnComp_Click")))
+        Return Log(TestApp.Field(Of CompilerProgressControl)(main, "_currentControl"))
+    End Function
+
+    ''' <summary>Download plant: the rack selector, its first rack, Apply; returns the progress log.</summary>
+    Shared Function Download(main As MainPage) As List(Of String)
+        Dialogs.Run(Sub() TestApp.Raise(main, "btnDownload_Click"))
+        Dim view = TestApp.Field(Of CommandSelectRack)(main, "_currentControl")
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(view, "CmbSelectedRack").SelectedIndex = 0
+        Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"))
+        Return Log(TestApp.Field(Of CompilerProgressControl)(view, "_control"))
+    End Function
+
+    Shared Function Log(progress As CompilerProgressControl) As List(Of String)
+        Return TestApp.Field(Of ListView)(progress, "StatusListView").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList()
+    End Function
+
+    ''' <summary>A compiled table of the rack at that index of the plant list.</summary>
+    Shared Function Table(rack As Integer, name As String) As Byte()
+        Return File.ReadAllBytes(Funzioni.ProjMan.get_plant_list()(rack).GetPathName.Replace("\", "/") & "/bin/" & name & ".bin")
+    End Function
+
+    ''' <summary>The 10-byte name field at that offset.</summary>
+    Shared Function Text(row() As Byte, offset As Integer) As String
+        Return System.Text.Encoding.ASCII.GetString(row, offset, 10)
     End Function
 End Class

@@ -94,6 +94,11 @@ Namespace DevExpress.XtraEditors
     Public Class BaseStyleControl
         Inherits Control
 
+        ''' <summary>Takes a transparent BackColor, as the designers give it.</summary>
+        Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+        End Sub
+
         Public Property StyleController As IStyleController
         Public Property ToolTip As String
     End Class

@@ -413,7 +413,7 @@ Namespace DevExpress.XtraTreeList
 
         ''' <summary>
         ''' Filters the nodes by text (found in a shown column, case-insensitive); CustomRowFilter
-        ''' decides each node, parents first. Parents of shown nodes stay on screen.
+        ''' decides a node if it sets Handled, parents first. Parents of shown nodes stay on screen.
         ''' </summary>
         Public Sub ApplyFindFilter(text As String)
             _findText = If(text, "")
@@ -429,7 +429,7 @@ Namespace DevExpress.XtraTreeList
                 For Each n In AllNodes()
                     Dim e As New CustomRowFilterEventArgs(n, _findText = "" OrElse cols.Any(Function(c) Matches(n.GetValue(c))))
                     RaiseEvent CustomRowFilter(Me, e)
-                    n.SetVisibleSilently(e.Visible OrElse n.RevealPass = FilterPass)
+                    n.SetVisibleSilently(If(e.Handled, e.Visible, e.IsFitDefaultFilter) OrElse n.RevealPass = FilterPass)
                     If n.Visible AndAlso _findText <> "" AndAlso OptionsFilter.ExpandNodesOnFiltering Then
                         Dim p = n.ParentNode
                         While p IsNot Nothing
