@@ -264,6 +264,8 @@ Public Class PlantCompiler
             _plant.fillSRC(binPath)
             _plant.fillDAB(binPath)
 
+            ' The new system table replaces the one read before, as the four lists above are replaced.
+            _plant.file_slu.Clear()
             _plant.fillSLU(binPath)
 
 

@@ -21,7 +21,10 @@ Public Class UsbJobsTests
     <Fact>
     Public Sub VerifyCompilesALoopRoutingTheMastersKeyToTheOtherRack()
         Dim main = UsbJobs.NewHall(2)
+        UsbJobs.Verify(main)
+        ' A second Verify writes the same tables, each rack's system row once.
         Assert.Equal("Successfully compiled!", UsbJobs.Verify(main).Last())
+        Assert.Equal({204, 204}, {UsbJobs.Table(0, "tabSLU").Length, UsbJobs.Table(1, "tabSLU").Length})
         ' Loop ids, big-endian in the system row: 1 for the master, the rack's id for the other.
         Assert.Equal({0, 0, 0, 1}, UsbJobs.Table(0, "tabSLU").Skip(6).Take(4).Select(Function(b) CInt(b)))
         Assert.Equal({0, 0, 0, 2}, UsbJobs.Table(1, "tabSLU").Skip(6).Take(4).Select(Function(b) CInt(b)))
