@@ -1,5 +1,6 @@
 ' Stand-in for the small DevExpress namespaces: Data, Data.Mask, LookAndFeel, Skins, Office,
-' XtraEditors.ButtonPanel / ButtonsPanelControl (group header buttons) and two XtraBars.Docking2010 types.
+' XtraEditors.ButtonPanel / ButtonsPanelControl (group header buttons), two XtraBars.Docking2010 types,
+' and the column settings that the grid and the tree share.
 
 Namespace DevExpress.Data
 
@@ -162,4 +163,90 @@ Namespace DevExpress.XtraBars.Docking2010
         Public ReadOnly Property Button As DevExpress.XtraEditors.ButtonPanel.IBaseButton
     End Class
 
+End Namespace
+
+Namespace DevExpress.Utils
+
+    ''' <summary>
+    ''' What the grid's and the tree's columns share. Visible and VisibleIndex are one setting:
+    ''' VisibleIndex -1 means hidden.
+    ''' </summary>
+    Public MustInherit Class ColumnBase
+        Inherits System.ComponentModel.Component
+
+        Private _caption As String = ""
+        Private _fieldName As String = ""
+        Private _visibleIndex As Integer = -1
+        Private _width As Integer = 75
+        Private _columnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
+
+        Public Property Name As String
+        Public Property MinWidth As Integer
+        Public ReadOnly Property AppearanceHeader As New AppearanceObject
+
+        Public Property Caption As String
+            Get
+                Return _caption
+            End Get
+            Set(value As String)
+                _caption = If(value, "")
+                Changed()
+            End Set
+        End Property
+
+        Public Property FieldName As String
+            Get
+                Return _fieldName
+            End Get
+            Set(value As String)
+                _fieldName = If(value, "")
+                Changed()
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return _visibleIndex >= 0
+            End Get
+            Set(value As Boolean)
+                If value = Visible Then Return
+                VisibleIndex = If(value, VisibleCount(), -1)
+            End Set
+        End Property
+
+        Public Property VisibleIndex As Integer
+            Get
+                Return _visibleIndex
+            End Get
+            Set(value As Integer)
+                _visibleIndex = Math.Max(value, -1)
+                Changed()
+            End Set
+        End Property
+
+        Public Property Width As Integer
+            Get
+                Return _width
+            End Get
+            Set(value As Integer)
+                _width = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property ColumnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
+            Get
+                Return _columnEdit
+            End Get
+            Set(value As DevExpress.XtraEditors.Repository.RepositoryItem)
+                _columnEdit = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>How many columns of the owner are shown.</summary>
+        Friend MustOverride Function VisibleCount() As Integer
+        ''' <summary>Redraws the owner after a column setting changed.</summary>
+        Friend MustOverride Sub Changed()
+    End Class
 End Namespace

@@ -28,90 +28,24 @@ Namespace DevExpress.XtraGrid.Columns
         Public Property [ReadOnly] As Boolean
     End Class
 
-    ''' <summary>Visible and VisibleIndex are one setting: VisibleIndex -1 means hidden.</summary>
     Public Class GridColumn
-        Inherits Component
+        Inherits ColumnBase
 
         Friend View As ColumnView
-        Private _caption As String = ""
-        Private _fieldName As String = ""
-        Private _visibleIndex As Integer = -1
-        Private _width As Integer = 75
-        Private _columnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
-
-        Public Property Name As String
-        Public Property MinWidth As Integer
         Public Property ShowButtonMode As ShowButtonModeEnum
         Public Property UnboundType As DevExpress.Data.UnboundColumnType
         Public ReadOnly Property DisplayFormat As New FormatInfo
-        Public ReadOnly Property AppearanceHeader As New AppearanceObject
         Public ReadOnly Property OptionsColumn As New OptionsColumn
-
-        Public Property Caption As String
-            Get
-                Return _caption
-            End Get
-            Set(value As String)
-                _caption = If(value, "")
-                Changed()
-            End Set
-        End Property
-
-        Public Property FieldName As String
-            Get
-                Return _fieldName
-            End Get
-            Set(value As String)
-                _fieldName = If(value, "")
-                Changed()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return _visibleIndex >= 0
-            End Get
-            Set(value As Boolean)
-                If value = Visible Then Return
-                VisibleIndex = If(value, If(View Is Nothing, 0, View.Columns.Where(Function(c) c.Visible).Count()), -1)
-            End Set
-        End Property
-
-        Public Property VisibleIndex As Integer
-            Get
-                Return _visibleIndex
-            End Get
-            Set(value As Integer)
-                _visibleIndex = Math.Max(value, -1)
-                Changed()
-            End Set
-        End Property
-
-        Public Property Width As Integer
-            Get
-                Return _width
-            End Get
-            Set(value As Integer)
-                _width = value
-                Changed()
-            End Set
-        End Property
-
-        Public Property ColumnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
-            Get
-                Return _columnEdit
-            End Get
-            Set(value As DevExpress.XtraEditors.Repository.RepositoryItem)
-                _columnEdit = value
-                Changed()
-            End Set
-        End Property
 
         ''' <summary>The stand-in shows no group rows: grouping keeps the row order.</summary>
         Public Sub Group()
         End Sub
 
-        Private Sub Changed()
+        Friend Overrides Function VisibleCount() As Integer
+            Return If(View Is Nothing, 0, View.Columns.Where(Function(c) c.Visible).Count())
+        End Function
+
+        Friend Overrides Sub Changed()
             View?.InvalidateView()
         End Sub
     End Class

@@ -203,85 +203,19 @@ Namespace DevExpress.XtraTreeList.Columns
         Public Property AllowFilter As Boolean = True
     End Class
 
-    ''' <summary>Visible and VisibleIndex are one setting: VisibleIndex -1 means hidden.</summary>
     Public Class TreeListColumn
-        Inherits Component
+        Inherits ColumnBase
 
         Friend Tree As TreeList
-        Private _caption As String = ""
-        Private _fieldName As String = ""
-        Private _visibleIndex As Integer = -1
-        Private _width As Integer = 75
-        Private _columnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
-
-        Public Property Name As String
-        Public Property MinWidth As Integer
         Public ReadOnly Property AppearanceCell As New AppearanceObject
-        Public ReadOnly Property AppearanceHeader As New AppearanceObject
         Public ReadOnly Property OptionsColumn As New TreeListOptionsColumn
         Public ReadOnly Property OptionsFilter As New TreeListOptionsColumnFilter
 
-        Public Property Caption As String
-            Get
-                Return _caption
-            End Get
-            Set(value As String)
-                _caption = If(value, "")
-                Changed()
-            End Set
-        End Property
+        Friend Overrides Function VisibleCount() As Integer
+            Return If(Tree Is Nothing, 0, Tree.Columns.Where(Function(c) c.Visible).Count())
+        End Function
 
-        Public Property FieldName As String
-            Get
-                Return _fieldName
-            End Get
-            Set(value As String)
-                _fieldName = If(value, "")
-                Changed()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return _visibleIndex >= 0
-            End Get
-            Set(value As Boolean)
-                If value = Visible Then Return
-                VisibleIndex = If(value, If(Tree Is Nothing, 0, Tree.Columns.Where(Function(c) c.Visible).Count()), -1)
-            End Set
-        End Property
-
-        Public Property VisibleIndex As Integer
-            Get
-                Return _visibleIndex
-            End Get
-            Set(value As Integer)
-                _visibleIndex = Math.Max(value, -1)
-                Changed()
-            End Set
-        End Property
-
-        Public Property Width As Integer
-            Get
-                Return _width
-            End Get
-            Set(value As Integer)
-                _width = value
-                Changed()
-            End Set
-        End Property
-
-        Public Property ColumnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
-            Get
-                Return _columnEdit
-            End Get
-            Set(value As DevExpress.XtraEditors.Repository.RepositoryItem)
-                _columnEdit = value
-                Changed()
-            End Set
-        End Property
-
-        Private Sub Changed()
+        Friend Overrides Sub Changed()
             Tree?.InvalidateView()
         End Sub
     End Class
