@@ -183,7 +183,7 @@ Public Class AutoSavePrameters
 
         For Each subDir In Directory.GetDirectories(sourceDir)
             Dim destSubDir = Path.Combine(destDir, Path.GetFileName(subDir))
-            CopyDir(subDir, destSubDir, False)
+            CopyDir(subDir, destSubDir, isSaveAs)
         Next
     End Sub
 

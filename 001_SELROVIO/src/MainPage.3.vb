@@ -148,7 +148,8 @@ Partial Class MainPage
     ''' <summary>
     ''' Appends a new rack as the last entry of the plant list: the id after the last rack's (1 for
     ''' the first), default info named after the id, its folder under the project folder, an empty
-    ''' EV6Z, unlocked. It is the master when no rack is. Racks stop at 33, as in the tree's rule.
+    ''' EV6Z, unlocked. It is the master when no rack is. The first rack of a new project takes the
+    ''' project's firmware version; later racks ask for theirs. Racks stop at 33, as in the tree's rule.
     ''' </summary>
     Private Sub addRack()
         Dim plants As List(Of tPLANT) = Funzioni.ProjMan.get_plant_list()
@@ -159,6 +160,7 @@ Partial Class MainPage
         Dim id As Integer = If(plants.Count = 0, 1, plants.Last().Id + 1)
         Dim info As tINFO = InitializeDefaultInfo(id)
         info.projectType = Funzioni.ProjMan.get_project_info().projectType
+        If plants.Count = 0 Then info.FirmwareVersion = Funzioni.ProjMan.get_project_info().FirmwareVersion
         Dim rack As New tPLANT(info.projname, Nothing, id, Not plants.Any(Function(p) p.IsMaster), info)
         rack.SetPathName(Path.Combine(Funzioni.projectDIR.FullName, rack.GetName))
         ' The EV6Z gets the Oid that loading a rack gives it, e.g. "3:1:1" for rack 3.

@@ -435,8 +435,7 @@ Partial Public Class MainPage
 
     ''' <summary>
     ''' Moves a directory tree file by file, or copies it when isSaveAs is True. Subdirectories are
-    ''' always processed with isSaveAs False, so their files are deleted from the source whatever
-    ''' the caller passed. Source folders themselves are left in place.
+    ''' processed with the same isSaveAs. Source folders themselves are left in place.
     ''' </summary>
     Private Sub CopyDir(sourceDir As String, destDir As String, Optional isSaveAs As Boolean = False)
         ' Create the destination directory if it doesn't exist
@@ -477,7 +476,7 @@ Partial Public Class MainPage
         ' Recursively move subdirectories
         For Each subdir As String In Directory.GetDirectories(sourceDir)
             Dim destSubdir As String = Path.Combine(destDir, Path.GetFileName(subdir))
-            CopyDir(subdir, destSubdir, False)
+            CopyDir(subdir, destSubdir, isSaveAs)
         Next
 
     End Sub
@@ -542,9 +541,9 @@ Partial Public Class MainPage
         End If
     End Sub
     ''' <summary>
-    ''' Applies the folder chosen in the dialog. If a project is loaded, its folder is moved from
-    ''' the current store path to the chosen one and the plant paths are rewritten. The project is
-    ''' then saved, and the library settings and header take the new path.
+    ''' Applies the folder chosen in the dialog: the library settings take the new path first. If a
+    ''' project is loaded, its folder is moved from the former store path to the chosen one and the
+    ''' plant paths are rewritten. The project is then saved, and the header takes the new path.
     ''' </summary>
     Private Sub SaveSettings(sender As Object, e As EventArgs)
         Try
@@ -552,9 +551,13 @@ Partial Public Class MainPage
             If myStorePathConfig IsNot Nothing Then
                 ' Retrieve the store folder path from the custom control
                 Dim selectedPath As String = myStorePathConfig.SelectedPath
+                ' The setting changes first, even when no project is loaded, so the project file
+                ' and the rack paths below are rebuilt under the chosen folder.
+                Dim old_store As String = SettingsManager.getDEFAULT_STORE_PATH()
+                SettingsManager.UpdateLibrarySettings(selectedPath)
 
                 If Funzioni.ProjMan.myAudio.INFO.projname IsNot Nothing Then
-                    Dim old_path As String = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), Funzioni.ProjMan.myAudio.INFO.projname)
+                    Dim old_path As String = Path.Combine(old_store, Funzioni.ProjMan.myAudio.INFO.projname)
                     Dim store_path As String = Path.Combine(selectedPath, Funzioni.ProjMan.myAudio.INFO.projname)
                     LoggerHelper.LogActivity("Changing path from  " + old_path + " to" + store_path)
                     ' The logger is closed before the folder is moved and deleted, so any file it
@@ -588,9 +591,6 @@ Partial Public Class MainPage
                     Funzioni.ProjMan.Save("")
                     AlertHelper.Show("Success", "Store folder has been changed to: " & selectedPath, True, False)
                 End If
-                ' These two updates sit outside the project check, so the setting changes even
-                ' when no project is loaded.
-                SettingsManager.UpdateLibrarySettings(selectedPath)
                 header.UpdatePaths(selectedPath)
                 ' Close the FlyoutDialog after processing is complete
                 If flyoutDialog IsNot Nothing Then

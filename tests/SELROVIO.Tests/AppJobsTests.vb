@@ -76,6 +76,8 @@ Public Class AppJobsTests
             Assert.Equal(folder, SettingsManager.getDEFAULT_STORE_PATH())
             Assert.True(File.Exists(Path.Combine(folder, "Hall", rack, "MESSAGES", "m.txt")))
         Next
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(main, "btnSave_Click")))
+        Assert.False(Directory.Exists(Path.Combine(store, "Hall")))
         Assert.True(File.Exists(Path.Combine(target, "Hall", "Hall.blp")))
         Assert.True(File.Exists(Path.Combine(target, "Hall", rack, rack & ".bpp")))
         Dialogs.Run(Sub() main.Close(), DialogResult.No)
@@ -86,6 +88,8 @@ Public Class AppJobsTests
         Dim main = TestApp.Start()
         TestApp.NewProject(main, "Hall")
         Dim rack = Funzioni.ProjMan.get_plant_list()(0).GetName
+        Dim msgs = Directory.CreateDirectory(Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall", rack, "MESSAGES", "sub")).FullName
+        File.WriteAllText(Path.Combine(msgs, "m.txt"), "")
         Dim backup = NewFolder()
         For Each old In {"Hall_20000101_000000.zip", "Other_20000101_000000.zip"}
             File.WriteAllText(Path.Combine(backup, old), "")
@@ -109,7 +113,9 @@ Public Class AppJobsTests
             Dim names = zip.Entries.Select(Function(e) e.FullName.Replace("\", "/")).ToList()
             Assert.Contains("Hall/Hall.blp", names)
             Assert.Contains($"Hall/{rack}/{rack}.bpp", names)
+            Assert.Contains($"Hall/{rack}/MESSAGES/sub/m.txt", names)
         End Using
+        Assert.True(File.Exists(Path.Combine(msgs, "m.txt")))
         Dialogs.Run(Sub() main.Close(), DialogResult.No)
     End Sub
 

@@ -7,9 +7,6 @@ Public Class EditorJobsTests
     <Fact>
     Public Sub ProjectPasswordAppliedToAllRacksOpensTheProject()
         Dim main = StartProject()
-        ' After New project the root shows the firmware picker; selected again it shows the editor.
-        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
-        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Root)
         Dim editor = Shown(Of NewProject)(main)
         TestApp.Field(Of Control)(editor, "PROJPWD").Text = "67890"
         Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(editor, "btnApplyPWD_Click")))
@@ -23,14 +20,14 @@ Public Class EditorJobsTests
     <Fact>
     Public Sub FirmwareChosenForTheNewProjectIsKept()
         Dim main = StartProject()
-        Dim picker = Shown(Of SelectFimware)(main)
-        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(picker, "FirmwareVersion").SelectedItem = "1.4.X"
-        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(picker, "OK_Click")))
+        ' The root opens on its editor, not on the firmware picker: the rack has the chosen one.
         Shown(Of NewProject)(main)
+        Dim chosen = Funzioni.ProjMan.get_project_info().FirmwareVersion
+        Assert.NotEmpty(chosen)
 
         TestApp.Reopen(main)
-        Assert.Equal("1.4.X", Rack().GetInfo.FirmwareVersion)
-        Assert.Equal("1.4.X", Funzioni.ProjMan.get_project_info().FirmwareVersion)
+        Assert.Equal(chosen, Rack().GetInfo.FirmwareVersion)
+        Assert.Equal(chosen, Funzioni.ProjMan.get_project_info().FirmwareVersion)
         Close(main)
     End Sub
 

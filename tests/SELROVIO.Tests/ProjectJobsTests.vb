@@ -75,7 +75,8 @@ Public Class ProjectJobsTests
         Dim main = TestApp.Start()
         TestApp.NewProject(main, "Hall")
         Dim rack = Funzioni.ProjMan.get_plant_list()(0).GetName
-        File.WriteAllText(Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall", rack, "MESSAGES", "m.txt"), "")
+        Dim msgs = Directory.CreateDirectory(Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall", rack, "MESSAGES", "sub")).FullName
+        File.WriteAllText(Path.Combine(msgs, "m.txt"), "")
         Dim target = Path.Combine(Path.GetTempPath(), "selrovio-tests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(target)
         Dim names As New Queue(Of String)({"Hall", "Hall2"})
@@ -88,7 +89,8 @@ Public Class ProjectJobsTests
 
         Assert.Contains(said, Function(s) s.Contains("A project named 'Hall' already exists."))
         Assert.Contains(said, Function(s) s.StartsWith("Project saved"))
-        Assert.True(File.Exists(Path.Combine(target, "Hall2", rack, "MESSAGES", "m.txt")))
+        Assert.True(File.Exists(Path.Combine(target, "Hall2", rack, "MESSAGES", "sub", "m.txt")))
+        Assert.True(File.Exists(Path.Combine(msgs, "m.txt")))
         Assert.True(File.Exists(Path.Combine(target, "Hall2", "Hall2.blp")))
         SignIn(OpenFile(main, Path.Combine(target, "Hall2", "Hall2.blp")), "12345")
         Assert.Equal("Hall2", Funzioni.ProjMan.get_project_info().projname)
