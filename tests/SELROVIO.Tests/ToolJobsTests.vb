@@ -10,16 +10,29 @@ Public Class ToolJobsTests
     Public Sub GroupWithATickedZoneIsKeptAfterSaveAndReopen()
         Dim main = StartHall()
         Dim page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
-        TestApp.Raise(page, "new_group")
+        Press(page, "NEW_GRP_BUT")
         Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "GroupTreeList")
         Dim group = tree.Nodes.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(1)) = "GROUP 1")
-        Dim zones = group.Nodes(0).Nodes(0).Nodes
-        zones.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(2)) = "1:1:3").SetValue(0, True)
+        For Each zone As TreeListNode In group.Nodes(0).Nodes(0).Nodes
+            zone.SetValue(0, True)
+        Next
         Apply(main)
 
         TestApp.Reopen(main)
         Dim saved = Funzioni.ProjMan.get_user_groups().Single(Function(g) g.name = "GROUP 1")
-        Assert.Equal({"1:1:3"}, saved.get_members())
+        Assert.Equal({"1:1:2", "1:1:3"}, saved.get_members())
+        ' Deleted from the group row's menu: refused while zone 1's contact input calls the group.
+        page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
+        Dim zac = Funzioni.ProjMan.GetZacByOid("1:1:2")
+        zac.ContactInput1.ENABLE = header.GPIEN.ENABLED
+        zac.ContactInput1.exPack.destination = saved.fakebus
+        Funzioni.ProjMan.save_zac(1, zac)
+        DeleteGroup(page, "GROUP 1")
+        zac.ContactInput1.ENABLE = header.GPIEN.DISABLED
+        Funzioni.ProjMan.save_zac(1, zac)
+        DeleteGroup(page, "GROUP 1")
+        Apply(main)
+        Assert.DoesNotContain(Funzioni.ProjMan.get_user_groups(), Function(g) g.name = "GROUP 1")
         Close(main)
     End Sub
 
@@ -27,8 +40,8 @@ Public Class ToolJobsTests
     Public Sub AddressBookEntriesAreKeptAfterSaveAndReopen()
         Dim main = StartHall()
         Dim page = Open(Of AddressBookConfig)(main, "tbtnAddressBook_Click")
-        Dialogs.Run(Sub() TestApp.Raise(page, "AutomaticSetBtn_Click"), DialogResult.Yes)
-        TestApp.Raise(page, "AddItemBtn_Click")
+        Dialogs.Run(Sub() Press(page, "AutomaticSetBtn"), DialogResult.Yes)
+        Press(page, "AddBtn")
         Dim added = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList").Nodes.LastNode
         added.SetValue(0, 9)
         added.SetValue(1, "1:1:2 - Zone 1")
@@ -44,12 +57,12 @@ Public Class ToolJobsTests
     Public Sub PhonebookPrintListsZonesByRackAndGroups()
         Dim main = StartHall()
         Dim page = Open(Of AddressBookConfig)(main, "tbtnAddressBook_Click")
-        Dialogs.Run(Sub() TestApp.Raise(page, "AutomaticSetBtn_Click"), DialogResult.Yes)
+        Dialogs.Run(Sub() Press(page, "AutomaticSetBtn"), DialogResult.Yes)
         Apply(main)
         Dim grids As New List(Of String)
         Dim pages = 0
         ' While the modal preview is open: its pages, and the rows of the grids on the host form.
-        Dialogs.Run(Sub() TestApp.Raise(page, "PrintPhonebook_Click"),
+        Dialogs.Run(Sub() Press(page, "ButtonEdit1"),
                     fill:=Sub(preview)
                               pages = preview.Controls(0).Controls.Count
                               For Each grid In Application.OpenForms.Cast(Of Form).SelectMany(Function(f) f.Controls.OfType(Of DevExpress.XtraGrid.GridControl))
@@ -124,6 +137,23 @@ Public Class ToolJobsTests
         Dialogs.Run(Sub() TestApp.Raise(main, handler), DialogResult.No)
         Return TestApp.Field(Of T)(main, "_currentControl")
     End Function
+
+    ''' <summary>Clicks the button of the page's ButtonEdit, as the user does.</summary>
+    Private Shared Sub Press(page As Control, name As String)
+        TestApp.Field(Of Control)(page, name).Controls.OfType(Of Panel)().Single().Controls.OfType(Of Button)().Single().PerformClick()
+    End Sub
+
+    ''' <summary>Right-clicks the group's row, clicks Delete in the menu that opens and answers Yes.</summary>
+    Private Shared Sub DeleteGroup(page As GroupConfig, name As String)
+        Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "GroupTreeList")
+        Dim grid = tree.Controls.OfType(Of DataGridView)().Single()
+        Dim y = Enumerable.Range(0, grid.Height).First(Function(i) CStr(tree.CalcHitInfo(New Drawing.Point(150, i)).Node?.GetValue(1)) = name)
+        For Each handler In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, 150, y, 0)})
+        Next
+        Assert.True(tree.ContextMenuStrip.Visible, "no menu on the group row")
+        Dialogs.Run(Sub() TestApp.Field(Of ToolStripItem)(page, "TsDelete").PerformClick(), DialogResult.Yes)
+    End Sub
 
     Private Shared Function Apply(main As MainPage) As List(Of String)
         Return Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"))

@@ -121,7 +121,7 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>Text box with a WinForms Button for each visible EditorButton of Properties.Buttons.</summary>
+    ''' <summary>Text box with a WinForms Button for each visible EditorButton of Properties.Buttons; a click on one raises ButtonPressed, ButtonClick, then the editor's Click.</summary>
     Public Class ButtonEdit
         Inherits TextEdit
 
@@ -196,6 +196,7 @@ Namespace DevExpress.XtraEditors
                     Dim b As New Button With {.Tag = eb, .Width = If(eb.Width > 0, eb.Width, 22), .Dock = DockStyle.Right, .FlatStyle = FlatStyle.Flat, .TabStop = False}
                     b.FlatAppearance.BorderSize = 0
                     AddHandler b.Click, Sub(s, e) OnEditorButtonClick(DirectCast(DirectCast(s, Button).Tag, EditorButton))
+                    AddHandler b.Click, Sub(s, e) OnClick(e)
                     _buttonHost.Controls.Add(b)
                 Next
             End If

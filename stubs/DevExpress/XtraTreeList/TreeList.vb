@@ -97,7 +97,7 @@ Namespace DevExpress.XtraTreeList
         Public Property MinWidth As Integer = 20
         Public Property TreeLevelWidth As Integer = 18
 
-        ''' <summary>Shown by a right click after PopupMenuShowing allows it (not by WinForms itself).</summary>
+        ''' <summary>Shown by a right click whatever PopupMenuShowing's Allow says (by the stand-in, not by WinForms itself).</summary>
         Public Overrides Property ContextMenuStrip As ContextMenuStrip
             Get
                 Return _menu
@@ -689,13 +689,12 @@ Namespace DevExpress.XtraTreeList
             End If
         End Sub
 
-        ''' <summary>After MouseUp, a right click (on a node: PopupMenuShowing first) shows the ContextMenuStrip.</summary>
+        ''' <summary>After MouseUp, a right click (on a node: PopupMenuShowing first, whose Allow governs only the built-in menus) shows the ContextMenuStrip.</summary>
         Private Sub Grid_MouseUp(sender As Object, e As MouseEventArgs)
             OnMouseUp(e)
             If e.Button <> MouseButtons.Right Then Return
-            Dim args As New PopupMenuShowingEventArgs
-            If CalcHitInfo(e.Location).Node IsNot Nothing Then RaiseEvent PopupMenuShowing(Me, args)
-            If args.Allow AndAlso _menu IsNot Nothing AndAlso Not _menu.Visible Then _menu.Show(Me, e.Location)
+            If CalcHitInfo(e.Location).Node IsNot Nothing Then RaiseEvent PopupMenuShowing(Me, New PopupMenuShowingEventArgs)
+            If _menu IsNot Nothing AndAlso Not _menu.Visible Then _menu.Show(Me, e.Location)
         End Sub
 #End Region
 
