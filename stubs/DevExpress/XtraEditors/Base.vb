@@ -197,7 +197,7 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        ''' <summary>Raises EditValueChanging (which may veto) then EditValueChanged; False if vetoed.</summary>
+        ''' <summary>Raises EditValueChanging (which may veto) then EditValueChanged, both with the old and new value; False if vetoed.</summary>
         Protected Function SetEditValue(value As Object) As Boolean
             If Equals(_editValue, value) Then
                 UpdateDisplay()
@@ -217,7 +217,7 @@ Namespace DevExpress.XtraEditors
             UpdateDisplay()
             If Not IsLoading Then
                 OnEditValueChanged(old)
-                _properties.RaiseEditValueChanged(Me, EventArgs.Empty)
+                _properties.RaiseEditValueChanged(Me, New ChangingEventArgs(old, value))
             End If
             Return True
         End Function

@@ -320,7 +320,7 @@ Namespace DevExpress.XtraEditors
             If _dropDown Is Nothing Then
                 _dropHost = New Panel
                 _dropDown = New ToolStripDropDown With {.Padding = Padding.Empty}
-                _dropDown.Items.Add(New ToolStripControlHost(_dropHost) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False})
+                _dropDown.Items.Add(New ToolStripControlHost(_dropHost) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .ControlAlign = ContentAlignment.TopLeft})
                 AddHandler _dropDown.Closed, AddressOf DropDown_Closed
             End If
             _content = content
