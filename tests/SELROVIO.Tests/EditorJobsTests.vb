@@ -97,7 +97,14 @@ Public Class EditorJobsTests
         Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(audio, "ADD_FILE_BUT_ButtonClick", args), path:=wav))
         Dim grid = TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "GridViewFileList")
         grid.SetRowCellValue(0, "SavedSD", True)
-        grid.SetRowCellValue(0, "ZonesMex1", TestApp.Field(Of DataTable)(audio, "_zoneSourceTable").Rows(0)("ZoneName"))
+        ' The zone is ticked in the message cell's drop-down, shown under the cell; closing it fills the cell.
+        grid.FocusedColumn = grid.Columns("ZonesMex1")
+        grid.ShowEditor()
+        Dim zones = Assert.IsType(Of DevExpress.XtraEditors.PopupContainerEdit)(grid.ActiveEditor)
+        zones.ShowPopup()
+        Assert.Equal(zones.PointToScreen(New Drawing.Point(0, zones.Height)).Y, zones.Properties.PopupControl.PointToScreen(Drawing.Point.Empty).Y)
+        TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "_popupGridView").SelectRow(0)
+        zones.ClosePopup()
         Assert.Contains("recompiled", Assert.Single(Apply(main)))
 
         TestApp.Reopen(main)
