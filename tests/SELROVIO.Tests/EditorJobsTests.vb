@@ -120,7 +120,13 @@ Public Class EditorJobsTests
         Assert.Empty(TestApp.Menu(main, "TsmItemAddBM1T"))
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.KBD1)
         Dim editor = Shown(Of KeyboardControl)(main)
-        TestApp.Field(Of Control)(TestApp.Field(Of Object)(editor, "KeyboardGeneralSettingsControl"), "KBD_NAME").Text = "Desk"
+        ' Typed a key at a time into the focused name box, as the user does.
+        Dim box = TestApp.Field(Of Control)(TestApp.Field(Of Object)(editor, "KeyboardGeneralSettingsControl"), "KBD_NAME").Controls.OfType(Of TextBox)().Single()
+        box.Focus()
+        box.SelectAll()
+        For Each key In "Desk"
+            box.SelectedText = key
+        Next
         Assert.Empty(Apply(main))
 
         TestApp.Reopen(main)

@@ -239,10 +239,17 @@ Namespace DevExpress.Utils
                 Return _columnEdit
             End Get
             Set(value As DevExpress.XtraEditors.Repository.RepositoryItem)
+                If _columnEdit IsNot Nothing Then RemoveHandler _columnEdit.PropertiesChanged, AddressOf ColumnEditChanged
                 _columnEdit = value
+                If value IsNot Nothing Then AddHandler value.PropertiesChanged, AddressOf ColumnEditChanged
                 Changed()
             End Set
         End Property
+
+        ''' <summary>A change of the editor's settings redraws the cells that use it.</summary>
+        Private Sub ColumnEditChanged(sender As Object, e As EventArgs)
+            Changed()
+        End Sub
 
         ''' <summary>How many columns of the owner are shown.</summary>
         Friend MustOverride Function VisibleCount() As Integer

@@ -59,7 +59,11 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Sub UpdateDisplayCore()
             If Box Is Nothing Then Return
             Dim t = GetDisplayText(EditValue)
-            If Box.Text <> t Then Box.Text = t
+            Dim tb = TryCast(Box, TextBox), pos = If(tb Is Nothing, 0, tb.SelectionStart)
+            If Box.Text = t Then Return
+            Box.Text = t
+            ' Text the code sets while the user types in the box keeps the caret where the typing was.
+            If tb IsNot Nothing AndAlso tb.Focused Then tb.SelectionStart = Math.Min(pos, t.Length)
         End Sub
 
         ''' <summary>User typing becomes EditValue; a vetoed change or one the mask rejects is undone.</summary>
@@ -203,7 +207,7 @@ Namespace DevExpress.XtraEditors
             For Each b As Button In _buttonHost.Controls
                 Dim eb = DirectCast(b.Tag, EditorButton)
                 b.Enabled = eb.Enabled AndAlso Properties.Enabled
-                b.Image = eb.ImageOptions.Image
+                b.Image = If(eb.ImageOptions.SvgImage Is Nothing, eb.ImageOptions.Image, Nothing)
                 b.Text = If(Not String.IsNullOrEmpty(eb.Caption), eb.Caption, If(b.Image Is Nothing, GlyphText(eb.Kind), ""))
                 If hide AndAlso _buttonHost.Controls.Count = 1 Then b.Dock = DockStyle.Fill
                 width += b.Width

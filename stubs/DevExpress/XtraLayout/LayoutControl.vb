@@ -707,7 +707,8 @@ Namespace DevExpress.XtraLayout
         ''' <summary>
         ''' Maps the designer's column edges onto the new width: spans that no shown item covers
         ''' close, spans covered by a fixed-width item keep their size, the rest share what is
-        ''' left. Then each item goes right below the items that touched its top in the designer.
+        ''' left (a narrower width is taken from spans of empty space items first). Then each item
+        ''' goes right below the items that touched its top in the designer.
         ''' Returns the height used.
         ''' </summary>
         Private Function ArrangeRegular(width As Integer) As Integer
@@ -715,6 +716,7 @@ Namespace DevExpress.XtraLayout
             Dim edges = placed.SelectMany(Function(i) {i.Location.X, i.Location.X + i.Size.Width}).Concat({0}).Distinct().OrderBy(Function(e) e).ToList()
             Dim lengths(edges.Count - 1) As Double
             Dim flexible(edges.Count - 1) As Boolean
+            Dim empty(edges.Count - 1) As Boolean
             For k = 0 To edges.Count - 2
                 Dim a = edges(k), b = edges(k + 1)
                 Dim cover = placed.Where(Function(i) i.IsShown AndAlso i.Location.X <= a AndAlso i.Location.X + i.Size.Width >= b).ToList()
@@ -724,10 +726,19 @@ Namespace DevExpress.XtraLayout
                 ElseIf cover.Count > 0 Then
                     lengths(k) = b - a
                     flexible(k) = True
+                    empty(k) = cover.Any(Function(i) TypeOf i Is EmptySpaceItem)
                 End If
             Next
-            Dim flex = Enumerable.Range(0, edges.Count).Where(Function(k) flexible(k)).Sum(Function(k) lengths(k))
             Dim extra = width - lengths.Sum()
+            Dim spare = Enumerable.Range(0, edges.Count).Where(Function(k) empty(k)).Sum(Function(k) lengths(k))
+            If extra < 0 AndAlso spare > 0 Then
+                Dim cut = Math.Max(extra, -spare)
+                For k = 0 To edges.Count - 1
+                    If empty(k) Then lengths(k) += cut * lengths(k) / spare
+                Next
+                extra -= cut
+            End If
+            Dim flex = Enumerable.Range(0, edges.Count).Where(Function(k) flexible(k)).Sum(Function(k) lengths(k))
             Dim newEdge As New Dictionary(Of Integer, Integer)
             Dim x As Double = 0
             For k = 0 To edges.Count - 1
@@ -737,7 +748,7 @@ Namespace DevExpress.XtraLayout
             Next
 
             Dim used = 0
-            For Each item In placed.OrderBy(Function(i) i.Location.Y)
+            For Each item In placed.OrderBy(Function(i) i.Location.Y).ThenBy(Function(i) i.Location.X)
                 Dim top = item.Location.Y
                 Dim above = placed.Where(Function(d) d IsNot item AndAlso d.Location.Y + d.Size.Height <= top AndAlso
                     d.Location.X < item.Location.X + item.Size.Width AndAlso item.Location.X < d.Location.X + d.Size.Width).ToList()
@@ -745,8 +756,11 @@ Namespace DevExpress.XtraLayout
                     Dim nearest = above.Max(Function(d) d.Location.Y + d.Size.Height)
                     top = above.Where(Function(d) d.Location.Y + d.Size.Height = nearest).Max(Function(d) d.Rect.Bottom) + top - nearest
                 End If
-                Dim left = newEdge(item.Location.X), w = newEdge(item.Location.X + item.Size.Width) - left
-                item.Rect = New Rectangle(left, top, w, If(item.IsShown, item.Measure(w), 0))
+                ' A hidden item leaves its room to the shown item on its left in the same row, and the row its height.
+                Dim heir = If(item.IsShown, Nothing, placed.FirstOrDefault(Function(n) n.IsShown AndAlso Beside(n, item)))
+                Dim ward = If(item.IsShown, placed.FirstOrDefault(Function(h) Not h.IsShown AndAlso Beside(item, h)), Nothing)
+                Dim left = newEdge(item.Location.X), w = newEdge(If(ward, item).Location.X + If(ward, item).Size.Width) - left
+                item.Rect = If(heir IsNot Nothing, New Rectangle(left, heir.Rect.Y, 0, heir.Rect.Height), New Rectangle(left, top, w, If(item.IsShown, item.Measure(w), 0)))
                 used = Math.Max(used, item.Rect.Bottom)
             Next
             For Each item In Items.Where(Function(i) i.Size.IsEmpty)
@@ -754,6 +768,10 @@ Namespace DevExpress.XtraLayout
                 used = item.Rect.Bottom
             Next
             Return used
+        End Function
+
+        Private Shared Function Beside(a As BaseLayoutItem, b As BaseLayoutItem) As Boolean
+            Return a.Location.X + a.Size.Width = b.Location.X AndAlso a.Location.Y = b.Location.Y AndAlso a.Size.Height = b.Size.Height
         End Function
 
         ''' <summary>
