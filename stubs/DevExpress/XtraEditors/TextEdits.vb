@@ -504,13 +504,13 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
+        ''' <summary>The same as EditValue, whether or not it is one of Properties.Items.</summary>
         Public Property SelectedItem As Object
             Get
-                Dim i = SelectedIndex
-                Return If(i < 0, Nothing, Properties.Items(i))
+                Return EditValue
             End Get
             Set(value As Object)
-                SelectedIndex = Properties.Items.IndexOf(value)
+                EditValue = value
             End Set
         End Property
 
