@@ -111,11 +111,11 @@ Public Class EqualizerComboBox
         If (visibilty And 4) = 4 Then
             layBass.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
             LayoutIconBass.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
-            Bass = bass
+            Me.Bass = bass
         Else
             layBass.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
             LayoutIconBass.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
-            Bass = 0
+            Me.Bass = 0
             ' Hiding a tone band also sets its table-layout column width to 0.
             Root.OptionsTableLayoutGroup.ColumnDefinitions(2).Width = 0
         End If
@@ -123,11 +123,11 @@ Public Class EqualizerComboBox
         If (visibilty And 2) = 2 Then
             layMid.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
             LayoutIconMid.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
-            Mid = mid
+            Me.Mid = mid
         Else
             layMid.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
             LayoutIconMid.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
-            Mid = 0
+            Me.Mid = 0
             Root.OptionsTableLayoutGroup.ColumnDefinitions(3).Width = 0
         End If
 

@@ -223,8 +223,8 @@ Public Class EditorJobsTests
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMCM"))
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MCM)
         TestApp.Field(Of ZacInfo)(Shown(Of MusicControl)(main), "ZacInfo2").Description = "Radio"
-        ' The item picked in the equaliser's treble list.
-        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(TestApp.Field(Of EqualizerComboBox)(Shown(Of MusicControl)(main), "Equalizer"), "tbTreble").EditValue = "-4"
+        ' The item picked in the equaliser's bass list.
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(TestApp.Field(Of EqualizerComboBox)(Shown(Of MusicControl)(main), "Equalizer"), "tbBass").EditValue = "-4"
         Assert.Empty(Apply(main))
 
         TestApp.Reopen(main)
@@ -232,7 +232,7 @@ Public Class EditorJobsTests
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MCM)
         Assert.Empty(TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z))
         Assert.Equal({"Radio"}, Rack().get_all_mmls().Select(Function(m) m.name))
-        Assert.Equal(-4, Rack().get_all_mmls().Single().eq_treb)
+        Assert.Equal(-4, Rack().get_all_mmls().Single().eq_bass)
         Close(main)
     End Sub
 
