@@ -1430,9 +1430,8 @@ Public Class LoopCompiler
     End Sub
 
     ''' <summary>
-    ''' Stores idloop in SLU_LOOP_ID under SLU Info and encrypts the project again. When the element
-    ''' exists, the seventh child of Info is written, so SLU_LOOP_ID must sit at that position;
-    ''' otherwise the element is appended. A missing file is ignored. Unlike the other update
+    ''' Stores idloop in SLU_LOOP_ID under SLU Info and encrypts the project again; the element is
+    ''' appended when missing. A missing file is ignored. Unlike the other update
     ''' methods there is no catch here, so errors reach the caller.
     ''' </summary>
     Public Sub aggiorna_loop_id_slu(path_impianto As String, idloop As Integer)
@@ -1444,7 +1443,7 @@ Public Class LoopCompiler
 
         If (Not (xmlSlu("Info").SelectSingleNode("SLU_LOOP_ID") Is Nothing)) Then
 
-            xmlSlu("Info").ChildNodes(6).InnerText = idloop
+            xmlSlu("Info")("SLU_LOOP_ID").InnerText = idloop
         Else
             Dim info As XmlElement = xmlSlu("Info")
             Dim sluLoopId As XmlElement = myXmlCfg.CreateElement("SLU_LOOP_ID")

@@ -341,10 +341,10 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                             zac = ts.plant_slu.slot(slotPos)
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             ' The parent bus is the prefix up to and including the last colon. For
-                            ' "x:y:3", LastIndexOf gives 3 and Substring(0, 4) gives "x:y:", which
-                            ' is compared with each ecu's bus.
+                            ' "x:y:3", LastIndexOf gives 3 and Substring(0, 4) gives "x:y:", the
+                            ' start of its own ecu's bus ("x:y:1").
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
-                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
+                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus.StartsWith(bus))
 
                             ' The matched ecu is used only when its bus is not blank; otherwise
                             ' zac and mml stay Nothing and isOutput stays False.
@@ -397,7 +397,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                             listMiu = ts.plant_slu.get_mius()
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
-                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
+                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus.StartsWith(bus))
                             listMiu = ecu.get_mius()
                         End If
                         ' FirstOrDefault yields the default when no MIU in the chosen list sits at
@@ -433,7 +433,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                             ts.plant_slu.GetPrevZAC(zac, slotPos)
                         ElseIf selNode.ParentType = TypeComponent.EV8Z Then
                             Dim bus As String = selNode.Bus.Substring(0, selNode.Bus.LastIndexOf(":") + 1)
-                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus = bus)
+                            Dim ecu As EcuModule.Ecu = ts.lista_ecu.FirstOrDefault(Function(ecu1) ecu1.bus.StartsWith(bus))
                             If Not String.IsNullOrWhiteSpace(ecu.bus) Then
                                 mml = ecu.slot(slotPos)
                                 ecu.GetPrevZAC(zac, slotPos)

@@ -29,7 +29,7 @@ Public Module FlyoutMessageHelper
         YesNoCancel
         ' Other names: the kinds that only inform show OK; the questions offer Yes and No.
         [Error] = OK
-        Warning = OK
+        Warning = YesAndNot
         Info = OK
         Danger = OK
         Failure = OK
