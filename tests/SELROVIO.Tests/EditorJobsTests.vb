@@ -67,6 +67,10 @@ Public Class EditorJobsTests
 
         name.Text = "Rack 1"
         Assert.Empty(Apply(main))
+        ' A click on its alert opens the project's log file in the text editor.
+        Dim alert = Application.OpenForms.OfType(Of DevExpress.XtraBars.Alerter.AlertForm)().Last()
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(alert, {EventArgs.Empty})
+        Process.GetProcessesByName("mousepad").Single(Function(p) File.ReadAllText($"/proc/{p.Id}/cmdline").Contains(LoggerHelper.GetLogFilePath())).Kill()
         name.Text = "Stage"
         password.Text = "123"
         Assert.Empty(Apply(main))
@@ -99,6 +103,10 @@ Public Class EditorJobsTests
         grid.SetRowCellValue(0, "SavedSD", True)
         grid.SetRowCellValue(0, "ZonesMex1", TestApp.Field(Of DataTable)(audio, "_zoneSourceTable").Rows(0)("ZoneName"))
         Assert.Contains("recompiled", Assert.Single(Apply(main)))
+        ' The same name again: Yes replaces the file and keeps the row's zones; No would ask for a new name ("gong").
+        Assert.Contains("Yes", Assert.Single(Dialogs.Run(Sub() TestApp.Raise(audio, "ADD_FILE_BUT_ButtonClick", args), DialogResult.Yes, wav,
+                                                         fill:=Sub(f) Array.ForEach(f.Controls.Find("txtNewName", True), Sub(t) t.Text = "gong"))))
+        Assert.Empty(Apply(main))
 
         TestApp.Reopen(main)
         Dim conf = XDocument.Load(Rack().AudioPath & "msg_slu.conf").Descendants("Key").Single(Function(k) k.Value = "chime.wav").Parent
@@ -180,7 +188,9 @@ Public Class EditorJobsTests
     <InlineData("TsmItemAddMZV2", TypeComponent.MZV2)>
     Public Sub ZoneRenamedInItsEditorIsKept(item As String, type As TypeComponent)
         Dim main = StartProject()
-        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddEV8Z"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
         Assert.Empty(TestApp.Menu(main, item))
         TestApp.Focus(main, Function(n) n.TypeComponent = type)
         TestApp.Field(Of ZacInfo)(Shown(Of ZacControl)(main), "ZacInfo1").Description = "Lobby"
@@ -194,7 +204,9 @@ Public Class EditorJobsTests
     <Fact>
     Public Sub MultiInterfaceOutputChosenInItsEditorIsKept()
         Dim main = StartProject()
-        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddEV8Z"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMIU"))
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MIU)
         TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(Shown(Of MultiInputsAndOutpus)(main), "cklOutput").Items(1).CheckState = CheckState.Checked
@@ -208,7 +220,9 @@ Public Class EditorJobsTests
     <Fact>
     Public Sub MusicModuleRenamedInItsEditorIsKept()
         Dim main = StartProject()
-        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddEV8Z"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMZA"))
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMCM"))
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MCM)

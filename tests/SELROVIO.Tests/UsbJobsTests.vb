@@ -28,6 +28,9 @@ Public Class UsbJobsTests
         ' Loop ids, big-endian in the system row: 1 for the master, the rack's id for the other.
         Assert.Equal({0, 0, 0, 1}, UsbJobs.Table(0, "tabSLU").Skip(6).Take(4).Select(Function(b) CInt(b)))
         Assert.Equal({0, 0, 0, 2}, UsbJobs.Table(1, "tabSLU").Skip(6).Take(4).Select(Function(b) CInt(b)))
+        ' Each rack file holds its loop id, and its shared-amplifier setting unchanged.
+        Dim infos = Funzioni.ProjMan.get_plant_list().Select(Function(p) Funzioni.ProjMan.open_raw_project(p.FullName)("BPAUDIOPROJ")("Architecture")("SLU")("Info")).ToList()
+        Assert.Equal({"1:False", "2:False"}, infos.Select(Function(i) i("SLU_LOOP_ID").InnerText & ":" & i("HasSHR").InnerText))
         ' Rack 2 has no keyboard: its one event is the master's key 54.1, with loop (external) id 1.
         Dim src = UsbJobs.Table(1, "tabSRC")
         Assert.Equal({16, 54, 1, 1}, {src.Length, src(3), src(4), src(10)})
