@@ -74,8 +74,9 @@ Namespace DevExpress.XtraLayout
     ''' starting point: each pass gives hidden items and collapsed groups no room, moves what lies
     ''' below up (or down when a group grows), spreads a width change over the items that may
     ''' stretch, puts table-group items in their cells and stacks items added at run time below the
-    ''' rest of their group; spare height below the items goes to empty space or container items.
-    ''' A control keeps its place inside its item and its own height, unless it is a container.
+    ''' rest of their group; spare height below the items goes to empty space or container items,
+    ''' missing height is taken from empty space or memo items. A control keeps its place inside its
+    ''' item and its own height, unless it is a container or a memo.
     ''' </summary>
     Public Class LayoutControl
         Inherits ContainerControl
@@ -153,7 +154,7 @@ Namespace DevExpress.XtraLayout
                 Dim width = CInt(ClientSize.Width / ScaleFactor.Width)
                 _root.Rect = New Rectangle(0, 0, width, _root.Measure(width))
                 Dim extra = CInt(ClientSize.Height / ScaleFactor.Height) - _root.Rect.Height
-                If Not AutoSize AndAlso extra > 0 AndAlso _root.Expanded Then _root.Stretch(extra)
+                If Not AutoSize AndAlso extra <> 0 AndAlso _root.Expanded Then _root.Stretch(extra)
                 _rootHeight = CInt(_root.Rect.Height * ScaleFactor.Height)
                 _root.Place(Me, Point.Empty, _root.IsShown)
                 For Each item In HiddenItems.OfType(Of LayoutControlItem)()
@@ -199,6 +200,18 @@ Namespace DevExpress.XtraLayout
             MyBase.OnHandleCreated(e)
             UpdateLayout()
         End Sub
+
+        ''' <summary>The items place the controls: a control's Dock or Anchor does not move it.</summary>
+        Public Overrides ReadOnly Property LayoutEngine As System.Windows.Forms.Layout.LayoutEngine
+            Get
+                Return ItemsPlaceControls.Instance
+            End Get
+        End Property
+
+        Private Class ItemsPlaceControls
+            Inherits System.Windows.Forms.Layout.LayoutEngine
+            Friend Shared ReadOnly Instance As New ItemsPlaceControls
+        End Class
 
         ''' <summary>Designer units to pixels of the client area.</summary>
         Friend Function Px(r As Rectangle) As Rectangle
@@ -484,12 +497,19 @@ Namespace DevExpress.XtraLayout
                 If _control.Parent IsNot lc Then lc.Controls.Add(_control)
                 Dim o = Offset()
                 Dim r = lc.Px(New Rectangle(Abs.X + o.X, Abs.Y + o.Y, Math.Max(0, Abs.Width - Room().Width), Math.Max(0, Abs.Height - Room().Height)))
-                If shown Then _control.SetBounds(r.X, r.Y, r.Width, r.Height, If(TypeOf _control Is ScrollableControl, BoundsSpecified.All, BoundsSpecified.Location Or BoundsSpecified.Width))
+                If shown Then _control.SetBounds(r.X, r.Y, r.Width, r.Height, If(TakesHeight, BoundsSpecified.All, BoundsSpecified.Location Or BoundsSpecified.Width))
                 If Not _lastShown.HasValue OrElse _lastShown.Value <> shown Then _control.Visible = shown
                 _lastShown = shown
             End If
             PlaceCaption(lc, shown AndAlso TextVisible AndAlso Not String.IsNullOrEmpty(Text) AndAlso _control IsNot Nothing)
         End Sub
+
+        ''' <summary>Containers and memos take the item's height; other controls keep their own.</summary>
+        Friend ReadOnly Property TakesHeight As Boolean
+            Get
+                Return TypeOf _control Is ScrollableControl OrElse TypeOf _control Is DevExpress.XtraEditors.MemoEdit
+            End Get
+        End Property
 
         Private Sub PlaceCaption(lc As LayoutControl, shown As Boolean)
             If _caption Is Nothing Then
@@ -777,15 +797,18 @@ Namespace DevExpress.XtraLayout
         ''' <summary>
         ''' Spreads extra height over the rows where only empty space items lie or, if there are
         ''' none, only empty space and items holding a container control; what lies below moves down.
+        ''' Missing height is taken the same way, from memos instead of containers, when the empty
+        ''' space alone is too short.
         ''' </summary>
         Friend Sub Stretch(extra As Integer)
             Dim shown = Items.Where(Function(i) i.IsShown AndAlso i.Rect.Height > 0).ToList()
             Dim edges = shown.SelectMany(Function(i) {i.Rect.Top, i.Rect.Bottom}).Distinct().OrderBy(Function(e) e).ToList()
             For Each containers In {False, True}
                 Dim flexible = Enumerable.Range(0, Math.Max(0, edges.Count - 1)).Where(Function(k) shown.All(Function(i) i.Rect.Bottom <= edges(k) OrElse i.Rect.Top >= edges(k + 1) OrElse
-                    (TypeOf i Is EmptySpaceItem AndAlso Not TypeOf i Is SplitterItem) OrElse (containers AndAlso TypeOf TryCast(i, LayoutControlItem)?.Control Is ScrollableControl))).ToList()
+                    (TypeOf i Is EmptySpaceItem AndAlso Not TypeOf i Is SplitterItem) OrElse (containers AndAlso If(extra > 0, TypeOf TryCast(i, LayoutControlItem)?.Control Is ScrollableControl, TypeOf TryCast(i, LayoutControlItem)?.Control Is DevExpress.XtraEditors.MemoEdit)))).ToList()
                 Dim total = flexible.Sum(Function(k) edges(k + 1) - edges(k))
-                If total = 0 Then Continue For
+                If total = 0 OrElse (Not containers AndAlso total < -extra) Then Continue For
+                extra = Math.Max(extra, -total)
                 Dim moved As New Dictionary(Of Integer, Integer)
                 Dim shift = 0.0
                 For k = 0 To edges.Count - 1
