@@ -249,7 +249,7 @@ Public Class MultiInputsAndOutpus
         ' Flag combination: Flat is the base, Checked is added when the item is checked and
         ' Inactive when it is disabled. Indeterminate draws as unchecked.
         Dim checkState As ButtonState = ButtonState.Flat
-        If state = CheckState.Checked Then checkState = checkState Or ButtonState.Checked
+        If state = System.Windows.Forms.CheckState.Checked Then checkState = checkState Or ButtonState.Checked
         If Not item.Enabled Then checkState = checkState Or ButtonState.Inactive
 
         ControlPaint.DrawCheckBox(e.Graphics, checkRect, checkState)
