@@ -1552,7 +1552,7 @@ Public Module Funzioni
 
                     Next
                     Dim ItemGroupsReport As New List(Of String)
-                    For j As Integer = 0 To itemGroup.get_members.Count - 2
+                    For j As Integer = 0 To itemGroup.get_members.Count - 1
                         Dim groupMemberOid As String = itemGroup.get_members(j)
                         Dim groupMemberReport = groupMemberOid
                         If groupMemberOid.Contains(":") Then

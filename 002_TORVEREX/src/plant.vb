@@ -314,7 +314,6 @@ Public Module plant
                 If tot > 0 Then 'c'è almeno un file
                     Dim pearray(CInt(tot - 1)) As Byte
                     sPE.Read(pearray, 0, CInt(tot))
-                    sPE.Close()
                     Dim i As Integer
                     Dim begin As Integer
                     Dim fine As Integer
@@ -334,6 +333,7 @@ Public Module plant
                     Next
 
                 End If
+                sPE.Close()
 
             End If
 
@@ -372,7 +372,6 @@ Public Module plant
                 If tot > 0 Then 'c'è almeno un file
                     Dim paarray(CInt(tot - 1)) As Byte
                     sPA.Read(paarray, 0, CInt(tot))
-                    sPA.Close()
                     Dim i As Integer
                     Dim begin As Integer
                     Dim fine As Integer
@@ -387,6 +386,7 @@ Public Module plant
                     Next
 
                 End If
+                sPA.Close()
 
             End If
 
@@ -421,7 +421,6 @@ Public Module plant
                 If tot > 0 Then 'c'è almeno un file
                     Dim srcarray(CInt(tot - 1)) As Byte
                     sSRC.Read(srcarray, 0, CInt(tot))
-                    sSRC.Close()
                     Dim i As Integer
                     Dim begin As Integer
                     Dim fine As Integer
@@ -436,6 +435,7 @@ Public Module plant
                     Next
 
                 End If
+                sSRC.Close()
 
             End If
 

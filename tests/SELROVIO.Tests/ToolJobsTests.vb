@@ -9,20 +9,13 @@ Public Class ToolJobsTests
     <Fact>
     Public Sub GroupWithATickedZoneIsKeptAfterSaveAndReopen()
         Dim main = StartHall()
-        Dim page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
-        Press(page, "NEW_GRP_BUT")
-        Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "GroupTreeList")
-        Dim group = tree.Nodes.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(1)) = "GROUP 1")
-        For Each zone As TreeListNode In group.Nodes(0).Nodes(0).Nodes
-            zone.SetValue(0, True)
-        Next
-        Apply(main)
+        NewGroupOfBothZones(main)
 
         TestApp.Reopen(main)
         Dim saved = Funzioni.ProjMan.get_user_groups().Single(Function(g) g.name = "GROUP 1")
         Assert.Equal({"1:1:2", "1:1:3"}, saved.get_members())
         ' Deleted from the group row's menu: refused while zone 1's contact input calls the group.
-        page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
+        Dim page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
         Dim zac = Funzioni.ProjMan.GetZacByOid("1:1:2")
         zac.ContactInput1.ENABLE = header.GPIEN.ENABLED
         zac.ContactInput1.exPack.destination = saved.fakebus
@@ -77,12 +70,14 @@ Public Class ToolJobsTests
     <Fact>
     Public Sub ReportIsSavedAsPdf()
         Dim main = StartHall()
+        NewGroupOfBothZones(main)
         Dialogs.Run(Sub() TestApp.Raise(main, "tBtnReport_Click"))
         Dim report = TestApp.Field(Of ReportControl)(main, "_currentControl")
         Dim pdf = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall.pdf")
         Dim said = Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"), path:=pdf)
         Assert.True(said.Count = 0, String.Join(vbLf, said))
-        Assert.Contains("Zone 2", TestApp.Field(Of Control)(report, "RichEditControl").Controls(0).Text)
+        ' The groups table lists each member zone of GROUP 1, the last one included.
+        Assert.Contains("GROUP 1" & vbTab & "1:1:2 - Zone 1" & vbLf & "1:1:3 - Zone 2", TestApp.Field(Of Control)(report, "RichEditControl").Controls(0).Text)
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(pdf), 0, 4))
         Close(main)
     End Sub
@@ -131,6 +126,18 @@ Public Class ToolJobsTests
         TestApp.Menu(main, "TsmItemAddMZA")
         Return main
     End Function
+
+    ''' <summary>Tool > Group: a new group, GROUP 1, with both zones ticked; Apply.</summary>
+    Private Shared Sub NewGroupOfBothZones(main As MainPage)
+        Dim page = Open(Of GroupConfig)(main, "tbtnGroupManage_Click")
+        Press(page, "NEW_GRP_BUT")
+        Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "GroupTreeList")
+        Dim group = tree.Nodes.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(1)) = "GROUP 1")
+        For Each zone As TreeListNode In group.Nodes(0).Nodes(0).Nodes
+            zone.SetValue(0, True)
+        Next
+        Apply(main)
+    End Sub
 
     ''' <summary>Clicks the Tool menu button and returns the page it shows.</summary>
     Private Shared Function Open(Of T)(main As MainPage, handler As String) As T

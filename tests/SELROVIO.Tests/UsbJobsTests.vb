@@ -42,13 +42,22 @@ Public Class UsbJobsTests
     <Fact>
     Public Sub DownloadProgramsTheDeviceWithTheRacksTablesAndTheProjectArchive()
         Dim device = UsbJobs.Attach("uid=4660")
-        Dim main = UsbJobs.NewHall()
-        Assert.Equal("Successfully programmed!", UsbJobs.Download(main).Last())
+        ' A rack without events, compiled by Verify, which leaves its empty tables closed, then
+        ' downloaded twice (first with no rack chosen): each compile writes its tables afresh.
+        Dim main = UsbJobs.NewHall(keyboard:=False)
+        UsbJobs.Verify(main)
+        For Each t In {"tabPE", "tabADDR", "tabSRC"}
+            File.Open(Funzioni.ProjMan.get_plant_list()(0).GetPathName.Replace("\", "/") & "/bin/" & t & ".bin", FileMode.Open, FileAccess.Write).Dispose()
+        Next
+        Dim log = UsbJobs.Download(main, -1, 0)
+        Assert.Equal("Successfully programmed!", log.Last())
+        Assert.DoesNotContain(log, Function(l) l.Contains("error"))
 
         Dim sent As New Dictionary(Of String, LoopCompiler.tBINTABLE) From {
             {"tabSRC", compilerLIB.tabSRC}, {"tabPE", compilerLIB.tabPE}, {"tabSLOTS", compilerLIB.tabSLOTS}, {"tabSLU", compilerLIB.tabSLU},
             {"tabKBD", compilerLIB.tabKBD}, {"tabADDR", compilerLIB.tabADDR}, {"tabDAB", compilerLIB.tabDAB}}
-        For Each t In sent
+        ' Tables left empty (no events) are not sent.
+        For Each t In sent.Where(Function(s) UsbJobs.Table(0, s.Key).Length > 0)
             Assert.Equal(UsbJobs.Table(0, t.Key), File.ReadAllBytes(Path.Combine(device, "tables", CInt(t.Value.cmdSAVE) & ".bin")))
         Next
         Dim archive = File.ReadAllBytes(Path.Combine(device, "sd", "LOOPPRJ.BLP"))
@@ -114,9 +123,9 @@ Friend NotInheritable Class UsbJobs
 
     ''' <summary>
     ''' New project Hall on firmware 1.4.X (its downloads carry the project archive), a zone on each
-    ''' rack and a VVF keyboard, with its default key, on the first; all through the tree.
+    ''' rack and, unless told not, a VVF keyboard, with its default key, on the first; all through the tree.
     ''' </summary>
-    Shared Function NewHall(Optional racks As Integer = 1) As MainPage
+    Shared Function NewHall(Optional racks As Integer = 1, Optional keyboard As Boolean = True) As MainPage
         Dim main = TestApp.Start()
         Dialogs.Run(
             Sub()
@@ -135,6 +144,7 @@ Friend NotInheritable Class UsbJobs
             TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z AndAlso n.PlantId = id)
             TestApp.Menu(main, "TsmItemAddMZA")
         Next
+        If Not keyboard Then Return main
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.Rack AndAlso n.PlantId = 1)
         TestApp.Menu(main, "TsmItemAddVVF")
         Return main
@@ -146,12 +156,17 @@ Friend NotInheritable Class UsbJobs
         Return Log(TestApp.Field(Of CompilerProgressControl)(main, "_currentControl"))
     End Function
 
-    ''' <summary>Download plant: the rack selector, its first rack, Apply; returns the progress log.</summary>
-    Shared Function Download(main As MainPage) As List(Of String)
+    ''' <summary>
+    ''' Download plant: the rack selector, then for each index given (the first rack if none; -1
+    ''' none) that rack and Apply; returns the progress log.
+    ''' </summary>
+    Shared Function Download(main As MainPage, ParamArray racks() As Integer) As List(Of String)
         Dialogs.Run(Sub() TestApp.Raise(main, "btnDownload_Click"))
         Dim view = TestApp.Field(Of CommandSelectRack)(main, "_currentControl")
-        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(view, "CmbSelectedRack").SelectedIndex = 0
-        Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"))
+        For Each rack In If(racks.Length = 0, {0}, racks)
+            TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(view, "CmbSelectedRack").SelectedIndex = rack
+            Dialogs.Run(Sub() TestApp.Raise(main, "btnSaveSettings_Click"))
+        Next
         Return Log(TestApp.Field(Of CompilerProgressControl)(view, "_control"))
     End Function
 
