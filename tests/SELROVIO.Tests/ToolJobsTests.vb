@@ -34,14 +34,21 @@ Public Class ToolJobsTests
         Dim main = StartHall()
         Dim page = Open(Of AddressBookConfig)(main, "tbtnAddressBook_Click")
         Dialogs.Run(Sub() Press(page, "AutomaticSetBtn"), DialogResult.Yes)
-        Press(page, "AddBtn")
-        Dim added = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList").Nodes.LastNode
-        added.SetValue(0, 9)
-        added.SetValue(1, "1:1:2 - Zone 1")
+        ' Two entries added one after the other, then each given its number and destination.
+        Assert.Empty(Dialogs.Run(Sub()
+                                     Press(page, "AddBtn")
+                                     Press(page, "AddBtn")
+                                 End Sub))
+        ' The rows after the three automatic ones.
+        Dim added = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList").Nodes.Cast(Of TreeListNode).Skip(3).ToList()
+        For i = 0 To 1
+            added(i).SetValue(0, 8 + i)
+            added(i).SetValue(1, "1:1:2 - Zone 1")
+        Next
         Apply(main)
 
         TestApp.Reopen(main)
-        Assert.Equal({"1=1:1:2 - Zone 1", "2=1:1:3 - Zone 2", "3=G:1:1 - ALL", "9=1:1:2 - Zone 1"},
+        Assert.Equal({"1=1:1:2 - Zone 1", "2=1:1:3 - Zone 2", "3=G:1:1 - ALL", "8=1:1:2 - Zone 1", "9=1:1:2 - Zone 1"},
                      Funzioni.ProjMan.get_dab_entries().Select(Function(d) d.get_id() & "=" & d.get_dest()))
         Close(main)
     End Sub

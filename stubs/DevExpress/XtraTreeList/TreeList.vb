@@ -177,7 +177,7 @@ Namespace DevExpress.XtraTreeList
 #Region "Nodes"
         ''' <summary>
         ''' Adds a node under parent (Nothing, -1 = root, a node Id or a TreeListNode). nodeData is an
-        ''' Object() of values in column order, or a single value for the first column.
+        ''' Object() of values in column order; other data fills no cell.
         ''' </summary>
         Public Function AppendNode(nodeData As Object, parent As Object) As TreeListNode
             Dim parentNode = TryCast(parent, TreeListNode)
@@ -188,8 +188,6 @@ Namespace DevExpress.XtraTreeList
             Dim node = NewNode()
             If TypeOf nodeData Is Object() Then
                 node.Values.AddRange(DirectCast(nodeData, Object()))
-            ElseIf nodeData IsNot Nothing Then
-                node.Values.Add(nodeData)
             End If
             Dim owner = If(parentNode Is Nothing, Nodes, parentNode.Nodes)
             node.Owner = owner
