@@ -59,10 +59,10 @@ Namespace DevExpress.XtraBars.Docking2010.Customization
 
         Public Sub New(owner As Form, action As Views.WindowsUI.FlyoutAction, properties As Views.WindowsUI.FlyoutProperties)
             Me.New(owner)
-            Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Padding = New System.Windows.Forms.Padding(20)}
+            Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .WrapContents = False, .AutoSize = True, .Padding = New System.Windows.Forms.Padding(20)}
             panel.Controls.Add(New Label With {.Text = action.Caption, .Font = New Font(Font.FontFamily, 14, FontStyle.Bold), .AutoSize = True})
             panel.Controls.Add(New Label With {.Text = action.Description, .AutoSize = True, .MaximumSize = New Size(560, 0)})
-            Dim buttons As New FlowLayoutPanel With {.AutoSize = True}
+            Dim buttons As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
             For Each cmd In action.Commands
                 buttons.Controls.Add(New Button With {.Text = cmd.Text, .DialogResult = cmd.Result, .AutoSize = True})
             Next
