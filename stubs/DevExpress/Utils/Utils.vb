@@ -174,16 +174,24 @@ Namespace DevExpress.Utils
         Public Property ToolTip As String
     End Class
 
-    ''' <summary>Shows hints with a WinForms ToolTip on the control under the given screen point.</summary>
+    ''' <summary>
+    ''' Shows hints on the control under the given screen point, drawn over it below and right of
+    ''' the pointer (kept inside the control), so that they take no clicks: a click goes to the
+    ''' control under the pointer. A hint hides after the suite's default AutoPopDelay (5 s), and when
+    ''' the pointer leaves that control or a mouse button is pressed on it.
+    ''' </summary>
     Public Class ToolTipController
         Inherits Component
 
-        Private ReadOnly _tip As New ToolTip
+        Private ReadOnly _timer As New Timer With {.Interval = 5000}
         Private _shownOn As Control
+        Private _hint As Rectangle
+        Private _text As String
 
         Public Event BeforeShow As EventHandler(Of ToolTipControllerShowEventArgs)
 
         Public Sub New()
+            AddHandler _timer.Tick, AddressOf HideOnLeave
         End Sub
 
         Public Sub ShowHint(text As String, location As Point)
@@ -193,13 +201,42 @@ Namespace DevExpress.Utils
             RaiseEvent BeforeShow(Me, e)
             HideHint()
             _shownOn = target
+            _text = e.ToolTip
+            AddHandler target.Paint, AddressOf DrawHint
+            AddHandler target.MouseLeave, AddressOf HideOnLeave
+            AddHandler target.MouseDown, AddressOf HideOnMouseDown
             Dim p = target.PointToClient(location)
-            _tip.Show(e.ToolTip, target, p.X + 12, p.Y + 16)
+            Dim size = TextRenderer.MeasureText(_text, target.Font) + New Size(6, 4)
+            _hint = New Rectangle(Math.Max(0, Math.Min(p.X + 12, target.ClientSize.Width - size.Width - 1)),
+                                  Math.Max(0, Math.Min(p.Y + 16, target.ClientSize.Height - size.Height - 1)), size.Width, size.Height)
+            target.Invalidate(New Rectangle(_hint.Location, _hint.Size + New Size(1, 1)))
+            _timer.Start()
         End Sub
 
         Public Sub HideHint()
-            If _shownOn IsNot Nothing AndAlso Not _shownOn.IsDisposed Then _tip.Hide(_shownOn)
+            _timer.Stop()
+            If _shownOn IsNot Nothing Then
+                RemoveHandler _shownOn.Paint, AddressOf DrawHint
+                RemoveHandler _shownOn.MouseLeave, AddressOf HideOnLeave
+                RemoveHandler _shownOn.MouseDown, AddressOf HideOnMouseDown
+                If Not _shownOn.IsDisposed Then _shownOn.Invalidate(New Rectangle(_hint.Location, _hint.Size + New Size(1, 1)))
+            End If
             _shownOn = Nothing
+        End Sub
+
+        Private Sub DrawHint(sender As Object, e As PaintEventArgs)
+            e.Graphics.FillRectangle(SystemBrushes.Info, _hint)
+            e.Graphics.DrawRectangle(SystemPens.InfoText, _hint)
+            TextRenderer.DrawText(e.Graphics, _text, DirectCast(sender, Control).Font, _hint, SystemColors.InfoText,
+                                  TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+        End Sub
+
+        Private Sub HideOnLeave(sender As Object, e As EventArgs)
+            HideHint()
+        End Sub
+
+        Private Sub HideOnMouseDown(sender As Object, e As MouseEventArgs)
+            HideHint()
         End Sub
 
         Private Shared Function ControlAt(location As Point) As Control
@@ -218,7 +255,7 @@ Namespace DevExpress.Utils
         End Function
 
         Protected Overrides Sub Dispose(disposing As Boolean)
-            If disposing Then _tip.Dispose()
+            If disposing Then _timer.Dispose()
             MyBase.Dispose(disposing)
         End Sub
     End Class
