@@ -74,9 +74,9 @@ Namespace DevExpress.XtraLayout
     ''' starting point: each pass gives hidden items and collapsed groups no room, moves what lies
     ''' below up (or down when a group grows), spreads a width change over the items that may
     ''' stretch, puts table-group items in their cells and stacks items added at run time below the
-    ''' rest of their group; spare height below the items goes to empty space or container items,
-    ''' missing height is taken from empty space or memo items. A control keeps its place inside its
-    ''' item and its own height, unless it is a container or a memo.
+    ''' rest of their group; spare height below the items goes to empty space or to container, tree
+    ''' and grid items, missing height is taken from empty space or memo items. A control keeps its
+    ''' place inside its item and its own height, unless it is a container, memo, tree or grid.
     ''' </summary>
     Public Class LayoutControl
         Inherits ContainerControl
@@ -504,10 +504,17 @@ Namespace DevExpress.XtraLayout
             PlaceCaption(lc, shown AndAlso TextVisible AndAlso Not String.IsNullOrEmpty(Text) AndAlso _control IsNot Nothing)
         End Sub
 
-        ''' <summary>Containers and memos take the item's height; other controls keep their own.</summary>
+        ''' <summary>Containers, memos, trees and grids take the item's height; other controls keep their own.</summary>
         Friend ReadOnly Property TakesHeight As Boolean
             Get
-                Return TypeOf _control Is ScrollableControl OrElse TypeOf _control Is DevExpress.XtraEditors.MemoEdit
+                Return Fills OrElse TypeOf _control Is DevExpress.XtraEditors.MemoEdit
+            End Get
+        End Property
+
+        ''' <summary>Containers, trees and grids also take the spare height of the layout.</summary>
+        Friend ReadOnly Property Fills As Boolean
+            Get
+                Return TypeOf _control Is ScrollableControl OrElse TypeOf _control Is DevExpress.XtraTreeList.TreeList OrElse TypeOf _control Is DevExpress.XtraGrid.GridControl
             End Get
         End Property
 
@@ -796,8 +803,8 @@ Namespace DevExpress.XtraLayout
 
         ''' <summary>
         ''' Spreads extra height over the rows where only empty space items lie or, if there are
-        ''' none, only empty space and items holding a container control; what lies below moves down.
-        ''' Missing height is taken the same way, from memos instead of containers, when the empty
+        ''' none, only empty space and items holding a container, tree or grid; what lies below moves
+        ''' down. Missing height is taken the same way, from memos instead of those, when the empty
         ''' space alone is too short.
         ''' </summary>
         Friend Sub Stretch(extra As Integer)
@@ -805,7 +812,7 @@ Namespace DevExpress.XtraLayout
             Dim edges = shown.SelectMany(Function(i) {i.Rect.Top, i.Rect.Bottom}).Distinct().OrderBy(Function(e) e).ToList()
             For Each containers In {False, True}
                 Dim flexible = Enumerable.Range(0, Math.Max(0, edges.Count - 1)).Where(Function(k) shown.All(Function(i) i.Rect.Bottom <= edges(k) OrElse i.Rect.Top >= edges(k + 1) OrElse
-                    (TypeOf i Is EmptySpaceItem AndAlso Not TypeOf i Is SplitterItem) OrElse (containers AndAlso If(extra > 0, TypeOf TryCast(i, LayoutControlItem)?.Control Is ScrollableControl, TypeOf TryCast(i, LayoutControlItem)?.Control Is DevExpress.XtraEditors.MemoEdit)))).ToList()
+                    (TypeOf i Is EmptySpaceItem AndAlso Not TypeOf i Is SplitterItem) OrElse (containers AndAlso If(extra > 0, If(TryCast(i, LayoutControlItem)?.Fills, False), TypeOf TryCast(i, LayoutControlItem)?.Control Is DevExpress.XtraEditors.MemoEdit)))).ToList()
                 Dim total = flexible.Sum(Function(k) edges(k + 1) - edges(k))
                 If total = 0 OrElse (Not containers AndAlso total < -extra) Then Continue For
                 extra = Math.Max(extra, -total)
