@@ -449,7 +449,7 @@ Namespace DevExpress.XtraGrid.Views.Base
             _syncing = True
             Try
                 g.Grid.Rows.Clear()
-                g.Grid.SetColumns(captions, widths, tags)
+                g.Grid.SetColumns(captions, widths, tags, If(TryCast(Me, GridView)?.OptionsView.ColumnAutoWidth, True))
                 Dim rows As New List(Of DataGridViewRow)
                 For h = 0 To _rows.Count - 1
                     Dim row As New DataGridViewRow

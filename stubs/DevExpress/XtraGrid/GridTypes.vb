@@ -249,6 +249,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
     End Class
 
     Public Class GridOptionsView
+        ''' <summary>The columns fill the view's width, in proportion to their widths.</summary>
+        Public Property ColumnAutoWidth As Boolean = True
         Public Property ShowGroupPanel As Boolean = True
         Public Property ShowIndicator As Boolean = True
         Public Property ShowFilterPanelMode As DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode

@@ -30,8 +30,13 @@ Namespace DevExpress.XtraGrid
         Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
         End Sub
 
-        ''' <summary>Shows one text column per tag (rebuilt only when the tags change).</summary>
-        Public Sub SetColumns(captions As IList(Of String), widths As IList(Of Integer), tags As IList(Of Object))
+        ''' <summary>
+        ''' Shows one text column per tag (rebuilt only when the tags change). With autoWidth the
+        ''' tagged columns share the client width in proportion to their widths (the untagged
+        ''' selection column keeps its own); without it all keep their widths and the grid scrolls.
+        ''' The first column is never narrower than indent (the tree's node indent) and 20 pixels.
+        ''' </summary>
+        Public Sub SetColumns(captions As IList(Of String), widths As IList(Of Integer), tags As IList(Of Object), autoWidth As Boolean, Optional indent As Integer = 0)
             If Not tags.SequenceEqual(Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Tag)) Then
                 Rows.Clear()
                 Columns.Clear()
@@ -41,7 +46,11 @@ Namespace DevExpress.XtraGrid
             End If
             For i = 0 To tags.Count - 1
                 Columns(i).HeaderText = captions(i)
-                Columns(i).Width = Math.Max(widths(i), 20)
+                Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+                Columns(i).MinimumWidth = If(i = 0, indent, 0) + 20
+                Columns(i).Width = Math.Max(widths(i), Columns(i).MinimumWidth)
+                Columns(i).FillWeight = Columns(i).Width
+                If autoWidth AndAlso tags(i) IsNot Nothing Then Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             Next
         End Sub
 

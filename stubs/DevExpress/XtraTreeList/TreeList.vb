@@ -568,8 +568,9 @@ Namespace DevExpress.XtraTreeList
                 Dim cols = Columns.Where(Function(c) c.Visible).OrderBy(Function(c) c.VisibleIndex).ToList()
                 _rows = AllNodes(True)
                 Dim widths = cols.Select(Function(c) c.Width).ToList()
-                If widths.Count > 0 AndAlso _rows.Count > 0 Then widths(0) += _rows.Max(Function(n) Indent(n))
-                _grid.SetColumns(cols.Select(Function(c) c.Caption).ToList(), widths, cols.Cast(Of Object).ToList())
+                Dim deepest = If(_rows.Count > 0, _rows.Max(Function(n) Indent(n)), 0)
+                If widths.Count > 0 Then widths(0) += deepest
+                _grid.SetColumns(cols.Select(Function(c) c.Caption).ToList(), widths, cols.Cast(Of Object).ToList(), OptionsView.AutoWidth, deepest)
                 _grid.ColumnHeadersVisible = OptionsView.ShowColumns
                 Dim rows As New List(Of DataGridViewRow)
                 For Each n In _rows

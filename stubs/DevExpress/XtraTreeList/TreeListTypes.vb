@@ -121,6 +121,18 @@ Namespace DevExpress.XtraTreeList
         Friend Owner As TreeList
         Private _showCheckBoxes As Boolean
         Private _showColumns As Boolean = True
+        Private _autoWidth As Boolean = True
+
+        ''' <summary>The shown columns fill the tree's width, in proportion to their widths.</summary>
+        Public Property AutoWidth As Boolean
+            Get
+                Return _autoWidth
+            End Get
+            Set(value As Boolean)
+                _autoWidth = value
+                Owner?.InvalidateView()
+            End Set
+        End Property
 
         Public Property ShowCheckBoxes As Boolean
             Get
