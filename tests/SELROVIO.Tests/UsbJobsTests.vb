@@ -47,7 +47,7 @@ Public Class UsbJobsTests
         Dim main = UsbJobs.NewHall(keyboard:=False)
         UsbJobs.Verify(main)
         For Each t In {"tabPE", "tabADDR", "tabSRC"}
-            File.Open(Funzioni.ProjMan.get_plant_list()(0).GetPathName.Replace("\", "/") & "/bin/" & t & ".bin", FileMode.Open, FileAccess.Write).Dispose()
+            File.Open(UsbJobs.TablePath(0, t), FileMode.Open, FileAccess.Write).Dispose()
         Next
         Dim log = UsbJobs.Download(main, -1, 0)
         Assert.Equal("Successfully programmed!", log.Last())
@@ -176,7 +176,12 @@ Friend NotInheritable Class UsbJobs
 
     ''' <summary>A compiled table of the rack at that index of the plant list.</summary>
     Shared Function Table(rack As Integer, name As String) As Byte()
-        Return File.ReadAllBytes(Funzioni.ProjMan.get_plant_list()(rack).GetPathName.Replace("\", "/") & "/bin/" & name & ".bin")
+        Return File.ReadAllBytes(TablePath(rack, name))
+    End Function
+
+    ''' <summary>The file of that compiled table.</summary>
+    Shared Function TablePath(rack As Integer, name As String) As String
+        Return Funzioni.ProjMan.get_plant_list()(rack).GetPathName.Replace("\", "/") & "/bin/" & name & ".bin"
     End Function
 
     ''' <summary>The 10-byte name field at that offset.</summary>

@@ -191,7 +191,7 @@ Namespace DevExpress.Utils
         Public Event BeforeShow As EventHandler(Of ToolTipControllerShowEventArgs)
 
         Public Sub New()
-            AddHandler _timer.Tick, AddressOf HideOnLeave
+            AddHandler _timer.Tick, AddressOf HideOnEvent
         End Sub
 
         Public Sub ShowHint(text As String, location As Point)
@@ -203,13 +203,13 @@ Namespace DevExpress.Utils
             _shownOn = target
             _text = e.ToolTip
             AddHandler target.Paint, AddressOf DrawHint
-            AddHandler target.MouseLeave, AddressOf HideOnLeave
+            AddHandler target.MouseLeave, AddressOf HideOnEvent
             AddHandler target.MouseDown, AddressOf HideOnMouseDown
             Dim p = target.PointToClient(location)
-            Dim size = TextRenderer.MeasureText(_text, target.Font) + New Size(6, 4)
-            _hint = New Rectangle(Math.Max(0, Math.Min(p.X + 12, target.ClientSize.Width - size.Width - 1)),
-                                  Math.Max(0, Math.Min(p.Y + 16, target.ClientSize.Height - size.Height - 1)), size.Width, size.Height)
-            target.Invalidate(New Rectangle(_hint.Location, _hint.Size + New Size(1, 1)))
+            Dim size = TextRenderer.MeasureText(_text, target.Font) + New Size(7, 5)
+            _hint = New Rectangle(Math.Max(0, Math.Min(p.X + 12, target.ClientSize.Width - size.Width)),
+                                  Math.Max(0, Math.Min(p.Y + 16, target.ClientSize.Height - size.Height)), size.Width, size.Height)
+            target.Invalidate(_hint)
             _timer.Start()
         End Sub
 
@@ -217,21 +217,21 @@ Namespace DevExpress.Utils
             _timer.Stop()
             If _shownOn IsNot Nothing Then
                 RemoveHandler _shownOn.Paint, AddressOf DrawHint
-                RemoveHandler _shownOn.MouseLeave, AddressOf HideOnLeave
+                RemoveHandler _shownOn.MouseLeave, AddressOf HideOnEvent
                 RemoveHandler _shownOn.MouseDown, AddressOf HideOnMouseDown
-                If Not _shownOn.IsDisposed Then _shownOn.Invalidate(New Rectangle(_hint.Location, _hint.Size + New Size(1, 1)))
+                If Not _shownOn.IsDisposed Then _shownOn.Invalidate(_hint)
             End If
             _shownOn = Nothing
         End Sub
 
         Private Sub DrawHint(sender As Object, e As PaintEventArgs)
             e.Graphics.FillRectangle(SystemBrushes.Info, _hint)
-            e.Graphics.DrawRectangle(SystemPens.InfoText, _hint)
+            e.Graphics.DrawRectangle(SystemPens.InfoText, _hint.X, _hint.Y, _hint.Width - 1, _hint.Height - 1)
             TextRenderer.DrawText(e.Graphics, _text, DirectCast(sender, Control).Font, _hint, SystemColors.InfoText,
                                   TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
         End Sub
 
-        Private Sub HideOnLeave(sender As Object, e As EventArgs)
+        Private Sub HideOnEvent(sender As Object, e As EventArgs)
             HideHint()
         End Sub
 
