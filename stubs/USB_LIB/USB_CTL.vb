@@ -6,7 +6,9 @@
 '   sd\               the SD card: 39 erases it, 40 (43/45 for long names) makes folders, 41 (44/46) creates a file,
 '                     42 appends 62-byte blocks (48 = ASCII count of unused bytes in the next block), 47 closes;
 '                     52/54/56 act on LOOPPRJ.BLP, 51/53/55 on PROJECT.BLP (length, 32-bit byte sum)
-'   tables\<cmd>.bin  the data of every other command (table transfers), appended in order
+'   tables\<cmd>.bin  the data of every other command (table transfers), appended in order; a table's
+'                     erase command (101, 105, 108, 112, 116, 120, 123) empties the table of the
+'                     command after it, its save command
 Imports System.IO
 Imports System.Text
 
@@ -189,6 +191,10 @@ Namespace USB_LIB
                     Put(rx, Ini("uid", 1))
                 Case 57, USB_CMD.CMD_GET_INFO_PROD
                     ' status only (57: USB_SEND disconnects after the reply)
+                Case 101, 105, 108, 112, 116, 120, 123
+                    Dim tab = Path.Combine(devDir, "tables", (cmd + 1) & ".bin")
+                    Directory.CreateDirectory(Path.GetDirectoryName(tab))
+                    File.WriteAllBytes(tab, New Byte() {})
                 Case Else
                     Dim tab = Path.Combine(devDir, "tables", cmd & ".bin")
                     Directory.CreateDirectory(Path.GetDirectoryName(tab))

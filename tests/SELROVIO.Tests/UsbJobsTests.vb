@@ -44,6 +44,7 @@ Public Class UsbJobsTests
         Dim device = UsbJobs.Attach("uid=4660")
         ' A rack without events, compiled by Verify, which leaves its empty tables closed, then
         ' downloaded twice (first with no rack chosen): each compile writes its tables afresh.
+        ' Then the device is programmed again after a change.
         Dim main = UsbJobs.NewHall(keyboard:=False)
         UsbJobs.Verify(main)
         For Each t In {"tabPE", "tabADDR", "tabSRC"}
@@ -52,12 +53,16 @@ Public Class UsbJobsTests
         Dim log = UsbJobs.Download(main, -1, 0)
         Assert.Equal("Successfully programmed!", log.Last())
         Assert.DoesNotContain(log, Function(l) l.Contains("error"))
+        ' A keyboard added, and a second Download: each table is erased before it is sent again.
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.Rack)
+        TestApp.Menu(main, "TsmItemAddVVF")
+        Assert.Equal("Successfully programmed!", UsbJobs.Download(main, 0).Last())
 
         Dim sent As New Dictionary(Of String, LoopCompiler.tBINTABLE) From {
             {"tabSRC", compilerLIB.tabSRC}, {"tabPE", compilerLIB.tabPE}, {"tabSLOTS", compilerLIB.tabSLOTS}, {"tabSLU", compilerLIB.tabSLU},
             {"tabKBD", compilerLIB.tabKBD}, {"tabADDR", compilerLIB.tabADDR}, {"tabDAB", compilerLIB.tabDAB}}
-        ' Tables left empty (no events) are not sent.
-        For Each t In sent.Where(Function(s) UsbJobs.Table(0, s.Key).Length > 0)
+        Assert.Equal(32, UsbJobs.Table(0, "tabKBD").Length)
+        For Each t In sent
             Assert.Equal(UsbJobs.Table(0, t.Key), File.ReadAllBytes(Path.Combine(device, "tables", CInt(t.Value.cmdSAVE) & ".bin")))
         Next
         Dim archive = File.ReadAllBytes(Path.Combine(device, "sd", "LOOPPRJ.BLP"))
