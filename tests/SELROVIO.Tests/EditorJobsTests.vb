@@ -93,9 +93,12 @@ Public Class EditorJobsTests
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMZA"))
         TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
-        Dim audio = TestApp.Field(Of AudioConfiguration)(Shown(Of SettingSinglePlant)(main), "AudioConfiguration")
-        Dim args As New DevExpress.XtraEditors.Controls.ButtonPressedEventArgs(Nothing)
-        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(audio, "ADD_FILE_BUT_ButtonClick", args), path:=wav))
+        Dim editor = Shown(Of SettingSinglePlant)(main)
+        Dim audio = TestApp.Field(Of AudioConfiguration)(editor, "AudioConfiguration")
+        ' The "…" button that adds a file lies inside the rack editor's visible area.
+        Dim add = TestApp.Field(Of Control)(audio, "ADD_FILE_BUT").Controls.OfType(Of Panel)().Single().Controls.OfType(Of Button)().Single()
+        Assert.True(editor.RectangleToScreen(editor.ClientRectangle).Contains(add.RectangleToScreen(add.ClientRectangle)))
+        Assert.Empty(Dialogs.Run(Sub() add.PerformClick(), path:=wav))
         Dim grid = TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "GridViewFileList")
         grid.SetRowCellValue(0, "SavedSD", True)
         ' The zone is ticked in the message cell's drop-down, shown under the cell; closing it fills the cell.
@@ -108,7 +111,7 @@ Public Class EditorJobsTests
         zones.ClosePopup()
         Assert.Contains("recompiled", Assert.Single(Apply(main)))
         ' The same name again: Yes replaces the file and keeps the row's zones; No would ask for a new name ("gong").
-        Assert.Contains("Yes", Assert.Single(Dialogs.Run(Sub() TestApp.Raise(audio, "ADD_FILE_BUT_ButtonClick", args), DialogResult.Yes, wav,
+        Assert.Contains("Yes", Assert.Single(Dialogs.Run(Sub() add.PerformClick(), DialogResult.Yes, wav,
                                                          fill:=Sub(f) Array.ForEach(f.Controls.Find("txtNewName", True), Sub(t) t.Text = "gong"))))
         Assert.Empty(Apply(main))
 

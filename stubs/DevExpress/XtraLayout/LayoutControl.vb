@@ -151,10 +151,14 @@ Namespace DevExpress.XtraLayout
             SuspendLayout()
             Try
                 Frames.Clear()
-                Dim width = CInt(ClientSize.Width / ScaleFactor.Width)
-                _root.Rect = New Rectangle(0, 0, width, _root.Measure(width))
-                Dim extra = CInt(ClientSize.Height / ScaleFactor.Height) - _root.Rect.Height
-                If Not AutoSize AndAlso extra <> 0 AndAlso _root.Expanded Then _root.Stretch(extra)
+                ' Items that still do not fit scroll, and make room for the scroll bar.
+                Dim tall = CInt(Size.Height / ScaleFactor.Height)
+                For Each bar In {0, SystemInformation.VerticalScrollBarWidth}
+                    Dim wide = CInt((Size.Width - bar) / ScaleFactor.Width)
+                    _root.Rect = New Rectangle(0, 0, wide, _root.Measure(wide))
+                    If Not AutoSize AndAlso _root.Rect.Height <> tall AndAlso _root.Expanded Then _root.Stretch(tall - _root.Rect.Height)
+                    If AutoSize OrElse _root.Rect.Height <= tall Then Exit For
+                Next
                 _rootHeight = CInt(_root.Rect.Height * ScaleFactor.Height)
                 _root.Place(Me, Point.Empty, _root.IsShown)
                 For Each item In HiddenItems.OfType(Of LayoutControlItem)()
@@ -162,7 +166,8 @@ Namespace DevExpress.XtraLayout
                 Next
                 If AutoSize Then Height = _rootHeight
             Finally
-                ResumeLayout(False)
+                ' The layout pass shows or hides the scroll bars for the controls' new places.
+                ResumeLayout(True)
                 _busy = False
             End Try
             Invalidate()
@@ -196,9 +201,11 @@ Namespace DevExpress.XtraLayout
             If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf UpdateLayout))
         End Sub
 
+        ''' <summary>Lays out, and once the handle is made shows the scroll bars that the layout needs.</summary>
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
             UpdateLayout()
+            BeginInvoke(New MethodInvoker(AddressOf PerformLayout))
         End Sub
 
         ''' <summary>The items place the controls: a control's Dock or Anchor does not move it.</summary>
@@ -353,9 +360,22 @@ Namespace DevExpress.XtraLayout
             Return _width
         End Function
 
+        ''' <summary>Width the item needs at the least when its group is narrower than the designer's.</summary>
+        Friend Overridable Function MinWidth() As Integer
+            Return 0
+        End Function
+
         ''' <summary>Height the item wants for the given width.</summary>
         Friend Overridable Function Measure(width As Integer) As Integer
             Return Size.Height
+        End Function
+
+        ''' <summary>
+        ''' When its group is stretched: above 0 if the item can take more height (grow), else the
+        ''' height it can give up. The first pass asks empty space only, the second the rest.
+        ''' </summary>
+        Friend Overridable Function Slack(grow As Boolean, containers As Boolean) As Integer
+            Return 0
         End Function
 
         Friend Overridable Sub Calibrate(origin As Point)
@@ -397,6 +417,7 @@ Namespace DevExpress.XtraLayout
         Private _room As Size
         Private _caption As Label
         Private _lastShown As Boolean?
+        Private Const MinControlSize As Integer = 20
 
         Public Sub New()
             OptionsTableLayoutItem = New OptionsTableLayoutItem(Me)
@@ -455,15 +476,37 @@ Namespace DevExpress.XtraLayout
             Changed()
         End Sub
 
+        ''' <summary>The item's custom minimum, else the room around the control and the control's minimum.</summary>
+        Friend Overrides Function MinWidth() As Integer
+            If SizeConstraintsType = SizeConstraintsType.Custom AndAlso _minSize.Width > 0 Then Return _minSize.Width
+            If _control Is Nothing Then Return 0
+            Return Room().Width + Math.Max(CInt(_control.MinimumSize.Width / Host.ScaleFactor.Width), MinControlSize)
+        End Function
+
         Friend Overrides Function FixedWidth() As Integer
             If SizeConstraintsType = SizeConstraintsType.Custom AndAlso _maxSize.Width > 0 Then Return If(_minSize.Width = _maxSize.Width, _maxSize.Width, Math.Min(Size.Width, _maxSize.Width))
             If MyBase.FixedWidth() > 0 Then Return MyBase.FixedWidth()
             Return If(_control IsNot Nothing AndAlso _control.MaximumSize.Width > 0, Size.Width, 0)
         End Function
 
+        ''' <summary>A container or memo that does not size itself is as tall as the designer's item.</summary>
         Friend Overrides Function Measure(width As Integer) As Integer
-            If _control Is Nothing Then Return Size.Height
+            If _control Is Nothing OrElse (TakesHeight AndAlso Not _control.AutoSize AndAlso Not Size.IsEmpty) Then Return Size.Height
             Return CInt(_natural / Host.ScaleFactor.Height) + Room().Height
+        End Function
+
+        ''' <summary>
+        ''' In the second pass a container, tree or grid can take any height and, like a memo, give
+        ''' what lies above its minimum height: the control's minimum size or, where it sets none, a
+        ''' container's own height and a row for the others.
+        ''' </summary>
+        Friend Overrides Function Slack(grow As Boolean, containers As Boolean) As Integer
+            If Not containers OrElse Not If(grow, Fills, TakesHeight) Then Return 0
+            If grow Then Return Integer.MaxValue
+            Dim own = If(_control.MinimumSize.Height > 0, _control.MinimumSize.Height, If(TypeOf _control Is ScrollableControl, _natural, 0))
+            Dim least = Math.Max(CInt(own / Host.ScaleFactor.Height), MinControlSize) + Room().Height
+            If SizeConstraintsType = SizeConstraintsType.Custom Then least = Math.Max(least, _minSize.Height)
+            Return Math.Max(0, Rect.Height - least)
         End Function
 
         Friend Overrides Sub Calibrate(origin As Point)
@@ -594,6 +637,10 @@ Namespace DevExpress.XtraLayout
 
     Public Class EmptySpaceItem
         Inherits LayoutControlItem
+
+        Friend Overrides Function Slack(grow As Boolean, containers As Boolean) As Integer
+            Return If(grow, Integer.MaxValue, Rect.Height)
+        End Function
     End Class
 
     Public Class SplitterItem
@@ -601,6 +648,15 @@ Namespace DevExpress.XtraLayout
 
         Friend Overrides Function FixedWidth() As Integer
             Return Size.Width
+        End Function
+
+        Friend Overrides Function MinWidth() As Integer
+            Return Size.Width
+        End Function
+
+        ''' <summary>A splitter between columns follows their height; one between rows keeps its own.</summary>
+        Friend Overrides Function Slack(grow As Boolean, containers As Boolean) As Integer
+            Return If(Size.Height > Size.Width, MyBase.Slack(grow, containers), 0)
         End Function
     End Class
 
@@ -734,13 +790,14 @@ Namespace DevExpress.XtraLayout
         ''' <summary>
         ''' Maps the designer's column edges onto the new width: spans that no shown item covers
         ''' close, spans covered by a fixed-width item keep their size, the rest share what is
-        ''' left (a narrower width is taken from spans of empty space items first). Then each item
-        ''' goes right below the items that touched its top in the designer.
+        ''' left. A narrower width is taken from spans of empty space items first, then from all
+        ''' spans, each in proportion to what it has above the least width of the items over it.
+        ''' Then each item goes right below the items that touched its top in the designer.
         ''' Returns the height used.
         ''' </summary>
         Private Function ArrangeRegular(width As Integer) As Integer
             Dim placed = Items.Where(Function(i) Not i.Size.IsEmpty).ToList()
-            Dim edges = placed.SelectMany(Function(i) {i.Location.X, i.Location.X + i.Size.Width}).Concat({0}).Distinct().OrderBy(Function(e) e).ToList()
+            Dim edges = ColumnEdges(placed)
             Dim lengths(edges.Count - 1) As Double
             Dim flexible(edges.Count - 1) As Boolean
             Dim empty(edges.Count - 1) As Boolean
@@ -764,6 +821,17 @@ Namespace DevExpress.XtraLayout
                     If empty(k) Then lengths(k) += cut * lengths(k) / spare
                 Next
                 extra -= cut
+            End If
+            If extra < 0 Then
+                Dim least = LeastEdges(placed, edges), now(edges.Count - 1) As Double
+                For k = 1 To edges.Count - 1
+                    now(k) = now(k - 1) + lengths(k - 1)
+                Next
+                Dim t = If(now.Last() > least.Last(), Math.Max(0, (width - least.Last()) / (now.Last() - least.Last())), 1)
+                For k = 0 To edges.Count - 2
+                    lengths(k) = least(k + 1) - least(k) + t * (now(k + 1) - least(k + 1) - now(k) + least(k))
+                Next
+                extra = 0
             End If
             Dim flex = Enumerable.Range(0, edges.Count).Where(Function(k) flexible(k)).Sum(Function(k) lengths(k))
             Dim newEdge As New Dictionary(Of Integer, Integer)
@@ -797,40 +865,91 @@ Namespace DevExpress.XtraLayout
             Return used
         End Function
 
+        Private Shared Function ColumnEdges(placed As List(Of BaseLayoutItem)) As List(Of Integer)
+            Return placed.SelectMany(Function(i) {i.Location.X, i.Location.X + i.Size.Width}).Concat({0}).Distinct().OrderBy(Function(e) e).ToList()
+        End Function
+
+        ''' <summary>The least place of each column edge at which every shown item keeps its least width.</summary>
+        Private Shared Function LeastEdges(placed As List(Of BaseLayoutItem), edges As List(Of Integer)) As Double()
+            Dim least(edges.Count - 1) As Double
+            For k = 1 To edges.Count - 1
+                Dim edge = edges(k)
+                least(k) = least(k - 1)
+                For Each i In placed.Where(Function(p) p.IsShown AndAlso p.Location.X + p.Size.Width = edge)
+                    least(k) = Math.Max(least(k), least(edges.IndexOf(i.Location.X)) + i.MinWidth())
+                Next
+            Next
+            Return least
+        End Function
+
+        Friend Overrides Function MinWidth() As Integer
+            Dim placed = Items.Where(Function(i) Not i.Size.IsEmpty).ToList()
+            Return Insets().Horizontal + CInt(LeastEdges(placed, ColumnEdges(placed)).Last())
+        End Function
+
         Private Shared Function Beside(a As BaseLayoutItem, b As BaseLayoutItem) As Boolean
             Return a.Location.X + a.Size.Width = b.Location.X AndAlso a.Location.Y = b.Location.Y AndAlso a.Size.Height = b.Size.Height
         End Function
 
         ''' <summary>
         ''' Spreads extra height over the rows where only empty space items lie or, if there are
-        ''' none, only empty space and items holding a container, tree or grid; what lies below moves
-        ''' down. Missing height is taken the same way, from memos instead of those, when the empty
-        ''' space alone is too short.
+        ''' none, only items that can take it (see Slack); what lies below moves down. Missing
+        ''' height is taken the same way, from empty space first, then from containers, trees,
+        ''' grids, memos and the groups that hold them, each down to its minimum height.
+        ''' Returns the height given or taken.
         ''' </summary>
-        Friend Sub Stretch(extra As Integer)
-            Dim shown = Items.Where(Function(i) i.IsShown AndAlso i.Rect.Height > 0).ToList()
-            Dim edges = shown.SelectMany(Function(i) {i.Rect.Top, i.Rect.Bottom}).Distinct().OrderBy(Function(e) e).ToList()
+        Friend Function Stretch(extra As Integer) As Integer
+            Dim done = 0
             For Each containers In {False, True}
-                Dim flexible = Enumerable.Range(0, Math.Max(0, edges.Count - 1)).Where(Function(k) shown.All(Function(i) i.Rect.Bottom <= edges(k) OrElse i.Rect.Top >= edges(k + 1) OrElse
-                    (TypeOf i Is EmptySpaceItem AndAlso Not TypeOf i Is SplitterItem) OrElse (containers AndAlso If(extra > 0, If(TryCast(i, LayoutControlItem)?.Fills, False), TypeOf TryCast(i, LayoutControlItem)?.Control Is DevExpress.XtraEditors.MemoEdit)))).ToList()
-                Dim total = flexible.Sum(Function(k) edges(k + 1) - edges(k))
-                If total = 0 OrElse (Not containers AndAlso total < -extra) Then Continue For
-                extra = Math.Max(extra, -total)
-                Dim moved As New Dictionary(Of Integer, Integer)
-                Dim shift = 0.0
-                For k = 0 To edges.Count - 1
-                    moved(edges(k)) = edges(k) + CInt(shift)
-                    If flexible.Contains(k) Then shift += extra * (edges(k + 1) - edges(k)) / total
-                Next
-                For Each i In shown
-                    i.Rect = New Rectangle(i.Rect.X, moved(i.Rect.Top), i.Rect.Width, moved(i.Rect.Bottom) - moved(i.Rect.Top))
-                Next
-                Rect.Height += extra
-                Return
+                Do While done <> extra
+                    Dim shown = Items.Where(Function(i) i.IsShown AndAlso i.Rect.Height > 0).ToList()
+                    Dim slack = shown.ToDictionary(Function(i) i, Function(i) i.Slack(extra > 0, containers))
+                    Dim edges = shown.SelectMany(Function(i) {i.Rect.Top, i.Rect.Bottom}).Distinct().OrderBy(Function(e) e).ToList()
+                    Dim flexible = Enumerable.Range(0, Math.Max(0, edges.Count - 1)).Where(Function(k) shown.All(Function(i) i.Rect.Bottom <= edges(k) OrElse i.Rect.Top >= edges(k + 1) OrElse slack(i) > 0)).ToList()
+                    Dim total = flexible.Sum(Function(k) edges(k + 1) - edges(k))
+                    If total = 0 Then Exit Do
+                    ' Each row gives in proportion to its height, so no item gives more than its slack.
+                    Dim part = extra - done
+                    If extra < 0 Then
+                        Dim ratio = shown.Select(Function(i) New With {.Slack = slack(i), .Rows = flexible.Where(Function(k) edges(k) >= i.Rect.Top AndAlso edges(k + 1) <= i.Rect.Bottom).Sum(Function(k) edges(k + 1) - edges(k))}) _
+                            .Where(Function(i) i.Rows > 0).Select(Function(i) i.Slack / i.Rows).DefaultIfEmpty(1).Min()
+                        part = Math.Max(part, -CInt(Math.Floor(Math.Min(1, ratio) * total)))
+                        If part = 0 Then Exit Do
+                    End If
+                    Dim moved As New Dictionary(Of Integer, Integer)
+                    Dim shift = 0.0
+                    For k = 0 To edges.Count - 1
+                        moved(edges(k)) = edges(k) + CInt(shift)
+                        If flexible.Contains(k) Then shift += part * (edges(k + 1) - edges(k)) / total
+                    Next
+                    For Each i In shown
+                        Dim group = TryCast(i, LayoutGroup), height = moved(i.Rect.Bottom) - moved(i.Rect.Top)
+                        i.Rect = New Rectangle(i.Rect.X, moved(i.Rect.Top), i.Rect.Width, If(group Is Nothing, height, i.Rect.Height))
+                        group?.Stretch(height - i.Rect.Height)
+                    Next
+                    Rect.Height += part
+                    done += part
+                Loop
             Next
-        End Sub
+            Return done
+        End Function
 
-        ''' <summary>Table mode: percent columns share the width left by absolute ones; rows are as tall as their tallest item or their absolute height.</summary>
+        ''' <summary>In the second pass a group can give what its items can: they are shrunk as far as they go, then put back.</summary>
+        Friend Overrides Function Slack(grow As Boolean, containers As Boolean) As Integer
+            If grow OrElse Not containers OrElse Not _expanded Then Return 0
+            Dim saved = Descendants().Concat({Me}).ToDictionary(Function(i) i, Function(i) i.Rect)
+            Dim given = -Stretch(-Rect.Height)
+            For Each item In saved
+                item.Key.Rect = item.Value
+            Next
+            Return given
+        End Function
+
+        Private Function Descendants() As IEnumerable(Of BaseLayoutItem)
+            Return Items.SelectMany(Function(i) If(TryCast(i, LayoutGroup)?.Descendants(), Enumerable.Empty(Of BaseLayoutItem)).Concat({i}))
+        End Function
+
+        ''' <summary>Table mode: percent columns share the width left by absolute ones, each at least as wide as its items' least width; rows are as tall as their tallest item or their absolute height.</summary>
         Private Function ArrangeTable(width As Integer) As Integer
             Dim cols = OptionsTableLayoutGroup.ColumnDefinitions, rows = OptionsTableLayoutGroup.RowDefinitions
             Dim cells = Items.Select(Function(i) If(TryCast(i, LayoutControlItem)?.OptionsTableLayoutItem, New OptionsTableLayoutItem(i))).ToList()
@@ -845,6 +964,9 @@ Namespace DevExpress.XtraLayout
                 ElseIf percent > 0 Then
                     widths(c) = Math.Max(0, width - absolute) * If(c < cols.Count, cols(c).Width, 100) / percent
                 End If
+            Next
+            For i = 0 To cells.Count - 1
+                If Items(i).IsShown Then widths(cells(i).ColumnIndex) = Math.Max(widths(cells(i).ColumnIndex), Items(i).MinWidth())
             Next
             For r = 0 To rows.Count - 1
                 If rows(r).SizeType = SizeType.Absolute Then heights(r) = CInt(rows(r).Height)
