@@ -33,8 +33,9 @@ Namespace DevExpress.XtraGrid
         ''' <summary>
         ''' Shows one text column per tag (rebuilt only when the tags change). With autoWidth the
         ''' tagged columns share the client width in proportion to their widths (the untagged
-        ''' selection column keeps its own); without it all keep their widths and the grid scrolls.
-        ''' The first column is never narrower than indent (the tree's node indent) and 20 pixels.
+        ''' selection column and a tree's first column keep their own); without it all keep their
+        ''' widths and the grid scrolls. Else the first column is never narrower than indent (the
+        ''' tree's node indent) and 20 pixels.
         ''' </summary>
         Public Sub SetColumns(captions As IList(Of String), widths As IList(Of Integer), tags As IList(Of Object), autoWidth As Boolean, Optional indent As Integer = 0)
             If Not tags.SequenceEqual(Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Tag)) Then
@@ -47,10 +48,10 @@ Namespace DevExpress.XtraGrid
             For i = 0 To tags.Count - 1
                 Columns(i).HeaderText = captions(i)
                 Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                Columns(i).MinimumWidth = If(i = 0, indent, 0) + 20
+                Columns(i).MinimumWidth = If(i > 0, 20, If(autoWidth AndAlso indent > 0, widths(0), indent + 20))
                 Columns(i).Width = Math.Max(widths(i), Columns(i).MinimumWidth)
                 Columns(i).FillWeight = Columns(i).Width
-                If autoWidth AndAlso tags(i) IsNot Nothing Then Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                If autoWidth AndAlso tags(i) IsNot Nothing Then Columns(i).AutoSizeMode = If(i = 0 AndAlso indent > 0, DataGridViewAutoSizeColumnMode.None, DataGridViewAutoSizeColumnMode.Fill)
             Next
         End Sub
 

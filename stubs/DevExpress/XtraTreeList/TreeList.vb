@@ -558,6 +558,12 @@ Namespace DevExpress.XtraTreeList
             Return (n.Level + 1) * TreeLevelWidth + If(OptionsView.ShowCheckBoxes, 16, 0)
         End Function
 
+        ''' <summary>Width a cell's value needs: an image or a check box is shown as a 16-pixel icon.</summary>
+        Private Function ContentWidth(value As Object) As Integer
+            If TypeOf value Is Image OrElse TypeOf value Is Boolean Then Return 16
+            Return TextRenderer.MeasureText(If(value, "").ToString(), _grid.Font).Width + 6
+        End Function
+
         ''' <summary>Rebuilds the grid rows from the nodes if they changed.</summary>
         Private Sub EnsureView()
             _posted = False
@@ -569,7 +575,8 @@ Namespace DevExpress.XtraTreeList
                 _rows = AllNodes(True)
                 Dim widths = cols.Select(Function(c) c.Width).ToList()
                 Dim deepest = If(_rows.Count > 0, _rows.Max(Function(n) Indent(n)), 0)
-                If widths.Count > 0 Then widths(0) += deepest
+                ' With AutoWidth the first column takes what its indent and cells need, the others share the rest.
+                If widths.Count > 0 Then widths(0) = deepest + If(OptionsView.AutoWidth, _rows.Select(Function(n) ContentWidth(n.GetValue(cols(0)))).DefaultIfEmpty(0).Max(), widths(0))
                 _grid.SetColumns(cols.Select(Function(c) c.Caption).ToList(), widths, cols.Cast(Of Object).ToList(), OptionsView.AutoWidth, deepest)
                 _grid.ColumnHeadersVisible = OptionsView.ShowColumns
                 Dim rows As New List(Of DataGridViewRow)
