@@ -92,6 +92,8 @@ Namespace DevExpress.XtraEditors
         Private _syncing As Boolean
         Private _inItemCheck As Integer = -1
         Private _drawItem As EventHandler(Of ListBoxDrawItemEventArgs)
+        Private _ownHeight As Integer
+        Private _fitHeight As Integer
 
         Public Event ItemCheck As EventHandler(Of DevExpress.XtraEditors.Controls.ItemCheckEventArgs)
         Public Event SelectedIndexChanged As EventHandler
@@ -261,6 +263,29 @@ Namespace DevExpress.XtraEditors
             End If
             Invalidate()
             RaiseEvent ItemCheck(Me, New DevExpress.XtraEditors.Controls.ItemCheckEventArgs(index, item.CheckState))
+        End Sub
+
+        ''' <summary>
+        ''' A multi-column list whose columns do not fit its width shows a scroll bar under them, so
+        ''' it is at least one row of items and the scroll bar tall; else it has its own height.
+        ''' </summary>
+        Private Sub FitRow()
+            If Not MultiColumn OrElse _list.ItemHeight = 0 Then Return
+            Dim rows = Math.Max(1, _ownHeight \ _list.ItemHeight)
+            Dim scrolls = Math.Ceiling(Items.Count / rows) * _list.ColumnWidth > ClientSize.Width
+            _fitHeight = If(scrolls, Math.Max(_ownHeight, _list.ItemHeight + SystemInformation.HorizontalScrollBarHeight), _ownHeight)
+            Height = _fitHeight
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If Height <> _fitHeight Then _ownHeight = Height
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf FitRow))
+        End Sub
+
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            BeginInvoke(New MethodInvoker(AddressOf FitRow))
         End Sub
 
         Private ReadOnly Property RowHeight As Integer
