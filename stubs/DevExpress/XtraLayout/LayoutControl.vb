@@ -165,6 +165,10 @@ Namespace DevExpress.XtraLayout
                     If item.Control IsNot Nothing Then item.Control.Visible = False
                 Next
                 If AutoSize Then Height = _rootHeight
+                ' A control that lies wholly below the view lets it scroll down to the lowest control.
+                Dim shown = Controls.Cast(Of Control)().Where(Function(c) c.Visible).ToList()
+                Dim below = Not AutoSize AndAlso shown.Any(Function(c) c.Top - AutoScrollPosition.Y >= Height)
+                AutoScrollMinSize = New Size(0, If(below, shown.Max(Function(c) c.Bottom - AutoScrollPosition.Y), 0))
             Finally
                 ' The layout pass shows or hides the scroll bars for the controls' new places.
                 ResumeLayout(True)
