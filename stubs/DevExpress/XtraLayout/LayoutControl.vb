@@ -75,7 +75,8 @@ Namespace DevExpress.XtraLayout
     ''' below up (or down when a group grows), spreads a width change over the items that may
     ''' stretch, puts table-group items in their cells and stacks items added at run time below the
     ''' rest of their group; spare height below the items goes to empty space or to container, tree
-    ''' and grid items, missing height is taken from empty space or memo items. A control keeps its
+    ''' and grid items, missing height is taken from empty space, then from containers, trees, grids
+    ''' and memos down to their minimum; what still does not fit scrolls. A control keeps its
     ''' place inside its item and its own height, unless it is a container, memo, tree or grid.
     ''' </summary>
     Public Class LayoutControl
