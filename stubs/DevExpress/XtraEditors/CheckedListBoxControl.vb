@@ -270,7 +270,7 @@ Namespace DevExpress.XtraEditors
         ''' it is at least one row of items and the scroll bar tall; else it has its own height.
         ''' </summary>
         Private Sub FitRow()
-            If Not MultiColumn OrElse _list.ItemHeight = 0 Then Return
+            If _list.ItemHeight = 0 Then Return
             Dim rows = Math.Max(1, _ownHeight \ _list.ItemHeight)
             Dim scrolls = Math.Ceiling(Items.Count / rows) * _list.ColumnWidth > ClientSize.Width
             _fitHeight = If(scrolls, Math.Max(_ownHeight, _list.ItemHeight + SystemInformation.HorizontalScrollBarHeight), _ownHeight)
@@ -280,12 +280,12 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Sub OnSizeChanged(e As EventArgs)
             MyBase.OnSizeChanged(e)
             If Height <> _fitHeight Then _ownHeight = Height
-            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf FitRow))
+            If MultiColumn AndAlso IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf FitRow))
         End Sub
 
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
-            BeginInvoke(New MethodInvoker(AddressOf FitRow))
+            If MultiColumn Then BeginInvoke(New MethodInvoker(AddressOf FitRow))
         End Sub
 
         Private ReadOnly Property RowHeight As Integer

@@ -48,10 +48,11 @@ Namespace DevExpress.XtraGrid
             For i = 0 To tags.Count - 1
                 Columns(i).HeaderText = captions(i)
                 Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                Columns(i).MinimumWidth = If(i > 0, 20, If(autoWidth AndAlso indent > 0, widths(0), indent + 20))
+                Dim ownWidth = autoWidth AndAlso i = 0 AndAlso indent > 0
+                Columns(i).MinimumWidth = If(i > 0, 20, If(ownWidth, widths(0), indent + 20))
                 Columns(i).Width = Math.Max(widths(i), Columns(i).MinimumWidth)
                 Columns(i).FillWeight = Columns(i).Width
-                If autoWidth AndAlso tags(i) IsNot Nothing Then Columns(i).AutoSizeMode = If(i = 0 AndAlso indent > 0, DataGridViewAutoSizeColumnMode.None, DataGridViewAutoSizeColumnMode.Fill)
+                If autoWidth AndAlso tags(i) IsNot Nothing AndAlso Not ownWidth Then Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             Next
         End Sub
 
