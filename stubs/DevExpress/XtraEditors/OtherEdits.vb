@@ -31,6 +31,11 @@ Namespace DevExpress.XtraEditors
             Return New RepositoryItemCheckEdit
         End Function
 
+        ''' <summary>The box and its whole caption.</summary>
+        Public Overrides Function GetPreferredSize(proposedSize As Size) As Size
+            Return New Size(TextRenderer.MeasureText(_box.Text, _box.Font).Width + 24, Height)
+        End Function
+
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemCheckEdit
             Get

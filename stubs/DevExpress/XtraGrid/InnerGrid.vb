@@ -33,9 +33,10 @@ Namespace DevExpress.XtraGrid
         ''' <summary>
         ''' Shows one text column per tag (rebuilt only when the tags change). With autoWidth the
         ''' tagged columns share the client width in proportion to their widths (the untagged
-        ''' selection column and a tree's first column keep their own); without it all keep their
-        ''' widths and the grid scrolls. Else the first column is never narrower than indent (the
-        ''' tree's node indent) and 20 pixels.
+        ''' selection column, a tree's first column and a tree's FixedWidth column keep their own);
+        ''' without it all keep their widths and the grid scrolls. Else the first column is never
+        ''' narrower than indent (the tree's node indent) and 20 pixels. No column is narrower than
+        ''' its MinWidth.
         ''' </summary>
         Public Sub SetColumns(captions As IList(Of String), widths As IList(Of Integer), tags As IList(Of Object), autoWidth As Boolean, Optional indent As Integer = 0)
             If Not tags.SequenceEqual(Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Tag)) Then
@@ -48,8 +49,9 @@ Namespace DevExpress.XtraGrid
             For i = 0 To tags.Count - 1
                 Columns(i).HeaderText = captions(i)
                 Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                Dim ownWidth = autoWidth AndAlso i = 0 AndAlso indent > 0
-                Columns(i).MinimumWidth = If(i > 0, 20, If(ownWidth, widths(0), indent + 20))
+                Dim column = TryCast(tags(i), DevExpress.XtraTreeList.Columns.TreeListColumn)
+                Dim ownWidth = autoWidth AndAlso ((i = 0 AndAlso indent > 0) OrElse (column IsNot Nothing AndAlso column.OptionsColumn.FixedWidth))
+                Columns(i).MinimumWidth = Math.Max(If(ownWidth, widths(i), If(i > 0, 20, indent + 20)), If(TryCast(tags(i), DevExpress.Utils.ColumnBase)?.MinWidth, 0))
                 Columns(i).Width = Math.Max(widths(i), Columns(i).MinimumWidth)
                 Columns(i).FillWeight = Columns(i).Width
                 If autoWidth AndAlso tags(i) IsNot Nothing AndAlso Not ownWidth Then Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill

@@ -75,9 +75,10 @@ Namespace DevExpress.XtraLayout
     ''' below up (or down when a group grows), spreads a width change over the items that may
     ''' stretch, puts table-group items in their cells and stacks items added at run time below the
     ''' rest of their group; spare height below the items goes to empty space or to container, tree
-    ''' and grid items, missing height is taken from empty space, then from containers, trees, grids
-    ''' and memos down to their minimum; what still does not fit scrolls. A control keeps its
-    ''' place inside its item and its own height, unless it is a container, memo, tree or grid.
+    ''' and grid items, missing height is taken from empty space, then from containers, trees, grids,
+    ''' memos, pictures and the room around captionless controls down to their minimum; what still
+    ''' does not fit scrolls. A control keeps its place inside its item and its own height, unless it
+    ''' is a container, memo, picture, tree or grid. An auto-sized layout grows to its items.
     ''' </summary>
     Public Class LayoutControl
         Inherits ContainerControl
@@ -141,12 +142,24 @@ Namespace DevExpress.XtraLayout
             End Get
         End Property
 
+        ''' <summary>A root group that folds or unfolds changes the height that an outer layout gives this one.</summary>
         Friend Sub OnGroupExpandChanged(group As LayoutGroup)
             RaiseEvent GroupExpandChanged(Me, New LayoutGroupEventArgs(group))
+            Dim outer = Parent
+            Do Until outer Is Nothing OrElse TypeOf outer Is LayoutControl
+                outer = outer.Parent
+            Loop
+            If group Is _root Then CType(outer, LayoutControl)?.UpdateLayout()
         End Sub
 
         Friend Sub UpdateLayout()
             If _updating > 0 OrElse _busy OrElse _root Is Nothing OrElse IsDisposed Then Return
+            ' An auto-sized layout first widens to its items' least width; the size change lays it out.
+            Dim least = CInt(_root.MinWidth() * ScaleFactor.Width)
+            If AutoSize AndAlso Width < least Then
+                Width = least
+                Return
+            End If
             _busy = True
             Dim oldHeight = _rootHeight
             SuspendLayout()
@@ -154,8 +167,10 @@ Namespace DevExpress.XtraLayout
                 Frames.Clear()
                 ' Items that still do not fit scroll, and make room for the scroll bar.
                 Dim tall = CInt(Size.Height / ScaleFactor.Height)
+                ' An auto-sized layout widened past its parent arranges its items for the parent's width; wider rows run on.
+                Dim view = If(AutoSize AndAlso Parent IsNot Nothing, Math.Min(Size.Width, Parent.ClientSize.Width), Size.Width)
                 For Each bar In {0, SystemInformation.VerticalScrollBarWidth}
-                    Dim wide = CInt((Size.Width - bar) / ScaleFactor.Width)
+                    Dim wide = CInt((view - bar) / ScaleFactor.Width)
                     _root.Rect = New Rectangle(0, 0, wide, _root.Measure(wide))
                     If Not AutoSize AndAlso _root.Rect.Height <> tall AndAlso _root.Expanded Then _root.Stretch(tall - _root.Rect.Height)
                     If AutoSize OrElse _root.Rect.Height <= tall Then Exit For
@@ -177,6 +192,15 @@ Namespace DevExpress.XtraLayout
             End Try
             Invalidate()
             If _rootHeight <> oldHeight AndAlso Parent IsNot Nothing AndAlso Parent.AutoSize Then Parent.PerformLayout()
+            ' Mono's scrolling parent counts the height of a control docked to its top, not its width: it is told the width.
+            Dim scroller = TryCast(Parent, ScrollableControl)
+            If AutoSize AndAlso Dock = DockStyle.Top AndAlso scroller IsNot Nothing AndAlso scroller.AutoScroll Then scroller.AutoScrollMinSize = New Size(least, 0)
+        End Sub
+
+        ''' <summary>An auto-sized layout is never narrower than its items' least width: a scrolling parent scrolls to them.</summary>
+        Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+            If AutoSize AndAlso _root IsNot Nothing AndAlso Not _busy Then width = Math.Max(width, CInt(_root.MinWidth() * ScaleFactor.Width))
+            MyBase.SetBoundsCore(x, y, width, height, specified)
         End Sub
 
         ''' <summary>The height the items need, so that an auto-sized parent can fit them.</summary>
@@ -206,11 +230,14 @@ Namespace DevExpress.XtraLayout
             If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf UpdateLayout))
         End Sub
 
-        ''' <summary>Lays out, and once the handle is made shows the scroll bars that the layout needs.</summary>
+        ''' <summary>Lays out, and once the handle is made shows the scroll bars that the layout and its parent need.</summary>
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
             UpdateLayout()
-            BeginInvoke(New MethodInvoker(AddressOf PerformLayout))
+            BeginInvoke(New MethodInvoker(Sub()
+                                              PerformLayout()
+                                              Parent?.PerformLayout()
+                                          End Sub))
         End Sub
 
         ''' <summary>The items place the controls: a control's Dock or Anchor does not move it.</summary>
@@ -485,7 +512,8 @@ Namespace DevExpress.XtraLayout
         Friend Overrides Function MinWidth() As Integer
             If SizeConstraintsType = SizeConstraintsType.Custom AndAlso _minSize.Width > 0 Then Return _minSize.Width
             If _control Is Nothing Then Return 0
-            Return Room().Width + Math.Max(CInt(_control.MinimumSize.Width / Host.ScaleFactor.Width), MinControlSize)
+            Dim least = Math.Max(_control.MinimumSize.Width, If(TypeOf _control Is DevExpress.XtraEditors.CheckEdit, _control.PreferredSize.Width, 0))
+            Return Room().Width + Math.Max(CInt(least / Host.ScaleFactor.Width), MinControlSize)
         End Function
 
         Friend Overrides Function FixedWidth() As Integer
@@ -494,24 +522,51 @@ Namespace DevExpress.XtraLayout
             Return If(_control IsNot Nothing AndAlso _control.MaximumSize.Width > 0, Size.Width, 0)
         End Function
 
-        ''' <summary>A container or memo that does not size itself is as tall as the designer's item.</summary>
+        ''' <summary>
+        ''' A container, memo or picture that does not size itself is as tall as the designer's item; one that
+        ''' shows a layout whose root group is collapsed is as tall as that group's header.
+        ''' </summary>
         Friend Overrides Function Measure(width As Integer) As Integer
+            If Folded() Then Return Nested().Root.Measure(width) + Room().Height
             If _control Is Nothing OrElse (TakesHeight AndAlso Not _control.AutoSize AndAlso Not Size.IsEmpty) Then Return Size.Height
             Return CInt(_natural / Host.ScaleFactor.Height) + Room().Height
         End Function
 
         ''' <summary>
-        ''' In the second pass a container, tree or grid can take any height and, like a memo, give
+        ''' In the second pass a container, tree or grid can take any height and, like a memo or a picture, give
         ''' what lies above its minimum height: the control's minimum size or, where it sets none, a
-        ''' container's own height and a row for the others.
+        ''' container's own height and a row for the others. An item with no caption shown can also
+        ''' give the room around its control down to its padding.
         ''' </summary>
         Friend Overrides Function Slack(grow As Boolean, containers As Boolean) As Integer
-            If Not containers OrElse Not If(grow, Fills, TakesHeight) Then Return 0
+            If Not containers OrElse _control Is Nothing OrElse (grow AndAlso Not Fills) Then Return 0
             If grow Then Return Integer.MaxValue
-            Dim own = If(_control.MinimumSize.Height > 0, _control.MinimumSize.Height, If(TypeOf _control Is ScrollableControl, _natural, 0))
-            Dim least = Math.Max(CInt(own / Host.ScaleFactor.Height), MinControlSize) + Room().Height
+            Dim least = LeastControlHeight() + If(CaptionShown, Room().Height, Math.Min(Room().Height, Padding.Top + Padding.Bottom))
             If SizeConstraintsType = SizeConstraintsType.Custom Then least = Math.Max(least, _minSize.Height)
             Return Math.Max(0, Rect.Height - least)
+        End Function
+
+        ''' <summary>The least height of the control in designer units: its own height if it keeps it.</summary>
+        Private Function LeastControlHeight() As Integer
+            If Not TakesHeight Then Return CInt(_natural / Host.ScaleFactor.Height)
+            Dim own = If(_control.MinimumSize.Height > 0, _control.MinimumSize.Height, If(TypeOf _control Is ScrollableControl, _natural, 0))
+            Return Math.Max(CInt(own / Host.ScaleFactor.Height), MinControlSize)
+        End Function
+
+        Private ReadOnly Property CaptionShown As Boolean
+            Get
+                Return TextVisible AndAlso Not String.IsNullOrEmpty(Text)
+            End Get
+        End Property
+
+        ''' <summary>The layout that fills the control, if the control is or holds one.</summary>
+        Private Function Nested() As LayoutControl
+            Dim lc = If(TryCast(_control, LayoutControl), _control?.Controls.OfType(Of LayoutControl)().FirstOrDefault(Function(c) c.Dock = DockStyle.Fill))
+            Return If(lc?.Root Is Nothing, Nothing, lc)
+        End Function
+
+        Private Function Folded() As Boolean
+            Return Nested() IsNot Nothing AndAlso Not Nested().Root.Expanded
         End Function
 
         Friend Overrides Sub Calibrate(origin As Point)
@@ -543,26 +598,30 @@ Namespace DevExpress.XtraLayout
             shown = shown AndAlso IsShown
             If _control IsNot Nothing Then
                 If _control.Parent IsNot lc Then lc.Controls.Add(_control)
-                Dim o = Offset()
-                Dim r = lc.Px(New Rectangle(Abs.X + o.X, Abs.Y + o.Y, Math.Max(0, Abs.Width - Room().Width), Math.Max(0, Abs.Height - Room().Height)))
+                ' Room that the item gave up (see Slack) is taken above and below the control in proportion.
+                Dim o = Offset(), around = Room()
+                Dim cut = Math.Min(around.Height, Math.Max(0, LeastControlHeight() + around.Height - Abs.Height))
+                If cut > 0 Then o.Y -= cut * o.Y \ around.Height
+                Dim r = lc.Px(New Rectangle(Abs.X + o.X, Abs.Y + o.Y, Math.Max(0, Abs.Width - around.Width), Math.Max(0, Abs.Height - around.Height + cut)))
                 If shown Then _control.SetBounds(r.X, r.Y, r.Width, r.Height, If(TakesHeight, BoundsSpecified.All, BoundsSpecified.Location Or BoundsSpecified.Width))
                 If Not _lastShown.HasValue OrElse _lastShown.Value <> shown Then _control.Visible = shown
                 _lastShown = shown
             End If
-            PlaceCaption(lc, shown AndAlso TextVisible AndAlso Not String.IsNullOrEmpty(Text) AndAlso _control IsNot Nothing)
+            PlaceCaption(lc, shown AndAlso CaptionShown AndAlso _control IsNot Nothing)
         End Sub
 
-        ''' <summary>Containers, memos, trees and grids take the item's height; other controls keep their own.</summary>
+        ''' <summary>Containers, memos, pictures, trees and grids take the item's height; other controls keep their own.</summary>
         Friend ReadOnly Property TakesHeight As Boolean
             Get
-                Return Fills OrElse TypeOf _control Is DevExpress.XtraEditors.MemoEdit
+                Return Fills OrElse TypeOf _control Is DevExpress.XtraEditors.MemoEdit OrElse TypeOf _control Is PictureBox OrElse Folded()
             End Get
         End Property
 
-        ''' <summary>Containers, trees and grids also take the spare height of the layout.</summary>
+        ''' <summary>Containers, trees and grids with no maximum height also take the spare height of the layout, unless folded.</summary>
         Friend ReadOnly Property Fills As Boolean
             Get
-                Return TypeOf _control Is ScrollableControl OrElse TypeOf _control Is DevExpress.XtraTreeList.TreeList OrElse TypeOf _control Is DevExpress.XtraGrid.GridControl
+                Return (TypeOf _control Is ScrollableControl OrElse TypeOf _control Is DevExpress.XtraTreeList.TreeList OrElse TypeOf _control Is DevExpress.XtraGrid.GridControl) AndAlso
+                    _control.MaximumSize.Height = 0 AndAlso Not Folded()
             End Get
         End Property
 
@@ -887,7 +946,9 @@ Namespace DevExpress.XtraLayout
             Return least
         End Function
 
+        ''' <summary>A table's least width is the sum of its columns' widest least width.</summary>
         Friend Overrides Function MinWidth() As Integer
+            If _layoutMode = Utils.LayoutMode.Table Then Return Insets().Horizontal + Items.Where(Function(i) i.IsShown).GroupBy(Function(i) TryCast(i, LayoutControlItem)?.OptionsTableLayoutItem.ColumnIndex).Sum(Function(c) c.Max(Function(i) i.MinWidth()))
             Dim placed = Items.Where(Function(i) Not i.Size.IsEmpty).ToList()
             Return Insets().Horizontal + CInt(LeastEdges(placed, ColumnEdges(placed)).Last())
         End Function

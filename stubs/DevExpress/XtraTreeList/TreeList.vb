@@ -494,9 +494,13 @@ Namespace DevExpress.XtraTreeList
             If e.KeyCode = Keys.Escape Then HideEditor()
         End Sub
 
-        ''' <summary>Focus leaving the editor (not into its popup) closes it.</summary>
+        ''' <summary>Focus leaving the editor (not into its popup) closes it, before the control that takes the focus acts.</summary>
         Private Sub Editor_Leave(sender As Object, e As EventArgs)
             Dim ed = DirectCast(sender, BaseEdit)
+            If ed Is _editor AndAlso Not InnerGrid.IsPopupOpen(ed) Then
+                CloseEditor()
+                Return
+            End If
             BeginInvoke(New MethodInvoker(Sub() If ed Is _editor AndAlso Not ed.ContainsFocus AndAlso Not InnerGrid.IsPopupOpen(ed) Then CloseEditor()))
         End Sub
 
@@ -575,8 +579,8 @@ Namespace DevExpress.XtraTreeList
                 _rows = AllNodes(True)
                 Dim widths = cols.Select(Function(c) c.Width).ToList()
                 Dim deepest = If(_rows.Count > 0, _rows.Max(Function(n) Indent(n)), 0)
-                ' With AutoWidth the first column takes what its indent and cells need, the others share the rest.
-                If widths.Count > 0 Then widths(0) = deepest + If(OptionsView.AutoWidth, _rows.Select(Function(n) ContentWidth(n.GetValue(cols(0)))).DefaultIfEmpty(0).Max(), widths(0))
+                ' With AutoWidth the first column, unless FixedWidth, takes what its indent and cells need, the others share the rest.
+                If widths.Count > 0 AndAlso Not cols(0).OptionsColumn.FixedWidth Then widths(0) = deepest + If(OptionsView.AutoWidth, _rows.Select(Function(n) ContentWidth(n.GetValue(cols(0)))).DefaultIfEmpty(0).Max(), widths(0))
                 _grid.SetColumns(cols.Select(Function(c) c.Caption).ToList(), widths, cols.Cast(Of Object).ToList(), OptionsView.AutoWidth, deepest)
                 _grid.ColumnHeadersVisible = OptionsView.ShowColumns
                 Dim rows As New List(Of DataGridViewRow)
