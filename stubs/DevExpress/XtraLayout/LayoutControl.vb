@@ -145,17 +145,18 @@ Namespace DevExpress.XtraLayout
         ''' <summary>A root group that folds or unfolds changes the height that an outer layout gives this one.</summary>
         Friend Sub OnGroupExpandChanged(group As LayoutGroup)
             RaiseEvent GroupExpandChanged(Me, New LayoutGroupEventArgs(group))
+            If group IsNot _root Then Return
             Dim outer = Parent
             Do Until outer Is Nothing OrElse TypeOf outer Is LayoutControl
                 outer = outer.Parent
             Loop
-            If group Is _root Then CType(outer, LayoutControl)?.UpdateLayout()
+            CType(outer, LayoutControl)?.UpdateLayout()
         End Sub
 
         Friend Sub UpdateLayout()
             If _updating > 0 OrElse _busy OrElse _root Is Nothing OrElse IsDisposed Then Return
             ' An auto-sized layout first widens to its items' least width; the size change lays it out.
-            Dim least = CInt(_root.MinWidth() * ScaleFactor.Width)
+            Dim least = LeastWidth()
             If AutoSize AndAlso Width < least Then
                 Width = least
                 Return
@@ -199,9 +200,14 @@ Namespace DevExpress.XtraLayout
 
         ''' <summary>An auto-sized layout is never narrower than its items' least width: a scrolling parent scrolls to them.</summary>
         Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
-            If AutoSize AndAlso _root IsNot Nothing AndAlso Not _busy Then width = Math.Max(width, CInt(_root.MinWidth() * ScaleFactor.Width))
+            If AutoSize AndAlso _root IsNot Nothing AndAlso Not _busy Then width = Math.Max(width, LeastWidth())
             MyBase.SetBoundsCore(x, y, width, height, specified)
         End Sub
+
+        ''' <summary>The items' least width in pixels.</summary>
+        Private Function LeastWidth() As Integer
+            Return CInt(_root.MinWidth() * ScaleFactor.Width)
+        End Function
 
         ''' <summary>The height the items need, so that an auto-sized parent can fit them.</summary>
         Public Overrides Function GetPreferredSize(proposedSize As Size) As Size
@@ -948,7 +954,7 @@ Namespace DevExpress.XtraLayout
 
         ''' <summary>A table's least width is the sum of its columns' widest least width.</summary>
         Friend Overrides Function MinWidth() As Integer
-            If _layoutMode = Utils.LayoutMode.Table Then Return Insets().Horizontal + Items.Where(Function(i) i.IsShown).GroupBy(Function(i) TryCast(i, LayoutControlItem)?.OptionsTableLayoutItem.ColumnIndex).Sum(Function(c) c.Max(Function(i) i.MinWidth()))
+            If _layoutMode = Utils.LayoutMode.Table Then Return Insets().Horizontal + Items.Where(Function(i) i.IsShown).GroupBy(Function(i) If(TryCast(i, LayoutControlItem)?.OptionsTableLayoutItem.ColumnIndex, 0)).Sum(Function(c) c.Max(Function(i) i.MinWidth()))
             Dim placed = Items.Where(Function(i) Not i.Size.IsEmpty).ToList()
             Return Insets().Horizontal + CInt(LeastEdges(placed, ColumnEdges(placed)).Last())
         End Function
