@@ -572,7 +572,8 @@ Namespace DevExpress.XtraLayout
         End Function
 
         Private Function Folded() As Boolean
-            Return Nested() IsNot Nothing AndAlso Not Nested().Root.Expanded
+            Dim inner = Nested()
+            Return inner IsNot Nothing AndAlso Not inner.Root.Expanded
         End Function
 
         Friend Overrides Sub Calibrate(origin As Point)
