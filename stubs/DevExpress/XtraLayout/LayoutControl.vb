@@ -156,8 +156,8 @@ Namespace DevExpress.XtraLayout
         Friend Sub UpdateLayout()
             If _updating > 0 OrElse _busy OrElse _root Is Nothing OrElse IsDisposed Then Return
             ' An auto-sized layout first widens to its items' least width; the size change lays it out.
-            Dim least = LeastWidth()
-            If AutoSize AndAlso Width < least Then
+            Dim least = If(AutoSize, LeastWidth(), 0)
+            If Width < least Then
                 Width = least
                 Return
             End If
