@@ -82,13 +82,7 @@ Public Class EditorJobsTests
 
     <Fact>
     Public Sub AudioMessageIsConvertedForTheSdCardAndTheZone()
-        Dim wav = Path.Combine(TestStore.Create(), "chime.wav")
-        Using w As New BinaryWriter(File.Create(wav))
-            w.Write("RIFF".ToCharArray()) : w.Write(36 + 8000) : w.Write("WAVEfmt ".ToCharArray()) : w.Write(16)
-            w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(8000) : w.Write(CShort(1)) : w.Write(CShort(8))
-            w.Write("data".ToCharArray()) : w.Write(8000)
-            For i = 0 To 7999 : w.Write(CByte(128 + 100 * Math.Sin(i / 4))) : Next
-        End Using
+        Dim wav = ChimeWav()
         Dim main = StartProject()
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMZA"))
@@ -125,6 +119,43 @@ Public Class EditorJobsTests
         Dim zac = XDocument.Load(Rack().AudioPath & "msg_zac.conf").Descendants("Key").ToDictionary(Function(k) k.Value, Function(k) k.Parent.Element("Value").Value)
         Assert.Equal({"chime.wav", "chime.wav (MZv2)"}, zac.Keys.OrderBy(Function(k) k))
         Assert.All(zac.Values, Sub(v) Assert.True(File.Exists(Rack().AudioPath & v & ".zac")))
+        Close(main)
+    End Sub
+
+    <Fact>
+    Public Sub InputPlayingTheZonesInternalMessageKeepsItAfterReopen()
+        Dim wav = ChimeWav()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddMZA"))
+        ' On the rack page, a file becomes the zone's internal message 1.
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Dim audio = TestApp.Field(Of AudioConfiguration)(Shown(Of SettingSinglePlant)(main), "AudioConfiguration")
+        Dim add = TestApp.Field(Of Control)(audio, "ADD_FILE_BUT").Controls.OfType(Of Panel)().Single().Controls.OfType(Of Button)().Single()
+        Assert.Empty(Dialogs.Run(Sub() add.PerformClick(), path:=wav))
+        Dim grid = TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "GridViewFileList")
+        grid.FocusedColumn = grid.Columns("ZonesMex1")
+        grid.ShowEditor()
+        Dim zones = Assert.IsType(Of DevExpress.XtraEditors.PopupContainerEdit)(grid.ActiveEditor)
+        zones.ShowPopup()
+        TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "_popupGridView").SelectRow(0)
+        zones.ClosePopup()
+        Assert.Contains("recompiled", Assert.Single(Apply(main)))
+        ' On the EV6Z page, input 1 is switched on, aimed at the zone and given that message first.
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Dim input = FirstInput(main)
+        Dim toggle = TestApp.Field(Of DevExpress.XtraLayout.LayoutControlGroup)(input, "Root").CustomHeaderButtons(0)
+        TestApp.Field(Of Control)(input, "LayoutControl1").Controls.OfType(Of Button)().Single(Function(b) b.Tag Is toggle).PerformClick()
+        Dim destination = TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(TestApp.Field(Of GeneralSettingInput)(input, "meGeneralSettingInput"), "cmbDefaultDestination")
+        destination.SelectedItem = destination.Properties.Items.Cast(Of String)().Single(Function(d) d.EndsWith("Zone 1"))
+        TestApp.Field(Of DevExpress.XtraEditors.LookUpEdit)(TestApp.Field(Of SelectMessageAudio)(input, "meSelectMessageAudio"), "luFirstMessage").ItemIndex = 0
+        Assert.Empty(Apply(main))
+
+        TestApp.Reopen(main)
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Assert.Equal("Internal message 1", TestApp.Field(Of SelectMessageAudio)(FirstInput(main), "meSelectMessageAudio").FirstMessage?.Type)
+        ' The page shows what was stored, so leaving it asks nothing.
+        Assert.Empty(TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack))
         Close(main)
     End Sub
 
@@ -257,6 +288,24 @@ Public Class EditorJobsTests
         Dim main = TestApp.Start()
         Assert.Empty(TestApp.NewProject(main, "Hall"))
         Return main
+    End Function
+
+    ''' <summary>A one-second 8 kHz wave file, written in a folder of its own before the project starts.</summary>
+    Private Shared Function ChimeWav() As String
+        Dim wav = Path.Combine(TestStore.Create(), "chime.wav")
+        Using w As New BinaryWriter(File.Create(wav))
+            w.Write("RIFF".ToCharArray()) : w.Write(36 + 8000) : w.Write("WAVEfmt ".ToCharArray()) : w.Write(16)
+            w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(8000) : w.Write(CShort(1)) : w.Write(CShort(8))
+            w.Write("data".ToCharArray()) : w.Write(8000)
+            For i = 0 To 7999 : w.Write(CByte(128 + 100 * Math.Sin(i / 4))) : Next
+        End Using
+        Return wav
+    End Function
+
+    ''' <summary>The EV6Z page's first contact input.</summary>
+    Private Shared Function FirstInput(main As MainPage) As SettingSingleInput
+        Dim inputs = TestApp.Field(Of DevExpress.XtraLayout.LayoutControlGroup)(Shown(Of Ev6zControl)(main), "LayoutControlGroupInputs")
+        Return CType(CType(inputs.Items(0), DevExpress.XtraLayout.LayoutControlItem).Control, SettingSingleInput)
     End Function
 
     ''' <summary>Closes the window without saving again.</summary>
