@@ -26,7 +26,8 @@ Partial Public Class AudioConfiguration
         ' Only changes made while the focused cell's popup is open are checked.
         If editor Is Nothing OrElse Not editor.IsPopupOpen Then Return
 
-        ' Every row that is now unselected is checked. Exit For stops at the first matching zac
+        ' Every row that is now unselected, and whose zone was in the cell when the popup opened,
+        ' is checked. Exit For stops at the first matching zac
         ' per plant, so a zone is added at most once per plant scanned, but can appear twice on a
         ' non-master plant when both its own and the master's zones match.
         If e.ControllerRow < 0 Then
@@ -50,7 +51,7 @@ Partial Public Class AudioConfiguration
                         ' The zone is found by name, taking the first zac with that name.
                         Dim selectedZac As tZAC = _plant.get_all_zacs.FirstOrDefault(Function(x) x.name = selectedZoneName)
 
-                        If selectedZac.Oid IsNot Nothing Then
+                        If selectedZac.Oid IsNot Nothing AndAlso _popupZones.Split(","c).Contains(selectedZoneName) Then
                             ' qui devo capire cosa sto aprendo: se sono in multiselect posso reupare il destination dal primo elemento selezionato 
                             If _plant.IsMaster Then
                                 For Each zac In _plant.get_all_zacs
@@ -265,9 +266,9 @@ Partial Public Class AudioConfiguration
             oldZones = _popupZones.Split(","c)
 
             For Each zone In oldZones
-                ' Contains is a substring test on the joined value: an old "Zone1" counts as still
-                ' present if the new value holds "Zone10".
-                If Not baseEdit.EditValue.ToString.Contains(zone) Then
+                ' The new value is split on commas and compared by whole name, so an old "Zone1"
+                ' is not taken as present when the new value holds "Zone10".
+                If Not baseEdit.EditValue.ToString.Split(","c).Contains(zone) Then
                     Dim currentColumn = GridViewFileList.FocusedColumn
                     ' The focused column's field name picks which of the zac's two message slots
                     ' is reset; any other column changes nothing.

@@ -21,6 +21,10 @@ Public Class ToolJobsTests
         zac.ContactInput1.exPack.destination = saved.fakebus
         Funzioni.ProjMan.save_zac(1, zac)
         DeleteGroup(page, "GROUP 1")
+        ' Also from the row of one of its zones, which leaves the group whole.
+        DeleteGroup(page, "GROUP 1", fromZone:=True)
+        Apply(main)
+        Assert.Equal({"1:1:2", "1:1:3"}, Funzioni.ProjMan.get_user_groups().Single(Function(g) g.name = "GROUP 1").get_members())
         zac.ContactInput1.ENABLE = header.GPIEN.DISABLED
         Funzioni.ProjMan.save_zac(1, zac)
         DeleteGroup(page, "GROUP 1")
@@ -62,15 +66,24 @@ Public Class ToolJobsTests
         Dim grids As New List(Of String)
         Dim pages = 0
         ' While the modal preview is open: its pages, and the rows of the grids on the host form.
-        Dialogs.Run(Sub() Press(page, "ButtonEdit1"),
-                    fill:=Sub(preview)
-                              pages = preview.Controls(0).Controls.Count
-                              For Each grid In Application.OpenForms.Cast(Of Form).SelectMany(Function(f) f.Controls.OfType(Of DevExpress.XtraGrid.GridControl))
-                                  grids.Add(String.Join(";", CType(grid.DataSource, IEnumerable).Cast(Of Object).Select(Function(r) String.Join("/", r.GetType().GetProperties().Select(Function(p) p.GetValue(r))))))
-                              Next
-                          End Sub)
+        Dim print = Sub() Dialogs.Run(Sub() Press(page, "ButtonEdit1"),
+                                      fill:=Sub(preview)
+                                                pages = preview.Controls(0).Controls.Count
+                                                For Each grid In Application.OpenForms.Cast(Of Form).SelectMany(Function(f) f.Controls.OfType(Of DevExpress.XtraGrid.GridControl))
+                                                    grids.Add(String.Join(";", CType(grid.DataSource, IEnumerable).Cast(Of Object).Select(Function(r) String.Join("/", r.GetType().GetProperties().Select(Function(p) p.GetValue(r))))))
+                                                Next
+                                            End Sub)
+        print()
         Assert.Equal(1, pages)
         Assert.Equal({"1/Zone 1/Rack 1;2/Zone 2/Rack 1", "3/ALL"}, grids)
+        ' With the group's entry deleted from its row's menu, the phonebook holds zones alone.
+        Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList")
+        tree.FocusedNode = tree.Nodes(2)
+        Dialogs.Run(Sub() TestApp.Field(Of ToolStripItem)(page, "TsDelete").PerformClick(), DialogResult.Yes)
+        Apply(main)
+        grids.Clear()
+        print()
+        Assert.Equal({"1/Zone 1/Rack 1;2/Zone 2/Rack 1", ""}, grids)
         Close(main)
     End Sub
 
@@ -113,6 +126,9 @@ Public Class ToolJobsTests
         Dim main = StartHall()
         Dim page = Open(Of PasswordConfig)(main, "tbtnPassword_Click")
         TestApp.Field(Of Control)(page, "TxtPwd1").Text = "1234"
+        ' A fifth character is refused, and the field takes edits after it.
+        TestApp.Field(Of Control)(page, "TxtPwd1").Text = "12345"
+        Assert.Equal("1234", TestApp.Field(Of Control)(page, "TxtPwd1").Text)
         TestApp.Field(Of Control)(page, "TxtPwd2").Text = "4321"
         TestApp.Raise(page, "ApplyAllBtn_Click")
         Apply(main)
@@ -157,11 +173,19 @@ Public Class ToolJobsTests
         TestApp.Field(Of Control)(page, name).Controls.OfType(Of Panel)().Single().Controls.OfType(Of Button)().Single().PerformClick()
     End Sub
 
-    ''' <summary>Right-clicks the group's row, clicks Delete in the menu that opens and answers Yes.</summary>
-    Private Shared Sub DeleteGroup(page As GroupConfig, name As String)
+    ''' <summary>
+    ''' Right-clicks the group's row (or, expanded, its first zone's row), clicks Delete in the menu
+    ''' that opens and answers Yes.
+    ''' </summary>
+    Private Shared Sub DeleteGroup(page As GroupConfig, name As String, Optional fromZone As Boolean = False)
         Dim tree = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "GroupTreeList")
         Dim grid = tree.Controls.OfType(Of DataGridView)().Single()
-        Dim y = Enumerable.Range(0, grid.Height).First(Function(i) CStr(tree.CalcHitInfo(New Drawing.Point(150, i)).Node?.GetValue(1)) = name)
+        Dim row = tree.Nodes.Cast(Of TreeListNode).Single(Function(n) CStr(n.GetValue(1)) = name)
+        If fromZone Then
+            row.ExpandAll()
+            row = row.Nodes(0).Nodes(0).Nodes(0)
+        End If
+        Dim y = Enumerable.Range(0, grid.Height).First(Function(i) tree.CalcHitInfo(New Drawing.Point(150, i)).Node Is row)
         For Each handler In {"OnMouseDown", "OnMouseUp"}
             GetType(DataGridView).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, 150, y, 0)})
         Next

@@ -64,6 +64,11 @@ Public Class TreeJobsTests
         Dim kbd = Rack(1).tastiere.Single()
         Assert.Equal({"BMD 1", "0.1"}, {kbd.name, kbd.get_busid()})
         Assert.Equal(header.KbdType.KBDD, kbd.type)
+        ' The side menu's CMD-VA button adds the same model.
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Dim cmd = TestApp.Field(Of DevExpress.XtraBars.Navigation.AccordionControlElement)(main, "btnCMD")
+        Assert.Empty(Dialogs.Run(Sub() cmd.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(cmd, Nothing)))
+        Assert.Equal(header.KbdType.KBDD, Rack(1).tastiere.Last().type)
         Close(main)
     End Sub
 

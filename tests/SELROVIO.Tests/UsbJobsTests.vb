@@ -71,6 +71,10 @@ Public Class UsbJobsTests
         Assert.All({"rack_metadata.json", "Rack 1.bpp", "Hall.blp"}, Sub(n) Assert.Contains(n, System.Text.Encoding.ASCII.GetString(archive)))
         Assert.Equal(8, File.ReadAllBytes(Path.Combine(device, "clock.bin")).Length)
         Assert.Equal(4660UI, Funzioni.ProjMan.get_plant_list()(0).RackUID)
+        ' A device whose id has its high bit set.
+        File.WriteAllLines(Path.Combine(device, "device.ini"), {"uid=3000000000"})
+        Assert.Equal("Successfully programmed!", UsbJobs.Download(main, 0).Last())
+        Assert.Equal(3000000000UI, Funzioni.ProjMan.get_plant_list()(0).RackUID)
         Dialogs.Run(Sub() main.Close(), DialogResult.No)
     End Sub
 
