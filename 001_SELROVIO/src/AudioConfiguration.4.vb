@@ -44,7 +44,7 @@ Partial Public Class AudioConfiguration
             ' the lookup's Id column. The focused row is skipped so its current zones remain
             ' selectable.
             For Each row As DataRow In _dataSourceAudio.Rows
-                If row IsNot GridViewFileList.GetFocusedRow Then
+                If row IsNot GridViewFileList.GetFocusedDataRow() Then
                     If row.Item(6).ToString IsNot "" Then
                         rowsToExclude.AddRange(row.Item(6).Split(","))
                     End If
@@ -353,7 +353,7 @@ Partial Public Class AudioConfiguration
                     If existingRowIndex >= 0 Then
                         ' The file already exists, ask the user if they want to replace it
                         Dim userChoice = FlyoutMessageHelper.Show("Warning".Localize(),
-                                                                            String.Format("An audio message named '{0}' already exists.", audioFileInfo.Name).Localize() & vbCrLf &
+                                                                            String.Format("An audio message named '{0}' already exists.".Localize(), audioFileInfo.Name) & vbCrLf &
                                                                             "Do you want to replace the existing file?".Localize() & vbCrLf &
                                                                             "Click No to provide a new name.".Localize(),
                                                                             FlyoutMessageHelper.FlyoutMessageType.WARNING)
@@ -450,7 +450,7 @@ Partial Public Class AudioConfiguration
 
                 ' Show a message with the number of uploaded files
                 If uploadedFilesCount > 0 Then
-                    TORVEREX.AlertHelper.Show("success", String.Format("{0} audio file(s) have been uploaded.", uploadedFilesCount).Localize(), True, False)
+                    TORVEREX.AlertHelper.Show("success", String.Format("{0} audio file(s) have been uploaded.".Localize(), uploadedFilesCount), True, False)
                 Else
                     FlyoutMessageHelper.Show("Info", "No audio files found or uploaded from the selected folder.".Localize(), FlyoutMessageHelper.FlyoutMessageType.ERROR)
                 End If

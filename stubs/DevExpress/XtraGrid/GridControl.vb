@@ -313,6 +313,10 @@ Namespace DevExpress.XtraGrid.Views.Base
             Return GetRow(_focusedHandle)
         End Function
 
+        Public Function GetFocusedDataRow() As DataRow
+            Return GetDataRow(_focusedHandle)
+        End Function
+
         ''' <summary>Removes the row from the source list (a DataRow is deleted).</summary>
         Public Sub DeleteRow(rowHandle As Integer)
             Dim i = ListRow(rowHandle)
