@@ -13,7 +13,7 @@ Partial Public Class AudioConfiguration
     Implements IUnsavedChanges
 
     ''' <summary>
-    ''' The steps run in order: snapshot and clear both repos, apply pending deletions and copies,
+    ''' The steps run in order: snapshot both repos, apply pending deletions, clear both repos, apply copies,
     ''' validate the frequency, rebuild every grid row into .zac and .slu files, then push both
     ''' repos to the project and write msg_slu.conf and msg_zac.conf. Any exception is shown, logged
     ''' and closes the progress panel, leaving _hasUnsavedChanges set.
@@ -39,9 +39,6 @@ Partial Public Class AudioConfiguration
             For Each key As String In _meZacRepo.fileTABLE.Keys
                 _oldZacIds.Add(key, _meZacRepo.fileTABLE.Item(key).ToString())
             Next
-
-            _meSluRepo.Clear()
-            _meZacRepo.Clear()
 
             ' For each name, the AudioRepo entry is removed first, and the .slu file is deleted
             ' only if that entry was marked SavedSD. The id comes from seek_id_by_mnemokey with
@@ -84,6 +81,9 @@ Partial Public Class AudioConfiguration
                 _pendingDeletions.Clear()
                 fileDeleted = True
             End If
+
+            _meSluRepo.Clear()
+            _meZacRepo.Clear()
 
             If _pendingAdditions.Count > 0 Then
                 For Each fileEntry As KeyValuePair(Of String, String) In _pendingAdditions
@@ -425,10 +425,15 @@ Partial Public Class AudioConfiguration
             Dim toDelete = New List(Of Object)()
 
             For Each kvp As DictionaryEntry In tbl
-                Dim k = kvp.Value.ToString()
+                ' Keys are file names (a zone MP3 adds " (MZv2)"); values are ids or lengths.
+                Dim k = kvp.Key.ToString().Replace(ZAC_MZv2_FOOTER_MSG_STR, "")
 
                 ' We find the filename without verifing the path 
-                If Not actualNames.Contains(Path.GetFileName(k)) Then toDelete.Add(kvp.Value)
+                If Not actualNames.Contains(Path.GetFileName(k)) Then toDelete.Add(kvp.Key)
+            Next
+
+            For Each key As Object In toDelete
+                tbl.Remove(key)
             Next
         Next
 
@@ -531,7 +536,7 @@ Partial Public Class AudioConfiguration
     Private Sub TextEdit1_TextChanged(sender As Object, e As EventArgs) Handles TextEdit1.TextChanged
         Me.GridViewFileList.ActiveFilter.Clear()
         Me.GridViewFileList.OptionsView.ShowFilterPanelMode = ShowFilterPanelMode.Never
-        Me.GridViewFileList.ActiveFilter.Add(Me.GridViewFileList.Columns("FileName"), New ColumnFilterInfo("[FileName] LIKE '%" & Me.TextEdit1.Text & "%'", ""))
+        Me.GridViewFileList.ActiveFilter.Add(Me.GridViewFileList.Columns("FileName"), New ColumnFilterInfo("[FileName] LIKE '%" & Me.TextEdit1.Text.Replace("'", "''") & "%'", ""))
     End Sub
 
     ''' <summary>
