@@ -47,18 +47,24 @@ Public Class AudioHelper
 
         argline = ffmpeg_line.ToString
         Try
-            Dim ffmpeg_process As Process = Process.Start(New ProcessStartInfo With {
+            Using ffmpeg_process As Process = Process.Start(New ProcessStartInfo With {
                 .FileName = "ffmpeg.exe ",
                 .Arguments = argline,
                 .UseShellExecute = False,
                 .CreateNoWindow = True,
                 .WindowStyle = ProcessWindowStyle.Hidden,
                 .RedirectStandardOutput = True, .RedirectStandardError = True})
-            ' Polling with DoEvents keeps the window responsive while ffmpeg runs.
-            While Not ffmpeg_process.HasExited
-                Application.DoEvents()
-            End While
+                ffmpeg_process.BeginOutputReadLine()
+                ffmpeg_process.BeginErrorReadLine()
+                ' Polling with DoEvents keeps the window responsive while ffmpeg runs.
+                While Not ffmpeg_process.HasExited
+                    Application.DoEvents()
+                End While
+            End Using
         Catch ex As Exception
+            Show("Error", "An error occurred while ConvertAndValidateFile: " & ex.Message, FlyoutMessageType.Warning)
+            LoggerHelper.Log.Error("An error occurred while ConvertAndValidateFile " & ex.ToString())
+            Exit Sub
         End Try
 
         Dim tfi As New IO.FileInfo(output)
