@@ -21,7 +21,8 @@ Module AudioRepoSyncronize
                 Exit Sub
         End Select
 
-        ' The first failed delete or copy ends the loop quietly, and the remaining entries stay in
+        ' The first failed delete or copy ends the loop and is passed on to the caller; the failed
+        ' entry is dropped (the next Save queues every row again) and the remaining entries stay in
         ' the queue.
         Try
             While queue.Count > 0
@@ -30,6 +31,7 @@ Module AudioRepoSyncronize
                 IO.File.Copy((itm.path), (fullName + itm.id + ext))
             End While
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
