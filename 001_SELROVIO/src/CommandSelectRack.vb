@@ -224,10 +224,10 @@ Public Class CommandSelectRack
 
                     ' res is tested for Nothing and then used as the condition. Nothing writes no
                     ' log line, True logs Success and False logs Error.
-                    Dim res = SdCardHelper.Save(CmbSdCard.SelectedText, Funzioni.ProjMan.myAudio.FindPlantByName(CmbSelectedRack.SelectedText))
+                    Dim res = SdCardHelper.Save(CmbSdCard.Text, Funzioni.ProjMan.myAudio.FindPlantByName(CmbSelectedRack.Text))
                     If res IsNot Nothing Then
                         CType(_control, CompilerProgressControl).
-                            AddLog(If(res, LoggerHelper.Info.Success, LoggerHelper.Info.Error), CmbSelectedRack.SelectedText & " " & TranslationExtensions.Localize("written in the SD Card") & " " & CmbSdCard.SelectedText)
+                            AddLog(If(res, LoggerHelper.Info.Success, LoggerHelper.Info.Error), CmbSelectedRack.Text & " " & TranslationExtensions.Localize("written in the SD Card") & " " & CmbSdCard.Text)
                     End If
 
                 Case CommandSingleRack.DownloadPlant
@@ -235,11 +235,11 @@ Public Class CommandSelectRack
                     RaiseEvent EnableApply(False)
                     ' The rack name goes into the shared project state before the progress
                     ' control's Setup runs; WriteRemoteSdCard does the same before its call.
-                    Funzioni.ProjMan.impianto_da_programmare = CmbSelectedRack.SelectedText
+                    Funzioni.ProjMan.impianto_da_programmare = CmbSelectedRack.Text
                     CType(_control, CompilerProgressControl).Setup(False)
                 Case CommandSingleRack.WriteRemoteSdCard
 
-                    Funzioni.ProjMan.impianto_da_programmare = CmbSelectedRack.SelectedText
+                    Funzioni.ProjMan.impianto_da_programmare = CmbSelectedRack.Text
                     UsbHelper.WriteRemoteSD(Me)
                 Case CommandSingleRack.EventsLog
                     ' Any other control type means the export is silently skipped.
@@ -247,7 +247,7 @@ Public Class CommandSelectRack
                         CType(_control, EventsLog).ExportData()
                     End If
                 Case CommandSingleRack.LoadFromSdCard
-                    SdCardHelper.Load(CmbSdCard.SelectedText)
+                    SdCardHelper.Load(CmbSdCard.Text)
             End Select
             If Funzioni.ProjMan.get_project_info().projname IsNot Nothing Then
                 LoggerHelper.Log.Information($"{_command} end")
@@ -307,8 +307,13 @@ Public Class CommandSelectRack
     End Sub
 
     ''' <summary>
-    ''' StopDriveWatcher is reached only from here, when the object is finalized.
+    ''' StopDriveWatcher is reached when the panel is disposed, and again when the object is finalized.
     ''' </summary>
+    Private Sub CommandSelectRack_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        StopDriveWatcher()
+    End Sub
+
     Protected Overrides Sub Finalize()
         StopDriveWatcher()
         MyBase.Finalize()
