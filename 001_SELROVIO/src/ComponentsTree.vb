@@ -65,9 +65,9 @@ Public Class ComponentsTree
     End Sub
 
     Public Sub UpdatePlant(element As plant.tPLANT)
-        ' The plant is added only when no node with its name is found, so repeated calls do not
+        ' The plant is added only when no node with its id is found, so repeated calls do not
         ' add it again.
-        If Me.FirstOrDefault(Function(x) x.Name Is element.GetName) Is Nothing Then
+        If MyBase.Item(0).Childs.FirstOrDefault(Function(x) x.PlantId = element.Id) Is Nothing Then
             MyBase.Item(0).Childs.Add(New NodeTree(element))
         End If
     End Sub
@@ -214,17 +214,17 @@ Public Class ComponentsTree
     ''' Check if the node slot can host a music module
     ''' </summary>
     Public Function IsMusicSlot(node As NodeTree) As TreeNodeLevel
-        ' Returns SlotCouldMusic only when the node already has that level; every other path ends
-        ' by returning Slot.
+        ' Returns SlotCouldMusic when the node already has that level or its component holds an
+        ' audio module; every other path ends by returning Slot.
         Dim slot As NodeTree = Nothing
         Select Case node.Level
             Case TreeNodeLevel.Component
                 slot = node
 
             Case TreeNodeLevel.Slot
-                ' For a slot, this searches this list's own items for the node on the same plant
+                ' For a slot, this searches the plant node's children for the node on the same plant
                 ' whose Bus equals the slot's ParentBus.
-                slot = Me.FirstOrDefault(Function(x)
+                slot = MyBase.Item(0).Childs.FirstOrDefault(Function(p) p.PlantId = node.PlantId)?.Childs?.FirstOrDefault(Function(x)
                                              Return x.PlantId = node.PlantId AndAlso
                                                     x.Bus = node.ParentBus
                                          End Function)
@@ -237,8 +237,8 @@ Public Class ComponentsTree
 
         'check if there is an audio module inside the slot
         Dim slotsList = slot.Childs.ToList()
-        slotsList.Any(Function(x) x.Name.Contains("ZAB") Or
-                         x.Name.Contains("ZA"))
+        If slotsList.Any(Function(x) x.Name.Contains("ZAB") Or
+                         x.Name.Contains("ZA")) Then Return TreeNodeLevel.SlotCouldMusic
 
         Return TreeNodeLevel.Slot
     End Function
