@@ -31,8 +31,8 @@ Imports SELROVIO.Tree
 Public Class ComponentsTreeList
     Implements ILocalizable
     ''' <summary>
-    ''' Keyboards allowed per plant. AddChildClicked hides Add once a plant's keyboard count is
-    ''' greater than this value. SaveSettings refuses a duplication when the current count plus the
+    ''' Keyboards allowed per plant. AddChildClicked hides Add once a plant's keyboard count
+    ''' reaches this value. SaveSettings refuses a duplication when the current count plus the
     ''' requested quantity would be greater than this value.
     ''' </summary>
     Public Const Maximum_keyboard_count = 54
@@ -120,6 +120,11 @@ Public Class ComponentsTreeList
     ''' level, Add and Delete are shown only when it is True.
     ''' </summary>
     Private _loggedIn As Boolean
+
+    ''' <summary>
+    ''' Bold font for the names of the first three tree levels, created once on first paint.
+    ''' </summary>
+    Private boldNameFont As Font
 
     ''' <summary>
     ''' The key, parent and child-list field names are set before DataSource so the tree binds
@@ -316,8 +321,8 @@ Public Class ComponentsTreeList
 
                     Dim KeybNode = FocusedValue()
                     Dim kbCount As Integer = Funzioni.ProjMan.get_plant(KeybNode.PlantId).tastiere.Count
-                    ' For example, 55 keyboards hides Add, while 54 keeps it.
-                    maxKeyboardReached = kbCount > Maximum_keyboard_count
+                    ' For example, 54 keyboards hides Add, while 53 keeps it.
+                    maxKeyboardReached = kbCount >= Maximum_keyboard_count
                     If (item.Tag.ToString() = "add" AndAlso maxKeyboardReached = False) OrElse
                        (item.Tag.ToString() = "delete") Then
 
@@ -349,10 +354,9 @@ Public Class ComponentsTreeList
                                 item.Visible = funzioni.ProjMan.get_project_info().projectType =
                                        ProjectInfoModule.ProjectType.project2
                             Case "device"
-                                ' This is an exact string test. The three V2 devices appear only
-                                ' when FirmwareVersion is exactly "1.4.X"; any other value,
-                                ' including "BMDv2", hides them.
-                                If FwVersion <> "1.4.X" AndAlso
+                                ' The three V2 devices appear only when the plant firmware
+                                ' ranks at or above "1.4.X".
+                                If Not IsBMDv2Visible(selNode) AndAlso
                                    (item.Name = "TsmItemAddBMD2" Or
                                     item.Name = "TsmItemAddBM1V2" Or
                                     item.Name = "TsmItemAddBM7V2") Then
@@ -394,7 +398,7 @@ Public Class ComponentsTreeList
             ' than 7) and EV6Z at 6 (more than 5). In project2 every zone item is hidden.
             Case TreeNodeLevel.Component
                 For Each item As ToolStripItem In Me.ContextMenuAddChild.Items
-                    If item.Tag.ToString() = "zone" Then
+                    If item.Tag IsNot Nothing AndAlso item.Tag.ToString() = "zone" Then
                         Dim childList = Me.TreeList.FocusedNode.Nodes
                         If selNode.Type = TypeComponent.EV8Z Then
                             shouldDisable = Me.TreeList.FocusedNode.Nodes.Count > 7
@@ -546,7 +550,7 @@ Public Class ComponentsTreeList
                         ' branch are hidden.
                         If item.Tag.ToString() = "Paste" Then
                             ' Show paste option and update text with the names of copied and selected zones
-                            item.Visible = (copiedZone IsNot Nothing AndAlso Not Me.TreeList.FocusedNode Is copiedZone)
+                            item.Visible = (copiedZone IsNot Nothing AndAlso copiedZone.Oid <> selNode.Oid)
 
                             If item.Visible _
                                 AndAlso copiedZone IsNot Nothing AndAlso Me.TreeList.FocusedNode IsNot Nothing Then
@@ -963,6 +967,8 @@ Public Class ComponentsTreeList
                 Finally
                     ' Release resources when the dialog is closed
                     duplicateKeyboardControl.Dispose()
+                    flyoutDialog.Dispose()
+                    flyoutDialog = Nothing
                 End Try
             Else
                 ' Only the reference is stored. PasteZone re-reads the zone through its Oid at
@@ -1355,7 +1361,10 @@ Public Class ComponentsTreeList
             Dim value = e.Node.GetValue(e.Column).ToString()
             Select Case e.Node.Level
                 Case 2, 1, 0
-                    e.Appearance.Font = New Font(e.Appearance.Font, FontStyle.Bold)
+                    If boldNameFont Is Nothing Then
+                        boldNameFont = New Font(e.Appearance.Font, FontStyle.Bold)
+                    End If
+                    e.Appearance.Font = boldNameFont
             End Select
         End If
     End Sub
