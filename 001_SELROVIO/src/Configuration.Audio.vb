@@ -52,8 +52,8 @@ Partial Public Class AudioConfiguration
                 If (Not CheckExistingFile(fi, _meZacRepo, ".zac")) Then Return
                 Dim myWave As New Types.WaveFormat
                 myWave.get_wave_params(fi)
-                ' maxSize is multiplied by 1000 in ConvertAndValidateFile, so this WAV is refused
-                ' above 1,000,000,000 bytes. The MP3 below is refused above 1,474,560,000 bytes.
+                ' maxSize is compared in bytes in ConvertAndValidateFile, so this WAV is refused
+                ' above 1,000,000 bytes. The MP3 below is refused above 1,474,560 bytes.
                 ConvertAndValidateFile(fi, "wav", header.WAVETYPE.ZAC, audio, myWave, "pcm_u8", audio.Frequency, "8", 1000000)
                 ConvertAndValidateFile(fi, "mp3", header.WAVETYPE.MP3, audio, myWave, "libmp3lame", 44100, "96k", 1474560)
             End If
@@ -73,9 +73,9 @@ Partial Public Class AudioConfiguration
     Private Function CheckExistingFile(fi As FileInfo, ByRef repo As SdCard.tREPO, extension As String) As Boolean
         ' Only a missing source file needs work. An existing file returns True right away.
         If Not File.Exists(fi.FullName) Then
-            ' The id is looked up in the SD repository whatever repo is passed in. The sibling
+            ' The id is looked up in the repo passed in. The sibling
             ' file "<id><extension>" in the same folder is then copied over to the expected name.
-            Dim sourceFileName = _meSluRepo.seek_id_by_mnemokey(fi.Name)
+            Dim sourceFileName = repo.seek_id_by_mnemokey(fi.Name)
             If sourceFileName IsNot Nothing Then
                 ' Example: fi "C:\a\bell.wav" with id "12" and extension ".slu" gives
                 ' "C:\a\12.slu". Replace acts on every occurrence of the name inside the full
@@ -102,6 +102,8 @@ Partial Public Class AudioConfiguration
     ''' state so the next click starts fresh.
     ''' </summary>
     Private Sub audioOutput_PlaybackStopped(ByVal sender As Object, ByVal e As StoppedEventArgs)
+        ' A callback queued by a device that has since been replaced is ignored.
+        If sender IsNot audioOutput Then Return
         Try
             LoggerHelper.Log.Information("Audio Playback Stopped for row index: " & currentRowIndex.ToString())
             If audioReader IsNot Nothing Then
@@ -167,23 +169,26 @@ Partial Public Class AudioConfiguration
         fileConv = fileConv.Replace(Chr(34), "")
         Dim args As String = ffmpegParams.ToString()
         Try
-            ' Any failure to launch is swallowed. If no output file appears, reading its Length
-            ' below throws FileNotFoundException, which the calling addSDFile or addZACFile
-            ' catches and reports.
-            Dim proc As Process = Process.Start(New ProcessStartInfo With {.FileName = "ffmpeg.exe ", .Arguments = args})
-            ' Busy-waits while pumping the message loop, so the screen keeps repainting until
-            ' ffmpeg exits. This also means other UI events can run during the wait.
-            While Not proc.HasExited
-                Application.DoEvents()
-            End While
+            ' A failure to launch or a nonzero exit code is logged and rethrown, and the calling
+            ' addSDFile or addZACFile catches and reports it.
+            Using proc As Process = Process.Start(New ProcessStartInfo With {.FileName = "ffmpeg.exe ", .Arguments = args})
+                ' Busy-waits while pumping the message loop, so the screen keeps repainting until
+                ' ffmpeg exits. This also means other UI events can run during the wait.
+                While Not proc.HasExited
+                    Application.DoEvents()
+                End While
+                If proc.ExitCode <> 0 Then Throw New Exception("ffmpeg exited with code " & proc.ExitCode.ToString())
+            End Using
         Catch ex As Exception
+            LoggerHelper.Log.Error("An error occurred while running ffmpeg " & ex.ToString())
+            Throw
         End Try
 
 
         Dim fio As New FileInfo(fileConv)
         ' SD output has no size limit. The check is skipped for it because the default maxSize of
         ' 0 would otherwise reject every file.
-        If (waveType <> header.WAVETYPE.SD AndAlso fio.Length > (maxSize * 1000)) Then
+        If (waveType <> header.WAVETYPE.SD AndAlso fio.Length > maxSize) Then
             FlyoutMessageHelper.Show("Adding file".Localize(), "Invalid file!".Localize() & "   > 30sec", FlyoutMessageHelper.FlyoutMessageType.Info)
             Return
         End If
@@ -210,6 +215,8 @@ Partial Public Class AudioConfiguration
                 ' Se il bottone cliccato appartiene a una nuova riga rispetto all'ultima attiva,
                 ' arresta manualmente l'audio in riproduzione, se necessario
                 StopAudioManually()
+                audioPlayState(currentRowIndex) = False
+                If currentButton IsNot Nothing Then UpdateButtonIcon(currentButton, False)
             End If
 
             ' Verifica se il file corrente è già in riproduzione
@@ -223,8 +230,13 @@ Partial Public Class AudioConfiguration
                 ' playback ends.
                 currentButton = btn
                 PlayAudio(rowIndex)
-                audioPlayState(rowIndex) = True
-                UpdateButtonIcon(btn, True)
+                If audioOutput IsNot Nothing AndAlso audioOutput.PlaybackState = PlaybackState.Playing Then
+                    audioPlayState(rowIndex) = True
+                    UpdateButtonIcon(btn, True)
+                Else
+                    currentRowIndex = -1
+                    currentButton = Nothing
+                End If
 
             End If
         Catch ex As Exception
