@@ -192,6 +192,7 @@ Public Class ContactOutput
                         Else
                             If item.CheckState = CheckState.Checked AndAlso (selectedOid <> item.Tag) Then
                                 miu.used_out_mask = miu.used_out_mask And Not((1 << (contact_no - 1)))
+                                miu.SetUsedOut(contact_no - 1, Nothing)
                                 ccbOutputContact.Properties.Items.Item(index).CheckState = CheckState.Unchecked
                                 _mius(miuIndex) = miu
                                 Dim msg = "Cannot select two different miu"
