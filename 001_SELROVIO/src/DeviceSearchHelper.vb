@@ -31,12 +31,14 @@ Public Class DeviceSearchHelper
         Try
 
             LoggerHelper.LogActivity($"{DateTime.Now.ToLongTimeString()} USB DEVICE SEARCH START")
-            Dim searcher = New Management.ManagementObjectSearcher("Select * From Win32_PnPEntity WHERE DeviceID LIKE 'USB%'")
+            Using searcher = New Management.ManagementObjectSearcher("Select * From Win32_PnPEntity WHERE DeviceID LIKE 'USB%'")
 
             Try
-                Dim collection = searcher.Get()
+                Using collection = searcher.Get()
                 For Each device As Management.ManagementBaseObject In collection
+                    Using device
                     Dim entityCaption = System.Convert.ToString(device)
+                    _isDeviceFound = True
 
                     Dim IDEnumerator As Management.PropertyDataCollection.PropertyDataEnumerator = device.Properties.GetEnumerator()
 
@@ -46,12 +48,15 @@ Public Class DeviceSearchHelper
                             Console.WriteLine($"{entityCaption} KEY {envVar.Name} VALUE {envVar.Value.ToString()}")
                         End If
                     End While
+                    End Using
                 Next
+                End Using
 
 
             Catch ex As Exception
                 LoggerHelper.LogError(ex?.Message)
             End Try
+            End Using
         Catch ex As Exception
             LoggerHelper.LogError(ex?.Message)
         End Try
