@@ -55,6 +55,7 @@ Public Class DuplicateKeyboardControl
 
         ' Aggiorna il testo se l'utente cambia lingua
         AddHandler TORVEREX.Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler TORVEREX.Translator.CultureChanged, AddressOf OnCultureChanged
     End Sub
 
     Private Sub OnCultureChanged()
