@@ -108,12 +108,11 @@ Public Class Ev6zControl
 
     ''' <summary>
     ''' Restores a copy of the snapshot rather than the snapshot itself, then stores it through
-    ''' ProjMan under the node's plant; _node must have been given to the constructor, because its
-    ''' PlantId is read here.
+    ''' ProjMan under the plant given to the constructor.
     ''' </summary>
     Public Sub RevertState() Implements IUnsavedChanges.RevertState
         meSLU = CopytSLU(OriginalSLUState)
-        Funzioni.ProjMan.UpdateEv6z(meSLU, _node.PlantId)
+        Funzioni.ProjMan.UpdateEv6z(meSLU, _plantId)
     End Sub
 
     Private Sub OnCultureChanged()
@@ -288,7 +287,7 @@ Public Class Ev6zControl
             meSLU.name = lblName.Text
         End If
 
-        Funzioni.ProjMan.UpdateEv6z(meSLU, _node.PlantId)
+        Funzioni.ProjMan.UpdateEv6z(meSLU, _plantId)
 
         ' New snapshot, so a later RevertState returns to this save rather than to the state first
         ' loaded.
@@ -316,7 +315,7 @@ Public Class Ev6zControl
     ''' checked.
     ''' </summary>
     Private Sub clbTermianlSettings_CheckMemberChanged(sender As Object, e As EventArgs) Handles clbTermianlSettings.ItemCheck, clbTermianlSettings.SelectedIndexChanged
-        layPMS544.Visibility = If(clbTermianlSettings.CheckedIndices(0) > 1, LayoutVisibility.Always, LayoutVisibility.Never)
+        layPMS544.Visibility = If(clbTermianlSettings.CheckedIndices.Count > 0 AndAlso clbTermianlSettings.CheckedIndices(0) > 1, LayoutVisibility.Always, LayoutVisibility.Never)
     End Sub
 
     ''' <summary>
