@@ -46,10 +46,11 @@ Public Class Ev8zControl
     End Sub
 
     ''' <summary>
-    ''' Only the working value is restored; the EN_SPARE toggle keeps its state.
+    ''' The working value and the EN_SPARE toggle are both restored.
     ''' </summary>
     Public Sub RevertState() Implements IUnsavedChanges.RevertState
         meECU.hasBCK = originalECU.hasBCK
+        EN_SPARE.Checked = originalECU.hasBCK
         meECU.Notes = originalECU.Notes
     End Sub
 
