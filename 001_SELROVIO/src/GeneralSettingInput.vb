@@ -60,6 +60,8 @@ Public Class GeneralSettingInput
         _isKeyboard = True
         Dim durationItems As ComboBoxItemCollection = cmbDuration.Properties.Items
         Dim repeatItems As ComboBoxItemCollection = cmbRepeat.Properties.Items
+        durationItems.BeginUpdate()
+        repeatItems.BeginUpdate()
         durationItems.Clear()
         repeatItems.Clear()
         durationItems.Add("AUDIO LENGTH".Localize())
@@ -294,13 +296,13 @@ Public Class GeneralSettingInput
     End Sub
 
     ''' <summary>
-    ''' Keeps the text after the first "-" when the item has the form "code - name": "GL02 - Hall"
+    ''' Keeps the text after the first " - " when the item has the form "code - name": "GL02 - Hall"
     ''' gives "Hall". Text without " - " is returned whole.
     ''' </summary>
     Public Function GetDestinationText(fullText As String) As String
         Dim destination As String
         If fullText.Contains(" - ") Then
-            destination = fullText.Split("-"c)(1).Trim()
+            destination = fullText.Substring(fullText.IndexOf(" - ") + 3).Trim()
         Else
             destination = fullText
         End If
