@@ -65,6 +65,7 @@ Public Class GroupConfig
     ''' first entry.
     ''' </summary>
     Private _AvailableFakeBus As List(Of String)
+    Private ReadOnly _readOnlyCheckEdit As New DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit() With {.ReadOnly = True}
 
 
     ''' <summary>
@@ -103,6 +104,7 @@ Public Class GroupConfig
         ' RepositoryItemCheckEdit1 was added by the designer at index 0, so this combo is index 1,
         ' the index OnCustomNodeCellEdit uses.
         GroupTreeList.RepositoryItems.Add(repositoryItemComboBox)
+        GroupTreeList.RepositoryItems.Add(_readOnlyCheckEdit)
         repositoryItemComboBox.TextEditStyle = TextEditStyles.DisableTextEditor
         AddHandler GroupTreeList.CustomNodeCellEdit, AddressOf OnCustomNodeCellEdit
         ' OnGroupTreeListChanged sets the flag without consulting isInitialize, while
@@ -219,6 +221,7 @@ Public Class GroupConfig
         If Me.GroupTreeList.FocusedColumn.FieldName = "Name" Then
             Dim textEditor = TryCast(Me.GroupTreeList.ActiveEditor, DevExpress.XtraEditors.TextEdit)
             If textEditor IsNot Nothing Then
+                RemoveHandler textEditor.KeyPress, AddressOf Editor_KeyPress
                 AddHandler textEditor.KeyPress, AddressOf Editor_KeyPress
             End If
         End If
@@ -243,8 +246,8 @@ Public Class GroupConfig
     End Sub
 
     ''' <summary>
-    ''' Detaches the KeyPress handler added in ShownEditor, so each editor session has at most one
-    ''' attached.
+    ''' Detaches the KeyPress handler added in ShownEditor, which also detaches it before adding it,
+    ''' so the editor has at most one attached.
     ''' </summary>
     Private Sub GroupTreeList_HiddenEditor(ByVal sender As Object, ByVal e As EventArgs) Handles GroupTreeList.HiddenEditor
         ' Remove the event handler from the active editor
@@ -634,19 +637,19 @@ Public Class GroupConfig
         ' Disable editing of specific cells
         If e.Node.Level = 0 AndAlso e.Column.FieldName = "CheckBox" Then
             ' Disable checkbox 
-            e.RepositoryItem = Nothing
+            e.RepositoryItem = _readOnlyCheckEdit
         End If
     End Sub
 
     ''' <summary>
-    ''' Looks up the project group for the focused node's tag, refuses the reserved groups, asks for
+    ''' Looks up the project group for the focused node's group row, refuses the reserved groups, asks for
     ''' confirmation and then runs a usage check before removing the node and the list entry. Every
     ''' exception is logged and reported by the catch at the end.
     ''' </summary>
     Private Sub TsDelete_Click(sender As Object, e As EventArgs) Handles TsDelete.Click
         Try
             Dim group As New GroupUtilities.Group
-            Dim node = GroupTreeList.FocusedNode
+            Dim node = GroupTreeList.FocusedNode.RootNode
 
 
             If ProjMan.get_user_groups() IsNot Nothing Then
@@ -704,16 +707,16 @@ Public Class GroupConfig
                     ' List.Remove matches by Equals, so the entry is removed only when group
                     ' equals the object held in _MeGRPList.
                     If (Not group.fakebus Is Nothing) Then
-                        GroupTreeList.DeleteSelectedNodes()
+                        GroupTreeList.DeleteNode(node)
                         _MeGRPList.Remove(group)
                         ' Runs after the node is deleted, so the freed tag is returned to the
                         ' pool.
                         setAvailableFakeBus()
                     Else
-                        ' The index is read before DeleteSelectedNodes, while the node is still in
-                        ' the collection.
+                        ' The group's index is read before its node is deleted, while it is still
+                        ' in the collection.
                         Dim index As Integer = GroupTreeList.Nodes.IndexOf(node)
-                        GroupTreeList.DeleteSelectedNodes()
+                        GroupTreeList.DeleteNode(node)
                         _MeGRPList.RemoveAt(index)
                         setAvailableFakeBus()
                     End If

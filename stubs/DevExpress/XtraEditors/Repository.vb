@@ -30,6 +30,7 @@ Namespace DevExpress.XtraEditors.Repository
 
         Public Property Name As String
         Public Property AutoHeight As Boolean = True
+        Public Property [ReadOnly] As Boolean
         Public Property AllowHtmlDraw As DevExpress.Utils.DefaultBoolean = DevExpress.Utils.DefaultBoolean.Default
         Public ReadOnly Property Appearance As New DevExpress.Utils.AppearanceObject
 

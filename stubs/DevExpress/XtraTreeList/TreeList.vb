@@ -204,7 +204,7 @@ Namespace DevExpress.XtraTreeList
         End Function
 
         ''' <summary>Deletes node and its children; in bound mode also its record from the list.</summary>
-        Friend Sub DeleteNode(node As TreeListNode)
+        Public Sub DeleteNode(node As TreeListNode)
             If node Is Nothing OrElse node.Owner Is Nothing Then Return
             CloseEditor()
             If node.Record IsNot Nothing Then
@@ -473,12 +473,13 @@ Namespace DevExpress.XtraTreeList
             If OptionsBehavior.ReadOnly OrElse Not _focusedColumn.OptionsColumn.AllowEdit OrElse _focusedColumn.OptionsColumn.ReadOnly Then Return
             Dim r = _rows.IndexOf(_focused)
             Dim c = _grid.Columns.Cast(Of DataGridViewColumn).FirstOrDefault(Function(x) x.Tag Is _focusedColumn)
-            If r < 0 OrElse c Is Nothing Then Return
+            Dim item = CellEdit(_focused, _focusedColumn)
+            If r < 0 OrElse c Is Nothing OrElse item.ReadOnly Then Return
             Dim bounds = _grid.GetCellDisplayRectangle(c.Index, r, False)
             If c.Index = 0 Then bounds = New Rectangle(bounds.X + Indent(_focused), bounds.Y, Math.Max(bounds.Width - Indent(_focused), 20), bounds.Height)
             _editNode = _focused
             _editColumn = _focusedColumn
-            _editor = InnerGrid.OpenEditor(CellEdit(_focused, _focusedColumn), _focused.GetValue(_focusedColumn), Me, bounds)
+            _editor = InnerGrid.OpenEditor(item, _focused.GetValue(_focusedColumn), Me, bounds)
             AddHandler _editor.EditValueChanged, AddressOf Editor_EditValueChanged
             AddHandler _editor.KeyDown, AddressOf Editor_KeyDown
             AddHandler _editor.Leave, AddressOf Editor_Leave

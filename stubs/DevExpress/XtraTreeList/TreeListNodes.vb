@@ -37,6 +37,12 @@ Namespace DevExpress.XtraTreeList.Nodes
             End Get
         End Property
 
+        Public ReadOnly Property RootNode As TreeListNode
+            Get
+                Return If(ParentNode Is Nothing, Me, ParentNode.RootNode)
+            End Get
+        End Property
+
         Public ReadOnly Property HasChildren As Boolean
             Get
                 Return Nodes.Count > 0
