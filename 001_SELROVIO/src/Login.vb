@@ -106,7 +106,8 @@ Public Class Login
     ''' anything but a .bpp project, the user is told the new default path.
     ''' </summary>
     Private Sub UpdatePathAfterChangingStorePath(projectType As String)
-        If Not IO.Directory.GetParent(info_progetto.DirectoryName).FullName.StartsWith(SettingsManager.getDEFAULT_STORE_PATH) AndAlso projectType <> "BPAUDIOPROJ" Then 'nel caso di importazione da .cev esterno
+        Dim parentDir = IO.Directory.GetParent(info_progetto.DirectoryName)
+        If (parentDir Is Nothing OrElse Not parentDir.FullName.StartsWith(SettingsManager.getDEFAULT_STORE_PATH)) AndAlso projectType <> "BPAUDIOPROJ" Then 'nel caso di importazione da .cev esterno
             'controllo se sta importando un cev che non sta nel percorso di default audio, exportato da buildingPro....
             FlyoutMessageHelper.Show(("Information").Localize, ("The new default path about this project is:".Localize & Environment.NewLine & String.Format("{0}", SettingsManager.getDEFAULT_STORE_PATH())), FlyoutMessageHelper.FlyoutMessageType.Error)
         End If
