@@ -105,6 +105,10 @@ Public Class LoopCompiler
 
     Dim num_slave As Integer = 0
     ''' <summary>
+    ''' Set when ScriviStruttureInBinari fails to write a table.
+    ''' </summary>
+    Private erroreScrittura As Boolean = False
+    ''' <summary>
     ''' These public tables are only cleared, by initTABLES. The compiling methods work on the
     ''' per-plant lists (file_pe, file_addr, file_src, file_dab) and declare locals with the same
     ''' names that hide these fields.
@@ -286,9 +290,14 @@ Public Class LoopCompiler
                     ' Removing the previous loop rows first keeps a repeated compile from
                     ' appending the same routed entries a second time. LoopCompile then starts
                     ' from the rows CancellaLoop leaves.
+                    erroreScrittura = False
                     CancellaLoop()
 
                     LoopCompile()
+                    If erroreScrittura Then
+                        RaiseEvent Done(False)
+                        Return
+                    End If
 
                     ' Read again so that the counts reflect the lists LoopCompile rewrote.
                     impianti = ProjMan.get_plant_list
@@ -406,8 +415,9 @@ Public Class LoopCompiler
     ''' <summary>
     ''' For every plant, collects the event rows whose external id (bytes 10–11) is positive and the
     ''' DAB rows whose id (bytes 0–1) is positive, along with the play entry and address positions
-    ''' those rows point to. It deletes those event, play entry and address rows, blanks the DAB
-    ''' rows, stores the lists back on the plant and rewrites all binary files. Exceptions are
+    ''' those rows point to. It deletes those event and play entry rows and the address rows no
+    ''' other row still uses, renumbers the remaining positions, blanks the DAB rows, stores the
+    ''' lists back on the plant and rewrites all binary files. Exceptions are
     ''' shown, logged and rethrown to compile.
     ''' </summary>
     Public Sub CancellaLoop()
@@ -573,18 +583,22 @@ Public Class LoopCompiler
                         Next
                     End If
 
+                    Dim rimossi_pe As New List(Of Short)
                     If (lista_pe.Count > 0) Then
                         For jj = 0 To lista_delivery.Count - 1
                             If (lista_delivery(jj) <= lista_pe.Count - 1) And (lista_delivery(jj) >= 0) Then
                                 lista_pe.RemoveAt(lista_delivery(jj))
+                                rimossi_pe.Add(lista_delivery(jj))
                             End If
                         Next
                     End If
 
+                    Dim rimossi_addr As New List(Of Short)
                     If (lista_addr.Count > 0) Then
                         For jj = 0 To lista_loop.Count - 1
-                            If (lista_loop(jj) <= lista_addr.Count - 1) And (lista_loop(jj) >= 0) Then
+                            If (lista_loop(jj) <= lista_addr.Count - 1) And (lista_loop(jj) >= 0) AndAlso Not IndirizzoInUso(lista_loop(jj), lista_src, lista_dab, listaDAB) Then
                                 lista_addr.RemoveAt(lista_loop(jj))
+                                rimossi_addr.Add(lista_loop(jj))
                             End If
                         Next
                     End If
@@ -595,6 +609,16 @@ Public Class LoopCompiler
                         ' ArrayConcat returns a new 4-byte array on each call, so each blanked row
                         ' gets its own array and byNullEXD stays unchanged.
                         lista_dab(listaDAB(jj)) = ArrayConcat(byNullEXD, byOxBytes)
+                    Next
+
+                    ' Rows after a removed one move down, so the positions stored in the remaining
+                    ' event and DAB rows are lowered to match.
+                    For Each riga As Byte() In lista_src
+                        RinumeraRiferimento(riga, 6, rimossi_pe)
+                        RinumeraRiferimento(riga, 8, rimossi_addr)
+                    Next
+                    For Each riga As Byte() In lista_dab
+                        RinumeraRiferimento(riga, 2, rimossi_addr)
                     Next
 
                 End If
@@ -612,6 +636,36 @@ Public Class LoopCompiler
             TORVEREX.LoggerHelper.LogError(ex.Message)
             Throw
         End Try
+    End Sub
+
+    Private Function IndirizzoInUso(indirizzo As Short, lista_src As List(Of Byte()), lista_dab As List(Of Byte()), listaDAB As List(Of Integer)) As Boolean
+        For Each riga As Byte() In lista_src
+            If BitConverter.ToInt16(riga, 8) = indirizzo Then
+                Return True
+            End If
+        Next
+        For jj = 0 To lista_dab.Count - 1
+            If Not listaDAB.Contains(jj) AndAlso BitConverter.ToInt16(lista_dab(jj), 2) = indirizzo Then
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    Private Sub RinumeraRiferimento(riga As Byte(), offset As Integer, rimossi As List(Of Short))
+        If riga(offset) = &HFF AndAlso riga(offset + 1) = &HFF Then
+            Exit Sub
+        End If
+        Dim valore As Short = BitConverter.ToInt16(riga, offset)
+        Dim nuovo As Short = valore
+        For Each r As Short In rimossi
+            If r < valore Then
+                nuovo -= 1S
+            End If
+        Next
+        Dim b As Byte() = BitConverter.GetBytes(nuovo)
+        riga(offset) = b(0)
+        riga(offset + 1) = b(1)
     End Sub
 
 
@@ -636,6 +690,9 @@ Public Class LoopCompiler
     ''' </summary>
     Public Sub modifygPIO_inHEXSLOT(fileSlot As String, slotAddr As Byte, gpic As Byte)
         loadHEXSLOT(fileSlot)
+        If Not IO.File.Exists(fileSlot) Then
+            Exit Sub
+        End If
 
         Dim i As Integer = 0
 
@@ -672,6 +729,7 @@ Public Class LoopCompiler
             Dim tastiere As List(Of tKBD) = master_plant.tastiere
             ' Restarting at 0 gives the first routed entry id 1.
             progressivo_extid = 0
+            isFirstDialerInMaster = True
 
             ' ********  GPI MASTER 
             If DownloadCancellationManager.IsCancellationRequested Then
@@ -796,7 +854,7 @@ Public Class LoopCompiler
         End Try
     End Sub
     ''' <summary>
-    ''' Starts True with each new LoopCompiler; see the dialer branch of LoopCompile.
+    ''' Set True at the start of each LoopCompile; see its dialer branch.
     ''' </summary>
     Dim isFirstDialerInMaster As Boolean = True
 
@@ -1257,6 +1315,7 @@ Public Class LoopCompiler
             Next
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while ScriviStruttureInBinari :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
+            erroreScrittura = True
 
             TORVEREX.LoggerHelper.LogError(ex.Message)
         End Try
@@ -2103,7 +2162,7 @@ Public Class LoopCompiler
     ''' Builds a 32-byte play entry: type byte, priority, payload, then the 10-byte name. A sound
     ''' pack fills bytes 2–21 with its payload and 22–31 with the name. Any other type gets a 1-byte
     ''' FF payload, so the name sits at bytes 3–12 and the rest stays zero. On an exception the
-    ''' error is shown and Nothing is returned.
+    ''' error is shown and rethrown.
     ''' </summary>
     Public Function compilePE(ByVal PE As execPack, infomaster As Boolean, Optional ByVal plant As tPLANT = Nothing) As Byte()
         Try
@@ -2123,6 +2182,7 @@ Public Class LoopCompiler
             Return tmpPACK
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", $"An error occurred while compilePE :.{ex.Message}", FlyoutMessageHelper.FlyoutMessageType.Error)
+            Throw
         End Try
     End Function
 
