@@ -34,6 +34,10 @@ Public Class MZV2Command
     Private Sub OnCultureChanged()
         Localize()
     End Sub
+    Private Sub MZV2Command_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        StopVolumeWatcher()
+    End Sub
 
     ''' <summary>
     ''' Created in StartVolumeWatcher during Load and released by StopVolumeWatcher.
@@ -253,6 +257,7 @@ Public Class MZV2Command
     Public Sub SaveState() Implements InterfaceSettingsControl.SaveState
         ' FIRST DISABLE UI
         Me.Enabled = False
+        Try
 
         Dim discoName As String = ComboBox_Volume.SelectedItem
         ' Compares trimmed text, so the displayed "E:\ " of an unlabelled drive matches the
@@ -275,8 +280,7 @@ Public Class MZV2Command
             filename0 = System.BitConverter.ToUInt16(convMSGID(zadaifermare.Message1, AudioType.SECURTALK_MSG_START, Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0))), 0).ToString("D3") & ".zac"
             filepath0 = Path.Combine(Funzioni.ProjMan.get_plant(zadaifermare.Oid.Split(":")(0)).AudioPath, filename0)
             ' Both sources are checked before any copy starts, so a missing file aborts before
-            ' anything is written. The UI is re-enabled here because the Finally block below has
-            ' not been entered.
+            ' anything is written. The UI is also re-enabled here before leaving.
             If Not File.Exists(filepath0) Then
                 AlertHelper.Show("Error", "Message not found! Please, compile the project before use this utility.".Localize, True)
                 Me.Enabled = True
@@ -327,7 +331,6 @@ Public Class MZV2Command
                                                                    End Using
                                                                End Using
                                                            End Sub
-        Try
             ' msg_0 is copied first. If that copy throws, msg_1 is not copied and the error flyout
             ' is shown.
             If zadaifermare.Message1.enable Then
