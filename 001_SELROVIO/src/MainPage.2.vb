@@ -294,6 +294,7 @@ Partial Public Class MainPage
                 PictureEdit1.Controls.Clear()
 
                 Dim imageWidth As Integer
+                Dim oldImage As System.Drawing.Image = PictureEdit1.Image
                 ' Software type 0 uses a 350 px target width; types 1 and any other value use 150
                 ' px.
                 If TORVEREX.AppConfiguration.LoadSoftwareType() = 0 Then
@@ -316,6 +317,8 @@ Partial Public Class MainPage
                 Dim newHeight As Integer = CInt(imageWidth / widthFactor)
                 Dim bmp As Bitmap = New Bitmap(img, imageWidth, newHeight)
                 PictureEdit1.Image = bmp
+                img.Dispose()
+                If oldImage IsNot Nothing AndAlso oldImage IsNot img Then oldImage.Dispose()
                 ' Clip shows the scaled bitmap at its own size, without stretching it again.
                 PictureEdit1.Properties.SizeMode = DevExpress.XtraEditors.Controls.PictureSizeMode.Clip
 
@@ -323,6 +326,7 @@ Partial Public Class MainPage
 
                 ' A new label replaces the field on every Cancel. The previous one was a child of
                 ' PictureEdit1 and was removed by its Controls.Clear above.
+                If lblVersion IsNot Nothing Then lblVersion.Dispose()
                 lblVersion = New LabelControl()
                 Dim productVersion As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
                 Dim simplifiedVersion As String = $"{productVersion.Major}.{productVersion.Minor}.{productVersion.Build}"
@@ -354,7 +358,7 @@ Partial Public Class MainPage
 
                 ' The text is measured on a throwaway 1×1 bitmap's Graphics, and 20 px is added to
                 ' each dimension. For example, text measuring 240×38 gives a 260×58 label.
-                Using gfx As Graphics = Graphics.FromImage(New Bitmap(1, 1)) ' Crea un'immagine fittizia per misurare
+                Using measureBmp As New Bitmap(1, 1), gfx As Graphics = Graphics.FromImage(measureBmp) ' Crea un'immagine fittizia per misurare
                     Dim textSize As SizeF = gfx.MeasureString(lblVersion.Text, lblVersion.Font) ' Misura il testo
                     Dim textPadding As Integer = 20 ' Aggiungi del padding per garantire che il testo non tocchi i bordi
                     lblVersion.Size = New Size(CInt(textSize.Width) + textPadding, CInt(textSize.Height) + textPadding)
@@ -381,14 +385,19 @@ Partial Public Class MainPage
                     changeToTree()
                     update(True)
 
+                Else
+                    update(False)
                 End If
-                update(False)
                 LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                 LayoutControlBtnDiscard.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
 
             End If
         Catch ex As Exception
             LoggerHelper.LogError("Error handling project operation: " & ex.Message)
+            If obj = ViewResult.Ok Then
+                OverlayHelper.CloseProgressPanel()
+                btnSaveSettings.Enabled = True
+            End If
             Dim msg = "An error occurred while processing the project."
             FlyoutMessageHelper.Show("Error", msg, FlyoutMessageHelper.FlyoutMessageType.Info)
 
