@@ -290,7 +290,7 @@ Partial Class MainPage
         If Info.Level <> 0 Then
             Dim plant As tPLANT? = Funzioni.ProjMan.myAudio.FindPlantByPlantId(Info.PlantId)
             If (plant.HasValue) Then
-                If (plant.HasValue AndAlso plant?.tastiere.Count >= Maximum_keyboard_count) Then
+                If (plant.HasValue AndAlso plant?.tastiere.Count >= Maximum_keyboard_count AndAlso Not (CType(sender, DevExpress.XtraBars.Navigation.AccordionControlElement).Name.Contains("EV8Z") OrElse CType(sender, DevExpress.XtraBars.Navigation.AccordionControlElement).Name.Contains("MX8"))) Then
                     FlyoutMessageHelper.Show(Localize("Adding unit"), Localize("Impossible adding further keyboards!"), FlyoutMessageHelper.FlyoutMessageType.Type_Error)
                     LoggerHelper.Log.Error("Impossible adding further keyboards!")
                     Return
@@ -348,7 +348,7 @@ Partial Class MainPage
                     ElseIf (buttonElement.Name.Contains("BM1T")) Then
                         keyboard = New Keyboards.Keyboard(header.KbdType.BM1_TOUCH)
                         keyboard.name = Localize("BM1T-VA")
-                    ElseIf (buttonElement.Name.Contains("BMD")) Then
+                    ElseIf (buttonElement.Name.Contains("BMD") Or buttonElement.Name.Contains("CMD")) Then
                         keyboard = New Keyboards.Keyboard(header.KbdType.BM2)
                         keyboard.name = Localize("BMD-VA")
                     ElseIf (buttonElement.Name.Contains("ATI")) Then
