@@ -167,7 +167,7 @@ Partial Public Class MainPage
 
         Try
             OverlayHelper.ShowProgressPanel(Me)
-            Dim myPlantToImport As String = System.IO.Path.GetFileName(_tempInfoProj.FullName).Split(".")(0)
+            Dim myPlantToImport As String = System.IO.Path.GetFileNameWithoutExtension(_tempInfoProj.FullName)
 
             'Crea la cartella di impianto nella cartella Projects
             System.IO.Directory.CreateDirectory(newFolder)
@@ -258,6 +258,7 @@ Partial Public Class MainPage
                 ' shown for it.
                 _currentControl.Dock = DockStyle.Top
                 _currentControl.Size = PanelControlSettings.Size
+                PanelControlSettings.Controls.Clear()
                 PanelControlSettings.Controls.Add(_currentControl)
             Catch ex As Exception
                 LoggerHelper.Log.Error($"Error in showSelectedControl: {ex.Message}")
@@ -295,9 +296,10 @@ Partial Public Class MainPage
                     Else
                         ' Logica per annullare il cambiamento del nodo
                         unsavedChangesControl.RevertState()
-                        ' Assumes every IUnsavedChanges control here is an
-                        ' InterfaceSettingsControl, because this cast throws for any other type.
-                        CType(unsavedChangesControl, InterfaceSettingsControl).DiscardState()
+                        ' Discard applies only when the control is an InterfaceSettingsControl.
+                        If TypeOf _currentControl Is InterfaceSettingsControl Then
+                            CType(unsavedChangesControl, InterfaceSettingsControl).DiscardState()
+                        End If
 
                     End If
                 End If
