@@ -606,8 +606,7 @@ Partial Public Class MainPage
                     End If
                 Else
                     unsaved.RevertState()
-                    Dim settingsControl As InterfaceSettingsControl = unsaved
-                    settingsControl.DiscardState()
+                    If TypeOf unsaved Is InterfaceSettingsControl Then CType(unsaved, InterfaceSettingsControl).DiscardState()
                 End If
             End If
         End If
@@ -629,10 +628,23 @@ Partial Public Class MainPage
         btnHome.Enabled = True
         _currentControl = view
         ComponentTreeList.Visible = False
-        PanelControlSettings.Controls.Clear()
+        ClearAndDisposePanelControls(view)
         PanelControlSettings.Controls.Add(_currentControl)
         LayoutControlTreeList.Visibility = LayoutVisibility.Never
         _currentControl.Dock = DockStyle.Fill
+    End Sub
+
+    ''' <summary>
+    ''' The home picture and its label are reused, and a page left during a download is still
+    ''' running, so those are removed without being disposed.
+    ''' </summary>
+    Private Sub ClearAndDisposePanelControls(keep As Control)
+        Dim oldControls = PanelControlSettings.Controls.Cast(Of Control)().ToArray()
+        PanelControlSettings.Controls.Clear()
+        If _isDownloading Then Return
+        For Each oldCtrl In oldControls
+            If oldCtrl IsNot keep AndAlso oldCtrl IsNot PictureEdit1 AndAlso oldCtrl IsNot lblVersion AndAlso Not oldCtrl.IsDisposed Then oldCtrl.Dispose()
+        Next
     End Sub
 
     ''' <summary>
@@ -649,7 +661,7 @@ Partial Public Class MainPage
         End If
         btnHome.Enabled = False
         _currentControl = Nothing
-        PanelControlSettings.Controls.Clear()
+        ClearAndDisposePanelControls(Nothing)
         PanelControlSettings.Controls.Add(_currentControl)
         LayoutControlBtnSave.Visibility = LayoutVisibility.Always
         btnSaveSettings.Text = "Apply".Localize
