@@ -85,10 +85,10 @@ Partial Public Class MainPage
                     End If
                 Else
                     ' On No, the control's own RevertState runs first, then DiscardState through a
-                    ' cast to InterfaceSettingsControl. A control of another type makes that cast
-                    ' throw.
+                    ' cast to InterfaceSettingsControl. A control of another type skips that
+                    ' call.
                     unsavedChangesControl.RevertState()
-                    CType((unsavedChangesControl), InterfaceSettingsControl).DiscardState()
+                    If TypeOf unsavedChangesControl Is InterfaceSettingsControl Then CType((unsavedChangesControl), InterfaceSettingsControl).DiscardState()
                 End If
             End If
         End If
@@ -535,7 +535,7 @@ Partial Public Class MainPage
                     End If
                 Else
                     unsavedChangesControl.RevertState()
-                    CType(unsavedChangesControl, InterfaceSettingsControl).DiscardState()
+                    If TypeOf unsavedChangesControl Is InterfaceSettingsControl Then CType(unsavedChangesControl, InterfaceSettingsControl).DiscardState()
                 End If
             End If
         End If
@@ -568,12 +568,12 @@ Partial Public Class MainPage
                     ' below would remove the project right after copying it onto itself.
                     If Not String.Equals(Path.GetFullPath(old_path), Path.GetFullPath(store_path), StringComparison.OrdinalIgnoreCase) Then
                         CopyDir(old_path, store_path, False)
-                        ' The recursive delete also removes any file that CopyDir failed to move.
-                        Directory.Delete(old_path, True)
+                        ' The old folder is deleted only when CopyDir left no file behind in it.
+                        If Directory.GetFiles(old_path, "*", SearchOption.AllDirectories).Length = 0 Then Directory.Delete(old_path, True)
                     End If
                     Dim proj_info As ProjectInfoModule.tINFO = Funzioni.ProjMan.myAudio.INFO
                     Funzioni.ProjMan.update_project(proj_info)
-                    Dim destRoot As String = SettingsManager.getDEFAULT_STORE_PATH()
+                    Dim destRoot As String = selectedPath
                     Dim myPlantList As List(Of plant.tPLANT) = Funzioni.ProjMan.get_plant_list()
                     If myPlantList IsNot Nothing Then
                         ' Each plant is read into a local, updated and written back into the list.
