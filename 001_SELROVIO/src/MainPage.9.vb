@@ -213,8 +213,12 @@ Partial Public Class MainPage
 
         btnHome.Enabled = True
 
+        For i As Integer = PanelControlSettings.Controls.Count - 1 To 0 Step -1
+            If PanelControlSettings.Controls(i) IsNot PictureEdit1 Then PanelControlSettings.Controls(i).Dispose()
+        Next
         PanelControlSettings.Controls.Clear()
         PictureEdit1.Controls.Clear()
+        Dim previousImage As Image = PictureEdit1.Image
 
         ' The logo and its target width depend on the software type: 350 px for the first branch
         ' and 150 px otherwise.
@@ -228,6 +232,7 @@ Partial Public Class MainPage
             PictureEdit1.Image = My.Resources.GlobalResources.img_notifier
             maxWidth = 150
         End If
+        If previousImage IsNot Nothing Then previousImage.Dispose()
 
         PictureEdit1.Properties.Padding = New Padding(0)
 
@@ -241,6 +246,7 @@ Partial Public Class MainPage
 
         Dim resizedImage As Bitmap = New Bitmap(originalImage, newWidth, newHeight)
         PictureEdit1.Image = resizedImage
+        originalImage.Dispose()
 
         PictureEdit1.Properties.SizeMode = DevExpress.XtraEditors.Controls.PictureSizeMode.Clip
 
@@ -248,6 +254,7 @@ Partial Public Class MainPage
 
         ' Assigning a new label to this WithEvents field moves the Handles lblVersion.DoubleClick
         ' wiring to the new instance, so the version toggle keeps working.
+        If lblVersion IsNot Nothing Then lblVersion.Dispose()
         lblVersion = New DevExpress.XtraEditors.LabelControl()
         Dim version As Version = Assembly.GetExecutingAssembly().GetName().Version
         Dim versionStr As String = $"{version.Major}.{version.Minor}.{version.Build}"
@@ -270,7 +277,7 @@ Partial Public Class MainPage
         lblVersion.AutoSizeMode = DevExpress.XtraEditors.LabelAutoSizeMode.None
 
         '// Calculate the size needed for the label
-        Using g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
             Dim textSize As SizeF = g.MeasureString(lblVersion.Text, lblVersion.Font)
             Dim offset As Integer = 20
             lblVersion.Size = New Size(CInt(textSize.Width) + offset, CInt(textSize.Height) + offset)
