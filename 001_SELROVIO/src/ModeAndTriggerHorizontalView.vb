@@ -53,4 +53,7 @@ Public Class ModeAndTriggerHorizontalView
         ' Stops users from rearranging the layout items at run time.
         LayoutControl1.AllowCustomization = False
     End Sub
+    Private Sub ModeAndTriggerHorizontalView_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
+    End Sub
 End Class
