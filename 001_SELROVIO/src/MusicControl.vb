@@ -88,6 +88,7 @@ Public Class MusicControl
     Public Sub Setup(configMML As tMML, configZAC As tZAC)
 
         meMML = configMML
+        meZAC = configZAC
 
         'carica i controlli della pagina
         LoadControls()
@@ -97,18 +98,20 @@ Public Class MusicControl
 
         'imposta il bottone mml
         Root.CustomHeaderButtons(0).Properties.Checked = meZAC.abilita_box_mml
-        Root.CustomHeaderButtons(0).Properties.ImageOptions.SvgImage = If(meZAC.abilita_box_mml, laySvgImages(0), laySvgImages(1))
+        Root.CustomHeaderButtons(0).Properties.ImageOptions.SvgImage = If(meZAC.abilita_box_mml, laySvgImages(1), laySvgImages(0))
 
 
         ZacInfo2.BusId = meMML.fakeBus
         ZacInfo2.Description = meMML.name
 
         ' fakeBus needs at least three ':'-separated parts with a numeric third part, or the index
-        ' or CInt throws; the last character is then replaced by slot minus one, so "1:2:5" gives
+        ' or CInt throws; the third part is then replaced by slot minus one, so "1:2:5" gives
         ' slot 5 and slotZac "1:2:4".
-        Dim slot As Integer = CInt(meMML.fakeBus.Split(":"c)(2))
-        ' Memorizza la prima parte della stringa Sourcebus senza l'ultimo carattere
-        meMML.slotZac = meMML.fakeBus.Remove(meMML.fakeBus.Length - 1, 1) & (slot - 1).ToString()
+        Dim busParts As String() = meMML.fakeBus.Split(":"c)
+        Dim slot As Integer = CInt(busParts(2))
+        ' Memorizza la stringa Sourcebus con la terza parte sostituita
+        busParts(2) = (slot - 1).ToString()
+        meMML.slotZac = String.Join(":", busParts)
         ' Shown as the ZAC name, " : " and slotZac, for example a ZAC named Z gives "Z : 1:2:4".
         ZacInfo2.Link = configZAC.name & " : " & meMML.slotZac
         layEnableMVL.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
