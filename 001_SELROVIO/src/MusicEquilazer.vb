@@ -68,10 +68,16 @@ Public Class MusicEquilazer
     Public Property EnableMCM As Boolean
         Get
             ' Enables or disables the item at index 3, leaving it in the list.
-            Return ckAuxType.Items(3).Enabled
+            If ckAuxType.Items.Count > 3 Then
+                Return ckAuxType.Items(3).Enabled
+            Else
+                Return False
+            End If
         End Get
         Set(value As Boolean)
-            ckAuxType.Items(3).Enabled = value
+            If ckAuxType.Items.Count > 3 Then
+                ckAuxType.Items(3).Enabled = value
+            End If
         End Set
     End Property
 
