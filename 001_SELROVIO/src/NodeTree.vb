@@ -236,7 +236,7 @@ Public Class NodeTree
 
 
     Friend Function AddMIU(element As MiuModule.MiuBus?, plantId As Integer) As NodeTree
-        Dim myType As TypeComponent = TypeComponent.MZA
+        Dim myType As TypeComponent = TypeComponent.MIU
         Dim myName As String
         Dim myLevel = TreeNodeLevel.Slot
 
@@ -360,8 +360,8 @@ Public Class NodeTree
 
         For Each entry In sortedSlots
             Dim level = TreeNodeLevel.Slot
-            Dim type As TypeComponent
-            Dim bus As String
+            Dim type As TypeComponent = Nothing
+            Dim bus As String = Nothing
             If entry.Value.GetType Is GetType(ZacModule.ZacZone) Then
                 If firstElement Then firstElement = False
                 level = TreeNodeLevel.SlotCouldMusic
