@@ -48,6 +48,11 @@ Public Class NotebookControl
         ' arrives.
         Localize()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, AddressOf OnControlDisposed
+    End Sub
+
+    Private Sub OnControlDisposed(sender As Object, e As EventArgs)
+        RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
     End Sub
 
     Private Sub OnCultureChanged()
