@@ -123,17 +123,17 @@ Public Class PasswordConfig
     End Sub
 
     ''' <summary>
-    ''' Runs before the change is applied and cancels every edit while the current text is five
+    ''' Runs before the change is applied and cancels an edit that would make the text five
     ''' characters long.
     ''' </summary>
     Private Sub TextEdit1_EditValueChanging(sender As Object, e As DevExpress.XtraEditors.Controls.ChangingEventArgs) Handles TxtPwd1.EditValueChanging
-        If TxtPwd1.Text.Length = 5 Then
+        If Not isInitialize AndAlso Convert.ToString(e.NewValue).Length = 5 Then
             e.Cancel = True
         End If
     End Sub
 
     Private Sub TextEdit2_EditValueChanging(sender As Object, e As DevExpress.XtraEditors.Controls.ChangingEventArgs) Handles TxtPwd2.EditValueChanging
-        If TxtPwd2.Text.Length = 5 Then
+        If Not isInitialize AndAlso Convert.ToString(e.NewValue).Length = 5 Then
             e.Cancel = True
 
         End If
