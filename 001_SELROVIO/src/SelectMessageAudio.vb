@@ -358,7 +358,7 @@ ApplyAudioPak:
             If (_soundPak.seq(1).type = AudioType.MIC_KEY) And _soundPak.seq(0).info = "MIC" Then
                 If Not IsLoop(Destination, _plant.Id) Then
                     _soundPak.seq(1).type = 4
-                    _soundPak.seq(1).info = FirstMessage.FileName
+                    _soundPak.seq(1).info = SecondMessage.FileName
                 Else
                     _soundPak.seq(1).type = SecondMessage.AudioType
                     _soundPak.seq(1).info = SecondMessage.FileName
@@ -470,9 +470,8 @@ ApplyAudioPak:
 
     ''' <summary>
     ''' Replaces slot one's list with a new one holding a single manual entry. idManual 3 and 4 give
-    ''' the same entry, and all three selections are cleared. The editor's DataSource still points
-    ''' at the earlier list until something reassigns it, as ProcessGTypeDestination does, while
-    ''' FirstMessage already reads the new list.
+    ''' the same entry, and all three selections are cleared. The editor's DataSource is pointed at
+    ''' the new list, so the popup and FirstMessage read the same list.
     ''' </summary>
     Public Sub setManualZone_AUDIO(idManual As Integer)
         _firstCollection = New List(Of AudioObject)
@@ -482,6 +481,7 @@ ApplyAudioPak:
         If idManual = 4 Then
             _firstCollection.Add(New AudioObject(_firstCollection.Count, 14, "MANUAL MSG ZAC 1", DetermineAudioType("MANUAL MSG ZAC 1", "MANUAL_MSG_ZAC_1")))
         End If
+        luFirstMessage.Properties.DataSource = _firstCollection
         luFirstMessage.ItemIndex = -1
         luSecondMessage.ItemIndex = -1
         luThreeMessage.ItemIndex = -1
@@ -680,7 +680,7 @@ ApplyAudioPak:
             Case AudioType.WAVE_FILE
                 If FirstMessage.AudioType <> AudioType.MSG_VA_M2 Then
                     If _firstCollection.Any(Function(x) x.AudioType = AudioType.MSG_VA_M2) Then
-                        _secondCollection.Add(New AudioObject(_secondCollection.Count, 4, "MIC", DetermineAudioType("MIC", "MIC")))
+                        _threeCollection.Add(New AudioObject(_threeCollection.Count, 4, "MIC", DetermineAudioType("MIC", "MIC")))
                     End If
                 End If
                 luThreeMessage.Enabled = True
@@ -1103,6 +1103,7 @@ ApplyAudioPak:
                 dialog.ShowDialog()
             Finally
                 overlay.Close()
+                dialog.Dispose()
             End Try
             ' Afterwards any new repo waves are appended to all three lists. Entries removed in
             ' the dialog stay listed, because addWave only adds.
