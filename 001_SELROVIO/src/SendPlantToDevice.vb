@@ -78,7 +78,7 @@ Class SendPlantToDevice
                                 {"FirmwareVersion", current_plant.GetInfo().FirmwareVersion},
                                 {"IsMaster", current_plant.IsMaster}
                             })
-                            UpdateXmlProject(current_plant.Id, sector)
+                            UpdateXmlProject(current_plant.Id, BitConverter.ToInt32(BitConverter.GetBytes(CUInt(sector)), 0))
                         End If
                     End If
                 End If
@@ -134,7 +134,7 @@ Class SendPlantToDevice
 
                 ' Success is decided by a substring match on the result of program, so only a
                 ' result containing "OK" counts as programmed.
-                If outscomma.Contains("OK") Then
+                If outscomma IsNot Nothing AndAlso outscomma.Contains("OK") Then
                     UsageTelemetry.Current.TrackEvent(TelemetryExtensions.TelemetryEvent.PlantDownloadCompleted.GetDescription, New Dictionary(Of String, String) From {
                          {"PlantName", programmedPlantName},
                          {"ProjectType", CType(projectTypeStr, TORVEREX.ProjectInfoModule.ProjectType).ToString()},
@@ -186,7 +186,7 @@ Class SendPlantToDevice
     Private Sub UpdateXmlProject(plantId As Integer, response As Integer)
         Dim index As Integer = Funzioni.ProjMan.get_plant_list().FindIndex(Function(p) p.Id = plantId)
         Dim current_plant As plant.tPLANT = Funzioni.ProjMan.get_plant_list()(index)
-        current_plant.SetUId(CUInt(response))
+        current_plant.SetUId(BitConverter.ToUInt32(BitConverter.GetBytes(response), 0))
         ' Writing the element back into plant_list is what makes the SetUId change visible in the
         ' list that save_project writes.
         Funzioni.ProjMan.get_plant_list()(index) = current_plant    'Aggiorna le info nella lista 
@@ -399,6 +399,7 @@ Class SendPlantToDevice
         ' The archive is read back from disk, so what is sent and summed is exactly what
         ' ZipArchive wrote.
         Dim file_to_send As FileStream = File.OpenRead(tempZipPath)
+        Try
         Dim total_file_size As Long = file_to_send.Length
         Dim transmitted_bytes As Long = 0
         Dim my_cks32 As UInt32 = 0
@@ -474,7 +475,9 @@ Class SendPlantToDevice
         ' check passed or failed.
         Funzioni.UsbManager.send_to_usb_techlab(47, Nothing)
 
-        file_to_send.Close()
+        Finally
+            file_to_send.Close()
+        End Try
         Return success
 
     End Function
