@@ -56,6 +56,7 @@ Public Class SettingSingleKey
     Private _isLoop As Boolean
     Private _defaultDestination As String
     Private _alarmChecked As Boolean
+    Private ReadOnly validationToolTip As New ToolTip()
 
     ''' <summary>
     ''' Wires the child panels to each other and to this control; the handlers read _plant, so
@@ -63,6 +64,7 @@ Public Class SettingSingleKey
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        AddHandler Me.Disposed, Sub(s, e) validationToolTip.Dispose()
         ' A new destination is pushed to the audio panel and decides which message slots stay
         ' usable.
         AddHandler GeneralSettingInput.NofityDestinationChanged, AddressOf OnNofityDestinationChanged
@@ -191,10 +193,10 @@ Public Class SettingSingleKey
         GeneralSettingInput.cmbDuration.SelectedIndex = 0
         GeneralSettingInput.txtName.EditValue = keyName
         ' ATT and GE keyboards default to alarm; all other types default to not alarm before the
-        ' per-model rules below.
-        If keyboardType = KbdType.ATT OrElse keyboardType = KbdType.GE Then
+        ' per-model rules below. A box that Setup locked keeps its value.
+        If GeneralSettingInput.ckAlarmMessage.Enabled AndAlso (keyboardType = KbdType.ATT OrElse keyboardType = KbdType.GE) Then
             GeneralSettingInput.ckAlarmMessage.Checked = True
-        Else
+        ElseIf GeneralSettingInput.ckAlarmMessage.Enabled Then
             GeneralSettingInput.ckAlarmMessage.Checked = False
         End If
 
@@ -354,6 +356,7 @@ Public Class SettingSingleKey
                 Dim soundpack As soundPak = SelectMessageAudio.SoundPak
                 ' playmode takes the repeat value in every case, 0 included.
                 soundpack.playmode = If(GeneralSettingInput.RepeatValue = 0, 0, GeneralSettingInput.RepeatValue)
+                meKEY.exPACK.payload = soundpack
                 If IsLoop(GeneralSettingInput.DefaultDestination, _plant.Id) AndAlso meKEY.exPACK.payload.seq(0).type = AudioType.PC_mic Then
                     Dim oneOfValue As audioInfo = meKEY.exPACK.payload.seq(0)
                     If oneOfValue.type = AudioType.PC_mic Then oneOfValue.type = AudioType.MIC
@@ -579,7 +582,7 @@ Public Class SettingSingleKey
     ''' OFF and False is returned. On success result comes back as it was passed in.
     ''' </summary>
     Private Function ValidateStrictEN54(ByRef result As Boolean) As Boolean
-        Dim toolTip As New ToolTip()
+        Dim toolTip As ToolTip = validationToolTip
         If GeneralSettingInput.Alarm Then
             If Priority.Value >= TORVEREX.Funzioni.ProjMan.GetMinAlarmPriority(_plant.Id, Nothing, Nothing) Then
                 TORVEREX.AlertHelper.Show("Warning", TORVEREX.TranslationExtensions.Localize("The priority must be") & " < " & TORVEREX.Funzioni.ProjMan.GetMinAlarmPriority(_plant.Id, Nothing, Nothing).ToString, True, False)
@@ -603,8 +606,10 @@ Public Class SettingSingleKey
                 Return result
             End If
         End If
-        ' The priority control's own ForeColor is set back to black on success.
+        ' The priority control, its slider label and its text box are set back to black on success.
         Priority.ForeColor = Color.Black
+        Priority.tbPriority.Properties.LabelAppearance.ForeColor = Color.Black
+        Priority.TextBox1.ForeColor = Color.Black
         Return result
     End Function
     ''' <summary>
