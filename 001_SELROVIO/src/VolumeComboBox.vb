@@ -57,7 +57,12 @@ Public Class VolumeComboBox
             If VolumeComboBoxEdit.Enabled AndAlso VolumeComboBoxEdit.EditValue IsNot MUTE_DISPLAY Then
                 RaiseEvent NoMuteSelected(Me, EventArgs.Empty)
             Else
-                VolumeComboBoxEdit.EditValue = MUTE_DISPLAY
+                RemoveHandler VolumeComboBoxEdit.EditValueChanged, AddressOf OnVolumeChanged
+                Try
+                    VolumeComboBoxEdit.EditValue = MUTE_DISPLAY
+                Finally
+                    AddHandler VolumeComboBoxEdit.EditValueChanged, AddressOf OnVolumeChanged
+                End Try
                 RaiseEvent MuteSelected(Me, EventArgs.Empty)
             End If
 
