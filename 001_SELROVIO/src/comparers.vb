@@ -75,7 +75,7 @@ Public Class PrinPhonebooktHelper
         groupsData = groupsData.OrderBy(Function(x) x.Destination).ToList()
 
         ' The 1x1 form is shown so that both grids have a live parent while the document is built.
-        ' It is closed once ShowPreview returns.
+        ' It is closed once ShowPreviewDialog returns.
         Dim papa As New Form With {.Size = New Drawing.Size(1, 1)}
         papa.Show()
 
@@ -91,8 +91,8 @@ Public Class PrinPhonebooktHelper
         zonesView.PopulateColumns()
         zonesView.OptionsView.ShowGroupPanel = False
         zonesView.OptionsView.ShowIndicator = False
-        zonesView.Columns("Number").Width = 100
-        zonesView.Columns("Destination").Width = 300
+        If zonesView.Columns("Number") IsNot Nothing Then zonesView.Columns("Number").Width = 100
+        If zonesView.Columns("Destination") IsNot Nothing Then zonesView.Columns("Destination").Width = 300
         ' The Rack column exists only for zone rows. Grouping by it and then hiding it prints each
         ' rack name once as a group header above its destinations.
         Dim gridColumn As GridColumn = zonesView.Columns.ColumnByFieldName("Rack")
@@ -110,8 +110,8 @@ Public Class PrinPhonebooktHelper
         groupsView.PopulateColumns()
         groupsView.OptionsView.ShowGroupPanel = False
         groupsView.OptionsView.ShowIndicator = False
-        groupsView.Columns("Number").Width = 100
-        groupsView.Columns("Destination").Width = 300
+        If groupsView.Columns("Number") IsNot Nothing Then groupsView.Columns("Number").Width = 100
+        If groupsView.Columns("Destination") IsNot Nothing Then groupsView.Columns("Destination").Width = 300
 
         ' Create a printing system and a composite link
         Dim ps As New PrintingSystem()
@@ -181,7 +181,7 @@ Public Class PrinPhonebooktHelper
         compositeLink.CreateDocument()
 
         ' Show the preview and wait for user action
-        compositeLink.ShowPreview()
+        compositeLink.ShowPreviewDialog()
         ' Closing the host form also disposes the two grids it contains, so no grid is used after
         ' this line.
         papa.Close()
