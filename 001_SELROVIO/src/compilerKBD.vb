@@ -116,8 +116,8 @@ Module compilerKBD
         bKTYPE = getKBDTYPE(k)
         ' The flags are added on top of the type code, for example BPT7V2 with both checks gives 3
         ' + &H10 + &H20 = &H33.
-        If k.checkMIC Then bKTYPE += &H10 ' se voglio aggiunger il controlla mic
-        If k.checkMusic Then bKTYPE += &H20 ' se voglio aggiunger il controlla musica
+        If k.checkMIC AndAlso bKTYPE <> 255 Then bKTYPE += &H10 ' se voglio aggiunger il controlla mic
+        If k.checkMusic AndAlso bKTYPE <> 255 Then bKTYPE += &H20 ' se voglio aggiunger il controlla musica
 
         If k.type = KbdType.BM7V2 Then
             bKeyCONF = convBM7V2KEYCONF(k.keys)
@@ -186,10 +186,9 @@ Module compilerKBD
     End Function
     '---------------------------------------------------------------
     Public Function convBM7V2KEYCONF(kKS As List(Of tKey)) As Byte()
-        ' The array has one byte per key, but the writes reach index 12 once seven keys are on the
-        ' left and index 13 with seven on the right. The list therefore needs 14 keys for these
-        ' indices to fit.
-        Dim bKEY(0 To kKS.Count - 1) As Byte
+        ' The array has one byte per key, but at least 14 bytes, since the writes reach index 12
+        ' once seven keys are on the left and index 13 with seven on the right.
+        Dim bKEY(0 To Math.Max(13, kKS.Count - 1)) As Byte
         Dim left, right As New List(Of tKey)
 
         ' divido i pulsanti tra left e right, fino a 7 per lato
