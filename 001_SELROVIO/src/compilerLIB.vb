@@ -700,11 +700,12 @@ Public Module compilerLIB
         Dim DI As DirectoryInfo = New DirectoryInfo(_plant.AudioPath)
 
         For Each FI As FileInfo In DI.GetFiles("*.slu")
-            Dim myFile = File.OpenRead(FI.FullName)
-
             Dim headerBytes(3) As Byte
+            Using myFile = File.OpenRead(FI.FullName)
+
             myFile.Position = 4
             myFile.Read(headerBytes, 0, 4)
+            End Using
 
             tcrc32 += BitConverter.ToUInt32(headerBytes, 0)
         Next
@@ -746,10 +747,11 @@ Public Module compilerLIB
         ' Adds every byte of the file. bytes keeps the low two bytes of the sum,
         ' little-endian, so a file holding 0x10 and 0x20 gives value 48 and bytes {48, 0}.
         Dim fCRC As Types.tCRC : fCRC.value = 0 : fCRC.bytes = New Byte(1) {}
-        Dim fS As Stream = fI.OpenRead
+        Using fS As Stream = fI.OpenRead
         For i = 1 To fI.Length
             fCRC.value += fS.ReadByte
         Next
+        End Using
         Buffer.BlockCopy(BitConverter.GetBytes(fCRC.value), 0, fCRC.bytes, 0, 2)
         Return fCRC
     End Function
@@ -757,7 +759,7 @@ Public Module compilerLIB
     Public Function calculate_file_256crc(ByVal fI As FileInfo) As Types.tCRC
         ' Same sum, limited to the first 256 bytes, or the whole file when it is shorter.
         Dim fCRC As Types.tCRC : fCRC.value = 0 : fCRC.bytes = New Byte(1) {}
-        Dim fS As Stream = fI.OpenRead
+        Using fS As Stream = fI.OpenRead
         Dim num As Integer = 256
         If fI.Length < 256 Then
             num = CInt(fI.Length)
@@ -765,13 +767,14 @@ Public Module compilerLIB
         For i = 1 To num '256 byte
             fCRC.value += fS.ReadByte
         Next
+        End Using
         Buffer.BlockCopy(BitConverter.GetBytes(fCRC.value), 0, fCRC.bytes, 0, 2)
         Return fCRC
     End Function
 
     Public Function calculate_file_LastPage_crc(ByVal fI As FileInfo) As Types.tCRC
         Dim fCRC As Types.tCRC : fCRC.value = 0 : fCRC.bytes = New Byte(1) {}
-        Dim fS As Stream = fI.OpenRead
+        Using fS As Stream = fI.OpenRead
         Dim num As Integer = 256
         ' The offset equals Length - 256, so the last 256 bytes are summed; a 1000-byte file
         ' is read from 744. Files shorter than 256 bytes give a negative offset, which Seek
@@ -782,6 +785,7 @@ Public Module compilerLIB
         For i = 1 To num '256 byte
             fCRC.value += fS.ReadByte
         Next
+        End Using
         Buffer.BlockCopy(BitConverter.GetBytes(fCRC.value), 0, fCRC.bytes, 0, 2)
         Return fCRC
     End Function
@@ -794,7 +798,7 @@ Public Module compilerLIB
         Dim fCRC As Types.tCRC : fCRC.value = 0 : fCRC.bytes = New Byte(1) {}
         Dim b As Byte
 
-        Dim fS As Stream = fI.OpenRead
+        Using fS As Stream = fI.OpenRead
         Dim num As Integer = 256
         fS.Seek(0, SeekOrigin.Begin)
 
@@ -809,6 +813,7 @@ Public Module compilerLIB
             b = fS.ReadByte
             fCRC.value += b
         Next
+        End Using
 
         Buffer.BlockCopy(BitConverter.GetBytes(fCRC.value), 0, fCRC.bytes, 0, 2)
         Return fCRC
@@ -825,7 +830,7 @@ Public Module compilerLIB
         fCRC.value = 0 : fCRC.bytes = New Byte(1) {}
 
 
-        Dim fS As Stream = fI.OpenRead
+        Using fS As Stream = fI.OpenRead
         Dim num As Integer = 256
         fS.Seek(0, SeekOrigin.Begin)
 
@@ -840,6 +845,7 @@ Public Module compilerLIB
             b = fS.ReadByte
             fCRC.value += b
         Next
+        End Using
 
         Buffer.BlockCopy(BitConverter.GetBytes(fCRC.value), 0, fCRC.bytes, 0, 2)
         Return fCRC
