@@ -94,8 +94,8 @@ Module compilerSLOT
         'bus id
         Dim bid As Byte
 
-        ' Any failure while building the descriptor is shown to the user in a flyout instead of
-        ' propagating. The function then returns its default value and no array is built.
+        ' Any failure while building the descriptor is shown to the user in a flyout and then
+        ' propagated to the caller, so no array is built.
         Try
 
             Dim output_array(31) As Byte
@@ -196,6 +196,7 @@ Module compilerSLOT
 
         Catch ex As Exception
             FlyoutMessageHelper.Show("Error", "An error occurred while convZAC :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+            Throw
         End Try
 
     End Function
