@@ -134,8 +134,9 @@ Module compilerSYSTEM
 
 
         Catch ex As Exception
-            ' The error is shown as a flyout and not rethrown, so callers return normally.
+            ' The error is shown as a flyout and then rethrown to the caller.
             FlyoutMessageHelper.Show("Error", "An error occurred while _compile_manual_msg :." + ex.Message, FlyoutMessageHelper.FlyoutMessageType.Error)
+            Throw
         End Try
 
     End Sub
@@ -143,7 +144,7 @@ Module compilerSYSTEM
     ''' <summary>
     ''' Passes the slu's mgpi1 and mgpi2 as the EV6Z inputs, mzonegpi1 and mzonegpi2 as the MZAB
     ''' inputs, and the zone1 and zone2 messages. Errors inside _compile_manual_msg are reported
-    ''' there, so this Catch covers only errors raised before that call completes.
+    ''' there and rethrown, so this Catch also returns False for them.
     ''' </summary>
     Function analyzeMANUALMSG(ByVal slu As SluDevice.SluRecord, ByVal bIMP As Byte) As Boolean
 
