@@ -79,8 +79,15 @@ Public Module AlertHelper
                                          End Sub
 
             If _form IsNot Nothing Then
+                AddHandler alert.AlertClosed, Sub(s, e)
+                                                alert.Dispose()
+                                                iconImage.Dispose()
+                                              End Sub
 
                 alert.Show(_form, TranslationExtensions.Localize(caption), TranslationExtensions.Localize(description), CType(iconImage, Image))
+            Else
+                alert.Dispose()
+                iconImage.Dispose()
             End If
 
             ' This is set even when no form was registered and nothing appeared.
@@ -162,7 +169,14 @@ Public Module AlertHelper
             End If
 
             If _form IsNot Nothing Then
+                AddHandler rackAlert.AlertClosed, Sub(s, e)
+                                                    rackAlert.Dispose()
+                                                    iconImage.Dispose()
+                                                  End Sub
                 rackAlert.Show(_form, alertInfo)
+            Else
+                rackAlert.Dispose()
+                iconImage.Dispose()
             End If
 
             shownRackAlerts.Add(plantId)

@@ -30,6 +30,7 @@ Namespace DevExpress.XtraBars.Alerter
         Public Event ButtonClick As EventHandler(Of AlertButtonClickEventArgs)
         Public Event AlertClick As EventHandler(Of AlertClickEventArgs)
         Public Event FormLoad As EventHandler(Of AlertFormLoadEventArgs)
+        Public Event AlertClosed As EventHandler(Of AlertClosedEventArgs)
 
         Public Sub Show(owner As Form, caption As String, text As String, image As Image)
             Show(owner, New AlertInfo(caption, text, image))
@@ -68,7 +69,10 @@ Namespace DevExpress.XtraBars.Alerter
             form.Location = New Point(left, top)
             Dim timer As New Timer With {.Interval = Math.Max(1, AutoFormDelay)}
             AddHandler timer.Tick, Sub() form.Close()
-            AddHandler form.FormClosed, Sub() timer.Dispose()
+            AddHandler form.FormClosed, Sub()
+                                            timer.Dispose()
+                                            RaiseEvent AlertClosed(Me, New AlertClosedEventArgs())
+                                        End Sub
             form.Show()
             timer.Start()
         End Sub
@@ -137,6 +141,10 @@ Namespace DevExpress.XtraBars.Alerter
         End Sub
 
         Public ReadOnly Property AlertForm As AlertForm
+    End Class
+
+    Public Class AlertClosedEventArgs
+        Inherits EventArgs
     End Class
 
 End Namespace
