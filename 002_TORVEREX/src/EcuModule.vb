@@ -89,7 +89,7 @@ Public Module EcuModule
 
             If isEmpty Then
                 Sac.name = ""
-            ElseIf bIsMML And SlotINT < 8 Then
+            ElseIf TypeOf slot.Item(SlotINT + 1) Is SacModule.SacBusData And SlotINT < 8 Then
                 Sac = slot.Item(SlotINT + 1)
             End If
         End Sub
