@@ -27,10 +27,12 @@ Public Class FileIni
                         Me.Add(gruppoCorrente)
                     Else
                         Dim s() As String
-                        s = riga.Split("="c)
-                        nomeChiave = s(0)
-                        valoreChiave = s(1)
-                        gruppoCorrente.Add(New Chiave(nomeChiave, valoreChiave))
+                        s = riga.Split(New Char() {"="c}, 2)
+                        If s.Length > 1 Then
+                            nomeChiave = s(0)
+                            valoreChiave = s(1)
+                            gruppoCorrente.Add(New Chiave(nomeChiave, valoreChiave))
+                        End If
                     End If
                 End If
 
