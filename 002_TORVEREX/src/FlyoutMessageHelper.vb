@@ -128,8 +128,7 @@ Public Module FlyoutMessageHelper
         firstAction.Commands.Add(New FlyoutCommand() With {.Text = Translator.GetString("Save"), .Result = DialogResult.OK})
         firstAction.Commands.Add(New FlyoutCommand() With {.Text = Translator.GetString("Discard"), .Result = DialogResult.Cancel})
 
-        Dim dialog As New FlyoutDialog(_form, customControl, _property)
-        Return dialog.ShowDialog()
+        Return FlyoutDialog.Show(_form, customControl, firstAction, _property)
     End Function
     ''' <summary>
     ''' From a worker thread, Invoke runs Show on the thread that owns _form and blocks until it
@@ -161,11 +160,12 @@ Public Module FlyoutMessageHelper
             .Alignment = System.Drawing.ContentAlignment.MiddleCenter
         }
 
-        Dim dialog As New FlyoutDialog(_form, renameControl, property1)
+        Using dialog As New FlyoutDialog(_form, renameControl, property1)
 
-        If dialog.ShowDialog() = DialogResult.OK AndAlso renameControl.ValidateInput() Then
-            Return renameControl.NewName
-        End If
+            If dialog.ShowDialog() = DialogResult.OK AndAlso renameControl.ValidateInput() Then
+                Return renameControl.NewName
+            End If
+        End Using
 
         Return Nothing
     End Function
@@ -180,7 +180,7 @@ Public Module FlyoutMessageHelper
             .Alignment = System.Drawing.ContentAlignment.MiddleCenter
         }
         Dim SavedName As String = Nothing
-        Dim SaveAsDialog As New FlyoutDialog(_form, SaveAsControl, property1)
+        Using SaveAsDialog As New FlyoutDialog(_form, SaveAsControl, property1)
         AddHandler SaveAsControl.Accepted, Sub()
                                                SavedName = SaveAsControl.ProjectName
                                                SaveAsDialog.DialogResult = DialogResult.OK
@@ -194,6 +194,7 @@ Public Module FlyoutMessageHelper
         ' ShowDialog blocks until a handler closes the dialog. If the dialog is closed any other
         ' way, SavedName is still Nothing when it is returned.
         SaveAsDialog.ShowDialog()
+        End Using
         Return SavedName
 
     End Function

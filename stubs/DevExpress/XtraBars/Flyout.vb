@@ -39,7 +39,8 @@ Namespace DevExpress.XtraBars.Docking2010.Customization
     ''' <summary>
     ''' Borderless modal dialog over its owner. It hosts a control, docked to fill it (so the
     ''' control's FindForm is the dialog), or shows a FlyoutAction as a message box: caption,
-    ''' description and one button per command, which closes the dialog with the command's Result.
+    ''' description, an optional control and one button per command, which closes the dialog with
+    ''' the command's Result.
     ''' </summary>
     Public Class FlyoutDialog
         Inherits Form
@@ -57,11 +58,12 @@ Namespace DevExpress.XtraBars.Docking2010.Customization
             Controls.Add(content)
         End Sub
 
-        Public Sub New(owner As Form, action As Views.WindowsUI.FlyoutAction, properties As Views.WindowsUI.FlyoutProperties)
+        Public Sub New(owner As Form, action As Views.WindowsUI.FlyoutAction, properties As Views.WindowsUI.FlyoutProperties, Optional content As Control = Nothing)
             Me.New(owner)
             Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .WrapContents = False, .AutoSize = True, .Padding = New System.Windows.Forms.Padding(20)}
             panel.Controls.Add(New Label With {.Text = action.Caption, .Font = New Font(Font.FontFamily, 14, FontStyle.Bold), .AutoSize = True})
             panel.Controls.Add(New Label With {.Text = action.Description, .AutoSize = True, .MaximumSize = New Size(560, 0)})
+            If content IsNot Nothing Then panel.Controls.Add(content)
             Dim buttons As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
             For Each cmd In action.Commands
                 buttons.Controls.Add(New Button With {.Text = cmd.Text, .DialogResult = cmd.Result, .AutoSize = True})
@@ -77,6 +79,12 @@ Namespace DevExpress.XtraBars.Docking2010.Customization
 
         Public Overloads Shared Function Show(owner As Form, action As Views.WindowsUI.FlyoutAction, properties As Views.WindowsUI.FlyoutProperties) As DialogResult
             Using dialog As New FlyoutDialog(owner, action, properties)
+                Return dialog.ShowDialog(owner)
+            End Using
+        End Function
+
+        Public Overloads Shared Function Show(owner As Form, content As Control, action As Views.WindowsUI.FlyoutAction, properties As Views.WindowsUI.FlyoutProperties) As DialogResult
+            Using dialog As New FlyoutDialog(owner, action, properties, content)
                 Return dialog.ShowDialog(owner)
             End Using
         End Function
