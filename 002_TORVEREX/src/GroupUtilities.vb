@@ -242,9 +242,9 @@ Public Module GroupUtilities
             If fakebus.StartsWith("G") AndAlso fakebus <> "G:1:1" AndAlso fakebus <> "GL:1:1" Then
                 Dim count = members.Count
 
-                Dim lastFakebusId As String = If(count = 1,
+                Dim lastFakebusId As String = If(count = 0, String.Empty, If(count = 1,
                                                  members(count - 1).Split(":")(0),
-                                                 members(count - 2).Split(":")(0))
+                                                 members(count - 2).Split(":")(0)))
 
 
                 ' Collects the distinct first fields of members whose first field is numeric. For
@@ -700,7 +700,7 @@ Public Module GroupUtilities
 
                         ' Outside BPP mode, the second-to-last member must start with an integer
                         ' plant field for the group to be queued.
-                        If IsBPP OrElse Integer.TryParse(Grp.get_members()(membersCount - 2).Split(":"c)(0), preLastMemberId) Then
+                        If IsBPP OrElse Integer.TryParse(Grp.get_members()(Math.Max(membersCount - 2, 0)).Split(":"c)(0), preLastMemberId) Then
                             ' Check if the group is already used in USR or GroupListToImport
                             If USR.ContainsKey(Grp.fakebus) OrElse
                                GroupListToImport.Any(Function(g) g.fakebus = Grp.fakebus) OrElse
@@ -793,7 +793,7 @@ Public Module GroupUtilities
                         ' Records the original-to-new pair for the message; for example, an
                         ' existing "Pump 1" and an imported "Pump 1" give the pair "Pump 1" =>
                         ' "Pump 2".
-                        renamedGroupNames.Add(originalName, newName)
+                        renamedGroupNames(originalName) = newName
                         item.name = newName
                         renamedGroups.Add(item)
                     Else
@@ -813,6 +813,7 @@ Public Module GroupUtilities
             Catch ex As Exception
                 LoggerHelper.LogError("An error occurred while HandleDuplicateGroups : " & ex.Message)
                 FlyoutMessageHelper.Show("Error", "An error occurred while importing the plant: " & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
+                Return New List(Of Group)
             End Try
 
         End Function
