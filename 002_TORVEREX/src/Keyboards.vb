@@ -86,7 +86,7 @@ Public Module Keyboards
         ''' <summary>
         ''' Reads one key element of the form written by save_xml. When the type is NONE nothing
         ''' else is read, so ENABLE, DURATION and exPACK keep what the key already held (the
-        ''' defaults for a New tKey).
+        ''' model's default slot laid out by init_keys, which load_keys_xml starts from).
         ''' </summary>
         Sub load_xml(ByVal myOpKEY As XmlNode)
             type = conv_to_key_type(myOpKEY("Type").InnerText)
@@ -777,6 +777,9 @@ Public Module Keyboards
             Else
                 allChimeName = myOpKD("AllChimeName").InnerText
             End If
+            If (Not myOpKD("HwID") Is Nothing) Then
+                ID = myOpKD("HwID").InnerText
+            End If
             ' Must come after type is set, because load_keys_xml calls init_keys, whose slot
             ' layout depends on type.
             load_keys_xml(myOpKD("Keys"))
@@ -864,13 +867,13 @@ Public Module Keyboards
         ''' <summary>
         ''' First rebuilds the model's default slots, then overwrites them by position with the
         ''' child elements, ignoring their "K" names. Slots beyond the file's child count keep their
-        ''' defaults. More children than the model has slots make RemoveAt throw.
+        ''' defaults. More children than the model has slots make keys(i) throw.
         ''' </summary>
         Sub load_keys_xml(ByVal keyNODE As XmlNode)
             'KEY SERIALIZING
             init_keys()
             For i = 0 To keyNODE.ChildNodes.Count - 1
-                Dim tmpK As New tKey
+                Dim tmpK As tKey = keys(i)
                 tmpK.load_xml(keyNODE.ChildNodes.Item(i))
                 keys.RemoveAt(i)
                 keys.Insert(i, tmpK)
