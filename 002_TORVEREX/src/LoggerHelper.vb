@@ -5,7 +5,7 @@ Imports Serilog
 ''' <summary>
 ''' Holds one shared Serilog file logger for activity, warning and error lines, written to a
 ''' LogFiles folder under the given project directory. Setup must run before any Log method, since
-''' Log stays Nothing until a configuration succeeds. CloseLogger disposes the logger at shutdown so
+''' Log stays Nothing until Setup runs. CloseLogger disposes the logger at shutdown so
 ''' pending lines are flushed.
 ''' </summary>
 Public Module LoggerHelper
@@ -40,9 +40,10 @@ Public Module LoggerHelper
             Log.Information("New session started")
 
         Catch ex As Exception
-            ' A failed configuration is only written to the console, which leaves Log as Nothing,
-            ' so later Log calls throw NullReferenceException.
+            ' A failed configuration is written to the console, and Log falls back to a logger
+            ' with no sinks, so later Log calls write nothing.
             Console.WriteLine($"Error setting up logger: {ex.Message}")
+            Log = New LoggerConfiguration().CreateLogger()
         End Try
     End Sub
     Public Sub CloseLogger()
