@@ -202,7 +202,7 @@ Public Module ProjectInfoModule
 
                 Dim formats() As String = {"M/d/yyyy", "MM/dd/yyyy", "d/M/yyyy", "dd/MM/yyyy"}
 
-                If Not Date.TryParseExact(dateString, formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, Me.projdate) Then
+                If Not Date.TryParse(dateString, Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.None, Me.projdate) AndAlso Not Date.TryParseExact(dateString, formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, Me.projdate) Then
                     Console.WriteLine("Date invalide ou non reconnue : " & dateString)
                 End If
 
