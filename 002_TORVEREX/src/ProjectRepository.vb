@@ -486,7 +486,7 @@ Public Class ProjectRepository
             Catch ex As Exception
                 LoggerHelper.LogError("An error occurred while importing the plant: " & ex.Message)
                 FlyoutMessageHelper.Show("Error", "An error occurred while importing the plant: " & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
-
+                Return key
             End Try
 
         End Function
@@ -586,6 +586,7 @@ Public Class ProjectRepository
             Catch ex As Exception
                 LoggerHelper.LogError("An error occurred while importing the plant: " & ex.Message)
                 FlyoutMessageHelper.Show("Error", "An error occurred while importing the plant: " & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
+                Return gpi
             End Try
         End Function
 
@@ -727,7 +728,8 @@ Public Class ProjectRepository
 
                 If Not success Then
                     Console.WriteLine("Failed to move file: " & filePath)
-                    Return
+                    ' The program's own log, held open by the logger, is the one file left behind.
+                    If Not String.Equals(Path.GetFileName(sourceDir), "LogFiles", StringComparison.OrdinalIgnoreCase) Then Throw New IOException("Failed to copy file: " & filePath)
                 End If
             Next
 
@@ -776,7 +778,8 @@ Public Class ProjectRepository
 
                         Dim preview As Integer = FlyoutMessageHelper.Show(Localize("Do you want override the following plant:"), $"{tmpPath}", FlyoutMessageHelper.FlyoutMessageType.YesAndNot)
 
-                        If preview = DialogResult.OK Then 'Rimozione Viene chiesta sovrascrizione dopo che è stato fatto tutto, posso fare un merge dei file, e metterlo in default path
+                        ' A file opened from inside that folder is not overwritten by deleting it.
+                        If preview = DialogResult.Yes AndAlso Not Path.GetFullPath(filename).StartsWith(Path.GetFullPath(tmpPath) & Path.DirectorySeparatorChar, StringComparison.OrdinalIgnoreCase) Then 'Rimozione Viene chiesta sovrascrizione dopo che è stato fatto tutto, posso fare un merge dei file, e metterlo in default path
                             Directory.Delete(tmpPath, True)
                         Else        'Aggiunge per cartella già esistente un suffisso con data e ora in project path cartella di progetto originale perdendo tutte le modifiche
 
@@ -1631,6 +1634,7 @@ Public Class ProjectRepository
                 FlyoutMessageHelper.Show("XML Error", "An error occurred while parsing the XML document: " & vbNewLine & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
             Catch ex As FormatException
                 FlyoutMessageHelper.Show("Format Error", "The keyboard data format is incorrect: " & vbNewLine & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
+                Throw
             Catch ex As NullReferenceException
                 FlyoutMessageHelper.Show("Data Error", "A required data field is missing or null: " & vbNewLine & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
             Catch ex As Exception
