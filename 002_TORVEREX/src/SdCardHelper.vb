@@ -76,7 +76,7 @@ Public Module SdCardHelper
                 ' the set of cards changes.
                 If lastHadCard = False Then
                     If Funzioni.ProjMan.get_project_info().projname IsNot Nothing Then
-                        LoggerHelper.Log.Information("the following Sd card are found: \n" + String.Join(" ", drives))
+                        LoggerHelper.Log.Information("the following Sd card are found: " + Environment.NewLine + String.Join(" ", drives))
                     End If
 
                     AlertHelper.Show("Information", "the following Sd card are found:".Localize + Environment.NewLine +
@@ -165,14 +165,14 @@ Public Module SdCardHelper
 
             Dim sourceSize As Long = 0
 
-            ' The required space is the total size of every file under the rack folder, at all
-            ' levels.
-            For Each file As FileInfo In _path.GetFiles("*.*", System.IO.SearchOption.AllDirectories)
+            ' The required space is the total size of every file under the project folder (the
+            ' parent of the rack folder, which execute archives), at all levels.
+            For Each file As FileInfo In _path.Parent.GetFiles("*.*", System.IO.SearchOption.AllDirectories)
                 sourceSize += file.Length
 
             Next
 
-            ' The comparison is strict, so a rack exactly as large as the free space is refused.
+            ' The comparison is strict, so a project exactly as large as the free space is refused.
             ' Free space is read after the wipe, so the card's old contents do not count against
             ' the project.
             If sourceSize < sdDrive.AvailableFreeSpace Then
@@ -263,11 +263,19 @@ Public Module SdCardHelper
                         Dim projectPath As String = IO.Path.Combine(SettingsManager.getDEFAULT_STORE_PATH, newProjectFolder)
 
                         ' An existing project of the same name is not reused. The new folder gets
-                        ' an underscore plus the current day and time in dd-MM-yy HH-mm form.
+                        ' an underscore plus the current day and time in dd-MM-yy HH-mm form, then
+                        ' _2, _3 and so on while that name is taken too.
                         If Directory.Exists(projectPath) Then
                             Dim timestamp As String = DateTime.Now.ToString("dd-MM-yy HH-mm", CultureInfo.CurrentCulture)
                             newProjectFolder = newProjectFolder & "_" & timestamp
                             projectPath = IO.Path.Combine(SettingsManager.getDEFAULT_STORE_PATH, newProjectFolder)
+                            Dim baseFolder As String = newProjectFolder
+                            Dim counter As Integer = 1
+                            While Directory.Exists(projectPath)
+                                counter += 1
+                                newProjectFolder = baseFolder & "_" & counter.ToString(CultureInfo.InvariantCulture)
+                                projectPath = IO.Path.Combine(SettingsManager.getDEFAULT_STORE_PATH, newProjectFolder)
+                            End While
                         End If
 
                         Directory.CreateDirectory(projectPath)
@@ -303,6 +311,7 @@ Public Module SdCardHelper
                         ' This block restores the audio messages. Any exception inside it,
                         ' including a rack name rejected by CombineInside, shows the sync error
                         ' and returns False.
+                        Dim extractTempPath As String = Nothing
                         Try
                             Dim metadataFilePath As String = Path.Combine(projectPath, "rack_metadata.json")
 
@@ -328,7 +337,7 @@ Public Module SdCardHelper
 
                             ' A new GUID-named temp folder keeps leftovers from an earlier import
                             ' apart from this one.
-                            Dim extractTempPath = IO.Path.Combine(Path.GetTempPath(), "ProjectTemp_" & Guid.NewGuid().ToString())
+                            extractTempPath = IO.Path.Combine(Path.GetTempPath(), "ProjectTemp_" & Guid.NewGuid().ToString())
                             Directory.CreateDirectory(extractTempPath)
 
                             ZipFile.ExtractToDirectory(projectZipPath, extractTempPath)
@@ -340,6 +349,8 @@ Public Module SdCardHelper
                             ' Project.zip.
                             If Not File.Exists(racksJsonPath) Then
                                 FlyoutMessageHelper.Show("Error", "racks.json not found in project.zip.".Localize(), FlyoutMessageHelper.FlyoutMessageType.OK)
+                                TryDeleteDirectory(extractTempPath)
+                                TryDeleteDirectory(projectPath)
 
                                 Return False
                             End If
@@ -421,6 +432,8 @@ Public Module SdCardHelper
                             Directory.Delete(extractTempPath, True)
                         Catch ex As Exception
                             FlyoutMessageHelper.Show("Error", "Error syncing messages folders: " & ex.Message, FlyoutMessageHelper.FlyoutMessageType.OK)
+                            TryDeleteDirectory(extractTempPath)
+                            TryDeleteDirectory(projectPath)
                             Return False
                         End Try
                         ' The handler receives the extracted .blp path and the project folder. If
@@ -491,6 +504,16 @@ Public Module SdCardHelper
         Next
         Return mergedRepo
     End Function
+
+    Private Sub TryDeleteDirectory(dirPath As String)
+        Try
+            If Not String.IsNullOrEmpty(dirPath) AndAlso Directory.Exists(dirPath) Then
+                Directory.Delete(dirPath, True)
+            End If
+        Catch ex As Exception
+            LoggerHelper.LogError($"Failed to delete folder: {dirPath} - {ex.Message}")
+        End Try
+    End Sub
 
     Private Function CombineInside(baseDir As String, ParamArray parts() As String) As String
         ' Resolves the base to an absolute path that ends in a separator, so a sibling such as
@@ -596,7 +619,7 @@ Public Module SdCardHelper
     ''' Writes the card contents for one rack: the rack's messages folder at the card root, then
     ''' Project.zip holding the whole project folder (the parent of the rack folder) plus
     ''' racks.json, then prunes messages folders down to audio and configuration files. Any error is
-    ''' shown as a warning and not rethrown.
+    ''' shown as a warning and rethrown to the caller.
     ''' </summary>
     Private Sub execute(dest As DirectoryInfo, source As DirectoryInfo)
         Try
@@ -670,6 +693,7 @@ Public Module SdCardHelper
                 Console.WriteLine($"Zip created at: {newProjectZipFullPath}")
             Catch ex As Exception
                 Console.WriteLine($"Error creating zip: {ex.Message}")
+                Throw
             End Try
             ' Find the 'messages' folders on the destination
             Dim messagesFolder As New List(Of DirectoryInfo)
@@ -714,8 +738,9 @@ Public Module SdCardHelper
                 Console.WriteLine("Messages folder not found.")
             End If
         Catch ex As Exception
-            ' Any failure above that was not handled ends here as a warning and is not rethrown.
+            ' Any failure above that was not handled ends here as a warning and is rethrown.
             AlertHelper.Show("Warning", "Error during files copy!".Localize, True, False)
+            Throw
         End Try
     End Sub
 
