@@ -187,8 +187,8 @@ Public Module Selection
         ''' <summary>
         ''' Clears the table, then rebuilds it from every child except Notes. The id is read from
         ''' the element name after its two-character prefix, so "ID12" gives 12; ids above 999 are
-        ''' skipped, and a non-numeric name makes CInt throw. Entries go through set_entry, so
-        ''' children with the same destination, including several "empty" ones, end up as one entry,
+        ''' skipped, and a non-numeric name makes CInt throw. Entries go through set_destById, so
+        ''' children with the same id end up as one entry,
         ''' with the later one replacing the earlier in place.
         ''' </summary>
         Public Sub load_xml(ByRef mySEL As XmlNode)
@@ -203,7 +203,7 @@ Public Module Selection
                 If a <= 999 Then
                     myNewDabEntry.load_xml(node)
 
-                    set_entry(myNewDabEntry)
+                    set_destById(myNewDabEntry)
                 End If
             Next
 
