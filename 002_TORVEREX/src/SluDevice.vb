@@ -307,14 +307,14 @@ Public Module SluDevice
         End Sub
 
         ''' <summary>
-        ''' Formats a bid as two dot-separated parts: bid Mod 128 as the second part and CInt(bid /
-        ''' 128) as the first. 122 is special-cased to "0.122".
+        ''' Formats a bid as two dot-separated parts: bid Mod 128 as the second part and bid \ 128
+        ''' (integer division) as the first. 122 is special-cased to "0.122".
         ''' </summary>
         Public Function kbd_bid_to_busid(ByVal bid As Integer) As String
             If bid = 122 Then
                 Return String.Format("{0}.{1}", 0, 122)
             Else
-                Return String.Format("{0}.{1}", CInt(bid / 128), bid Mod 128)
+                Return String.Format("{0}.{1}", bid \ 128, bid Mod 128)
             End If
         End Function
 
