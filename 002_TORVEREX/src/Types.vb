@@ -136,15 +136,15 @@ Public Class Types
             Dim str_GPISTART As String = ""
             Dim str_GPITRIG As String = ""
 
-            ' Both labels depend on MODE: ON_OFF gives a level start on contact opening, and any
-            ' other mode gives a pulse start on contact closing.
-            If MODE = GPIMODE.ON_OFF Then
+            ' As the input editor names them: MODE PTT is LEVEL and ON_OFF (= PULSE) is IMPULSE;
+            ' TRIGGER FALLING_EDGE is OPENING and RISING_EDGE is CLOSURE.
+            If MODE = GPIMODE.PTT Then
                 str_GPITRIG = "Level"
             Else
                 str_GPITRIG = "Pulse"
             End If
 
-            If MODE = GPIMODE.ON_OFF Then
+            If TRIGGER = GPITRIG.FALLING_EDGE Then
                 str_GPISTART = "contact opening"
             Else
                 str_GPISTART = "Contact closing"
