@@ -282,20 +282,26 @@ Public Module UsbHelper
         ' free_filename, either after the data or straight away for an empty file.
         create_file_sd(destination_path)
         stream_file = File.Open(path_file_pc, FileMode.Open, FileAccess.Read)
-        ' One byte longer than the file; only Length bytes are passed on.
-        Dim str_in_byte(0 To stream_file.Length) As Byte
-        lunghezza_vettore = stream_file.Length
-        If stream_file.Length > 0 Then
-            stream_file.Read(str_in_byte, 0, stream_file.Length)
-            stream_file.Close()
-            If lunghezza_vettore > 0 Then
-                write_file_sd_new(str_in_byte, lunghezza_vettore)
+        Try
+            ' One byte longer than the file; only Length bytes are passed on.
+            Dim str_in_byte(0 To stream_file.Length) As Byte
+            lunghezza_vettore = stream_file.Length
+            If stream_file.Length > 0 Then
+                stream_file.Read(str_in_byte, 0, stream_file.Length)
+                stream_file.Close()
+                If lunghezza_vettore > 0 Then
+                    write_file_sd_new(str_in_byte, lunghezza_vettore)
+                End If
+                str_in_byte = Nothing
+                stream_file = Nothing
+            Else
+                free_filename()
             End If
-            str_in_byte = Nothing
-            stream_file = Nothing
-        Else
-            free_filename()
-        End If
+        Finally
+            If stream_file IsNot Nothing Then
+                stream_file.Close()
+            End If
+        End Try
         Return 0
     End Function
 
