@@ -314,8 +314,7 @@ Public Module exec_pack
         End Sub
         ''' <summary>
         ''' DOM counterpart of reportXML: wraps AudioPacket in a new Payload element and appends it
-        ''' to nodo. MiuAddress and MiuMask are not written here, so loadXML reading this node sets
-        ''' both to 0.
+        ''' to nodo. MiuAddress and MiuMask are written after Playmode, as in reportXML.
         ''' </summary>
         Function write_key_payload(ByRef nodo As XmlNode, ByRef doc As System.Xml.XmlDocument) As XmlNode
             Dim Payload As XmlElement = doc.CreateElement("Payload")
@@ -346,6 +345,12 @@ Public Module exec_pack
             Dim playmode As XmlElement = doc.CreateElement("Playmode")
             playmode.InnerText = Me.playmode.ToString
 
+            Dim miuAddress As XmlElement = doc.CreateElement("MiuAddress")
+            miuAddress.InnerText = Me.miu_addr.ToString
+
+            Dim miuMask As XmlElement = doc.CreateElement("MiuMask")
+            miuMask.InnerText = Me.miu_mask.ToString
+
             ' Append order mirrors reportXML: the slots come first because loadXML takes them by
             ' child index.
             PACK.AppendChild(slot_0)
@@ -356,6 +361,8 @@ Public Module exec_pack
             PACK.AppendChild(mid)
             PACK.AppendChild(treb)
             PACK.AppendChild(playmode)
+            PACK.AppendChild(miuAddress)
+            PACK.AppendChild(miuMask)
             Payload.AppendChild(PACK)
             nodo.AppendChild(Payload)
             Return nodo
@@ -657,9 +664,9 @@ Public Module exec_pack
                 priority = myPackNODE.Item("Priority").InnerText
                 ' Sets type from the text; unknown text gives NONE.
                 textTYPE(myPackNODE.Item("Type").InnerText)
-                ' Payload must exist with at least one child. Only an AudioPacket first child
+                ' Payload may be absent or empty. Only an AudioPacket first child
                 ' loads a soundPak; otherwise payload keeps its previous value.
-                If myPackNODE.Item("Payload").ChildNodes(0).Name = "AudioPacket" Then
+                If Not myPackNODE.Item("Payload") Is Nothing AndAlso myPackNODE.Item("Payload").HasChildNodes AndAlso myPackNODE.Item("Payload").ChildNodes(0).Name = "AudioPacket" Then
                     payload = New soundPak
                     Dim myPack As New soundPak
                     myPack.loadXML(myPackNODE.Item("Payload"))
