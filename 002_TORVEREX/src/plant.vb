@@ -309,7 +309,7 @@ Public Module plant
 
                 Dim pe As New IO.FileInfo(fullPath)
                 Const lunghezzaPe As Integer = 32
-                Dim sPE As IO.FileStream = pe.OpenRead()
+                Using sPE As IO.FileStream = pe.OpenRead()
                 Dim tot As Long = sPE.Length
                 If tot > 0 Then 'c'è almeno un file
                     Dim pearray(CInt(tot - 1)) As Byte
@@ -333,7 +333,7 @@ Public Module plant
                     Next
 
                 End If
-                sPE.Close()
+                End Using
 
             End If
 
@@ -366,7 +366,7 @@ Public Module plant
                 Dim addr As New IO.FileInfo(fullPath)
                 Const lunghezzapa As Integer = 32
 
-                Dim sPA As IO.FileStream = addr.OpenRead()
+                Using sPA As IO.FileStream = addr.OpenRead()
 
                 Dim tot As Long = sPA.Length
                 If tot > 0 Then 'c'è almeno un file
@@ -386,7 +386,7 @@ Public Module plant
                     Next
 
                 End If
-                sPA.Close()
+                End Using
 
             End If
 
@@ -415,7 +415,7 @@ Public Module plant
 
                 Dim src As New IO.FileInfo(fullPath)
                 Const lunghezzaSRC As Integer = 16
-                Dim sSRC As IO.FileStream = src.OpenRead()
+                Using sSRC As IO.FileStream = src.OpenRead()
 
                 Dim tot As Long = sSRC.Length
                 If tot > 0 Then 'c'è almeno un file
@@ -435,7 +435,7 @@ Public Module plant
                     Next
 
                 End If
-                sSRC.Close()
+                End Using
 
             End If
 
@@ -453,7 +453,7 @@ Public Module plant
 
                 Dim dab As New IO.FileInfo(fullPath)
                 Const lunghezzaDab As Integer = 4
-                Dim sDAB As IO.FileStream = dab.OpenRead()
+                Using sDAB As IO.FileStream = dab.OpenRead()
 
                 Dim tot As Long = sDAB.Length
                 If tot > 0 Then
@@ -473,6 +473,7 @@ Public Module plant
                         file_dab.Add(array_dab)
                     Next
                 End If
+                End Using
             End If
 
         End Sub
@@ -599,7 +600,7 @@ Public Module plant
 
                 Dim tabslu As New IO.FileInfo(fullPath)
 
-                Dim sSLU As IO.FileStream = tabslu.OpenRead()
+                Using sSLU As IO.FileStream = tabslu.OpenRead()
 
                 Dim tot As Long = sSLU.Length
                 If tot > 0 Then
@@ -610,6 +611,7 @@ Public Module plant
                     file_slu.Add(sluarray)
 
                 End If
+                End Using
 
             End If
 
