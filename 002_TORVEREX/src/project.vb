@@ -192,7 +192,7 @@ Public Class project
     End Function
     Public Sub saveMmlByOId(plantId As Integer, M As MmlModule.MmlBus, oid As String)
         Dim index As Integer = RemoveMmlByOid(plantId, oid)
-        get_plant(plantId).get_slu.slot.Add(index, M)
+        save_mml(plantId, M)
     End Sub
 
     Public Function get_all_exec_packs(plantId As Object, Optional meZAC As ZacModule.ZacZone = Nothing, Optional meMIU As MiuModule.MiuBus = Nothing) As List(Of exec_pack.execPack)
@@ -363,10 +363,11 @@ Public Class project
     ''' <param name="filename">The path to the XML file.</param>
     ''' <returns>The project type as a string. If the type is not recognized or cannot be retrieved, the default project type is returned.</returns>
     Public Function loadTypeProject(ByVal filename As String) As String
-        Dim projInfoElement As XmlElement = open_raw_project(filename).Item("BPLOOPAUDIOPROJ").Item("Informations").Item("ProjectType")
+        Dim projInfoElement As XmlElement = Nothing
         Dim projectType As ProjectInfoModule.ProjectType
 
         Try
+            projInfoElement = open_raw_project(filename).Item("BPLOOPAUDIOPROJ").Item("Informations").Item("ProjectType")
             If projInfoElement IsNot Nothing AndAlso Not String.IsNullOrEmpty(projInfoElement.InnerText) Then
                 ' Try parsing the project type from the XML
                 If [Enum].TryParse(projInfoElement.InnerText, True, projectType) Then
@@ -620,7 +621,12 @@ Public Class project
             Dim percorso_impianto As String = list_plants(j).FullName
             IdZona = list_plants(j).get_zone
             If Not IdZona Is Nothing Then
-                zone = IdZona.Item(list_plants(j).GetName)
+                Dim zoneItem As Object = IdZona.Item(list_plants(j).GetName)
+                If TypeOf zoneItem Is Dictionary(Of String, String) Then
+                    zone = DirectCast(zoneItem, Dictionary(Of String, String)).Values.ToList()
+                Else
+                    zone = zoneItem
+                End If
                 If Not zone Is Nothing Then
                     If zone.Count > 0 Then
 
@@ -1556,6 +1562,8 @@ Public Class project
         Dim bus As Integer = CInt(Val(address.Split(":")(1)))
         If bus = "1" Then
             Return myAudio.get_zacObj(CStr(indice_id), impianto)
+        Else
+            Return impianto.get_all_zacs.FirstOrDefault(Function(x) CInt(Val(x.bus.Split(":")(1))) = bus AndAlso CInt(Val(x.bus.Split(":")(2))) = indice_id)
         End If
     End Function
 
