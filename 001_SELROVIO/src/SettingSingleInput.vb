@@ -765,8 +765,8 @@ Public Class SettingSingleInput
 #Region "Metodi Helper"
 
     ''' <summary>
-    ''' With " - " present, returns the trimmed second piece after splitting on every '-'. "3:Z1 -
-    ''' Hall" gives "Hall", and "3:Z1 - A-B" gives "A". Text without " - " is returned whole.
+    ''' With " - " present, returns the trimmed text after the first " - ". "3:Z1 - Hall" gives
+    ''' "Hall", and "3:Z1 - A-B" gives "A-B". Text without " - " is returned whole.
     ''' </summary>
     Function GetDestinationText(ByVal fullText As String) As String
         Dim destinationPart As String
@@ -774,7 +774,7 @@ Public Class SettingSingleInput
         ' Verifica se contiene il trattino
         If fullText.Contains(" - ") Then
             ' Divide il testo in parti usando il trattino come delimitatore e prende solo la parte della destinazione
-            destinationPart = fullText.Split("-")(1).Trim() ' Trim() rimuove eventuali spazi iniziali o finali
+            destinationPart = fullText.Substring(fullText.IndexOf(" - ") + 3).Trim() ' Trim() rimuove eventuali spazi iniziali o finali
         Else
             ' Se il trattino non è presente, utilizza l'intero testo
             destinationPart = fullText
