@@ -29,6 +29,7 @@ Public Class AddressBookConfig
         updateAddressList()
         updateDestinationList()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         ' NodeChanged is hooked before populate_list, so the rows added there raise it, but
         ' SetChanged ignores them because isInitialize is still True.
         AddHandler AddressTreeList.NodeChanged, AddressOf OnNodeChanged

@@ -135,6 +135,7 @@ Partial Public Class AudioConfiguration
         _dataSourceAudio = New DataTable()
         Localize()
         AddHandler TORVEREX.Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler TORVEREX.Translator.CultureChanged, AddressOf OnCultureChanged
         AddHandler TextEdit1.EditValueChanged, AddressOf OnControlChanged
         AddHandler ADD_FILE_BUT.EditValueChanged, AddressOf OnControlChanged
         AddHandler GridViewFileList.CellValueChanged, AddressOf OnGridCellChanged

@@ -57,6 +57,7 @@ Public Class AutoSavePrameters
             Localize()
 
             AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+            AddHandler Me.Disposed, Sub() RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

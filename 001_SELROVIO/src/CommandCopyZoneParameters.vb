@@ -41,6 +41,7 @@ Public Class CommandCopyZoneParameters
         End If
 
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Localize()
     End Sub
 

@@ -86,6 +86,7 @@ Public Class ContactOutput
         InitializeComponent()
         Localize()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         ' Runs the setter, so updateCheckedItems sees an empty list and _mius is never Nothing.
         LocalMiuSelectedList = New List(Of MiuModule.MiuBus)
         ' Add any initialization after the InitializeComponent() call.

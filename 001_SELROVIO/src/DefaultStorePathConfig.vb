@@ -40,6 +40,7 @@ Public Class DefaultStorePathConfig
         Me.Localize()
         ' Captions are rebuilt through Localize each time the translator reports a culture change.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
 
     End Sub
 

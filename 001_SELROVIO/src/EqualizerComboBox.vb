@@ -78,6 +78,7 @@ Public Class EqualizerComboBox
         InitializeComponent()
         ' Localize is called once now and again on every culture change.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Localize()
 
         ' Add any initialization after the InitializeComponent() call.

@@ -65,6 +65,7 @@ Public Class Ev6zControl
         ' Dispose removes this handler and the NotifyResize one, so the shared Translator event
         ' stops referencing the panel once it is disposed.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
 
         AddHandler InputEquilizer1.NotifyResize, AddressOf OnNotifyResize
 

@@ -35,6 +35,7 @@ Public Class Ev8zControl
         originalECU.hasBCK = meECU.hasBCK
         originalECU.Notes = meECU.Notes
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Localize()
     End Sub
     Private Sub OnCultureChanged()

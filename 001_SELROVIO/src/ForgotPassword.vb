@@ -41,6 +41,7 @@ Public Class ForgotPassword
         ' Localize has already run once, and it runs again on every culture change, so the
         ' captions follow the current language.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
 
         Me.info_progetto = Info_progetto
     End Sub

@@ -46,6 +46,7 @@ Public Class GeneralSettingInput
 
         ' Captions follow later language switches; the combo item texts are not rebuilt there.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
     End Sub
 
     Private Sub OnCultureChanged()

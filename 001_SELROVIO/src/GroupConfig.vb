@@ -77,6 +77,7 @@ Public Class GroupConfig
         isInitialize = True
         InitializeComponent()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         ' Check state is shown through CheckColumn (column 0), not the tree's built-in node check
         ' boxes.
         GroupTreeList.OptionsView.ShowCheckBoxes = False

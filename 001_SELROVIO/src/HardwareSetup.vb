@@ -12,6 +12,7 @@ Public Class HardwareSetup
         ' Subscribing keeps the labels in step with every later language switch, not just the one
         ' at construction.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         ' Runs after InitializeComponent so the translated text replaces the Italian captions the
         ' designer set.
         Localize()

@@ -94,6 +94,7 @@ Public Class KeyboardGeneralSettings
 
         ' Any later culture change re-runs Localize so the captions follow the new language.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
     End Sub
 
     Private Sub OnCultureChanged()

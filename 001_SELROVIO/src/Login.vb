@@ -46,6 +46,7 @@ Public Class Login
         ' Relabels the buttons, caption and link whenever the culture changes, not just at
         ' construction.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         ' Add any initialization after the InitializeComponent() call.
         _password = password
         _tempPath = tempPath

@@ -122,6 +122,7 @@ Public Class MultiInputsAndOutpus
         cklOutput.CheckOnClick = False
         ' Keeps the captions in step with language changes through OnCultureChanged.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Me.Localize
     End Sub
 

@@ -36,6 +36,7 @@ Public Class MusicControl
         ' The designer's Dispose removes this handler; the event is reached through the type, so a
         ' handler left attached would keep the control reachable.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Localize()
         ' Only these two project types change the picture; any other type keeps the designer's
         ' empty picture.

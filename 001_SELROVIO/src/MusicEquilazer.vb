@@ -18,6 +18,7 @@ Public Class MusicEquilazer
         AddHandler Volume.MuteSelected, AddressOf OnMuteSelected
         AddHandler ckAuxType.ItemCheck, AddressOf OnCheckedListBoxItemCheck
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         AddHandler Volume.NoMuteSelected, AddressOf OnNoMuteSelected
         Localize()
 

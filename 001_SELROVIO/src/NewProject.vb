@@ -94,6 +94,7 @@ Public Class NewProject
         ' Dispose removes this handler, so the shared Translator event does not keep a disposed
         ' panel reachable.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         isNewProject = isNew
         LookAndFeel.SkinName = "Bravotro"
         LookAndFeel.UseDefaultLookAndFeel = False

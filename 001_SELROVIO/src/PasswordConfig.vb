@@ -53,6 +53,7 @@ Public Class PasswordConfig
         TxtPwd2.Text = Funzioni.ProjMan.myAudio.GetDefaultPwd3
         Localize()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         isInitialize = False
 
     End Sub

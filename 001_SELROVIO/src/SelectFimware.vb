@@ -21,6 +21,7 @@ Public Class SelectFimware
         ' Add any initialization after the InitializeComponent() call.
         Localize()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Me._plantId = plantId
 
         ' UX1AND2 projects are offered only 1.3.X and 1.4.X, replacing the designer's list.

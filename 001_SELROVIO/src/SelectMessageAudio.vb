@@ -179,6 +179,7 @@ Public Class SelectMessageAudio
         ' Captions are localized now and again on every culture change.
         Localize()
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
 
         ' Disable the ethernet toggle initially
         ethernetToggle.Enabled = False

@@ -55,6 +55,7 @@ Public Class SettingSinglePlant
         _selNode = node
         ' Sottoscrivi l'evento CultureChanged
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
         Me.Text = ""                                                             ' inizializza nome del form
         proibiti.Clear()
         proibiti.Add("~"c)                                                           ' inizializza caratteri proibiti per la creazione del file di configurazione

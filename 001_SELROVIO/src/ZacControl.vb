@@ -75,6 +75,7 @@ Partial Public Class ZacControl
 		' Relabels the control whenever the culture changes. Dispose removes this handler so the
 		' static event does not keep the control alive.
 		AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+		AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
 
 		' The amplifier picture appears only in plant projects. Configuration projects hide its
 		' layout cell entirely so the space collapses.

@@ -8,6 +8,7 @@ Public Class ZacInfo
         ' Localize runs once at construction and again on every Translator.CultureChanged, so the
         ' three captions follow later language switches without rebuilding the panel.
         AddHandler Translator.CultureChanged, AddressOf OnCultureChanged
+        AddHandler Me.Disposed, Sub(s, e) RemoveHandler Translator.CultureChanged, AddressOf OnCultureChanged
     End Sub
 
     Private Sub OnCultureChanged()
