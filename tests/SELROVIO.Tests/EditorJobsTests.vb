@@ -104,6 +104,11 @@ Public Class EditorJobsTests
         TestApp.Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(audio, "_popupGridView").SelectRow(0)
         zones.ClosePopup()
         Assert.Contains("recompiled", Assert.Single(Apply(main)))
+        ' A search text with an apostrophe filters the list by name.
+        Dim search = TestApp.Field(Of Control)(audio, "TextEdit1")
+        search.Text = "chime's"
+        Assert.Equal(0, grid.RowCount)
+        search.Text = ""
         ' The same name again: Yes replaces the file and keeps the row's zones; No would ask for a new name ("gong").
         Assert.Contains("Yes", Assert.Single(Dialogs.Run(Sub() add.PerformClick(), DialogResult.Yes, wav,
                                                          fill:=Sub(f) Array.ForEach(f.Controls.Find("txtNewName", True), Sub(t) t.Text = "gong"))))
