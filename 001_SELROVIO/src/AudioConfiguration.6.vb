@@ -11,57 +11,57 @@ Partial Public Class AudioConfiguration
     Inherits XtraUserControl
     Implements ILocalizable, IUnsavedChanges
 
-    Partial Friend NotInheritable Class aw
+    Partial Friend NotInheritable Class SameFileName
         Inherits Object
 
-        Public lg As AudioStructure
+        Public audio As AudioStructure
 
         ''' <summary>
-        ''' True when the entry's FileName equals lg's FileName exactly, compared as full strings
+        ''' True when the entry's FileName equals audio's FileName exactly, compared as full strings
         ''' including any directory part.
         ''' </summary>
-        Friend Function lh(x As AudioStructure) As Boolean
-            Return x.FileName = lg.FileName
+        Friend Function IsSame(x As AudioStructure) As Boolean
+            Return x.FileName = audio.FileName
         End Function
     End Class
 
-    Friend NotInheritable Class ax
+    Friend NotInheritable Class NamesInGrid
         Inherits Object
 
-        Public li As HashSet(Of String)
-        Public lj As Boolean
+        Public names As HashSet(Of String)
+        Public removed As Boolean
 
         ''' <summary>
-        ''' Copies both fields from arg0, so the new instance refers to the same HashSet as arg0;
-        ''' with Nothing, li stays Nothing and lj False.
+        ''' Copies both fields from other, so the new instance refers to the same HashSet as other;
+        ''' with Nothing, names stays Nothing and removed False.
         ''' </summary>
-        Public Sub New(arg0 As ax)
-            If arg0 IsNot Nothing Then
-                li = arg0.li
-                lj = arg0.lj
+        Public Sub New(other As NamesInGrid)
+            If other IsNot Nothing Then
+                names = other.names
+                removed = other.removed
             End If
         End Sub
 
         ''' <summary>
         ''' Only the name after the last directory separator is looked up, so entries are kept only
-        ''' if that bare name is in li.
+        ''' if that bare name is in names.
         ''' </summary>
-        Friend Function lk(audio As AudioStructure) As Boolean
-            Return Not li.Contains(Path.GetFileName(audio.FileName))
+        Friend Function IsMissing(audio As AudioStructure) As Boolean
+            Return Not names.Contains(Path.GetFileName(audio.FileName))
         End Function
 
-        Friend Sub ll(table As Hashtable)
+        Friend Sub RemoveMissing(table As Hashtable)
             Dim toRemove As New List(Of String)()
             Dim name, baseName As String
             For Each key As Object In table.Keys
                 name = key.ToString()
                 baseName = name
-                ' The suffix test ignores case; for example, key "Alarm (mzv2)" is looked up in li
+                ' The suffix test ignores case; for example, key "Alarm (mzv2)" is looked up in names
                 ' as "Alarm".
                 If name.EndsWith(" (mzv2)", StringComparison.OrdinalIgnoreCase) Then
                     baseName = name.Substring(0, name.Length - " (mzv2)".Length)
                 End If
-                If Not li.Contains(baseName) Then
+                If Not names.Contains(baseName) Then
                     toRemove.Add(name)
                 End If
             Next
@@ -69,8 +69,8 @@ Partial Public Class AudioConfiguration
             ' Keys throws.
             For Each item As String In toRemove
                 table.Remove(item)
-                ' lj is left untouched when nothing is removed.
-                lj = True
+                ' removed is left untouched when nothing is removed.
+                removed = True
             Next
         End Sub
     End Class
