@@ -78,7 +78,7 @@ Class SendPlantToDevice
                                 {"FirmwareVersion", current_plant.GetInfo().FirmwareVersion},
                                 {"IsMaster", current_plant.IsMaster}
                             })
-                            UpdateXmlProject(current_plant.Id, BitConverter.ToInt32(BitConverter.GetBytes(CUInt(sector)), 0))
+                            UpdateXmlProject(current_plant.Id, sector)
                         End If
                     End If
                 End If
@@ -183,10 +183,10 @@ Class SendPlantToDevice
     ''' Finds the plant by Id, sets its UId from the panel reply, stores the updated element back at
     ''' the same index, and rewrites the whole project file so the ID persists.
     ''' </summary>
-    Private Sub UpdateXmlProject(plantId As Integer, response As Integer)
+    Private Sub UpdateXmlProject(plantId As Integer, response As UInteger)
         Dim index As Integer = Funzioni.ProjMan.get_plant_list().FindIndex(Function(p) p.Id = plantId)
         Dim current_plant As plant.tPLANT = Funzioni.ProjMan.get_plant_list()(index)
-        current_plant.SetUId(BitConverter.ToUInt32(BitConverter.GetBytes(response), 0))
+        current_plant.SetUId(response)
         ' Writing the element back into plant_list is what makes the SetUId change visible in the
         ' list that save_project writes.
         Funzioni.ProjMan.get_plant_list()(index) = current_plant    'Aggiorna le info nella lista 
