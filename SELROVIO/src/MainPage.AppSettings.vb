@@ -213,10 +213,7 @@ Partial Public Class MainPage
 
         btnHome.Enabled = True
 
-        For i As Integer = PanelControlSettings.Controls.Count - 1 To 0 Step -1
-            If PanelControlSettings.Controls(i) IsNot PictureEdit1 Then PanelControlSettings.Controls(i).Dispose()
-        Next
-        PanelControlSettings.Controls.Clear()
+        ClearAndDisposePanelControls(Nothing)
         PictureEdit1.Controls.Clear()
         Dim previousImage As Image = PictureEdit1.Image
 
