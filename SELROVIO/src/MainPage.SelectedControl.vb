@@ -296,6 +296,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     If String.IsNullOrEmpty(_firmwareVersion) Then
                         Dim sf As New SelectFimware(selNode.PlantId)
                         _currentControl = sf
+                        AddHandler sf.OnFirmwareSelectedResult, AddressOf OnFirmwareSelectedResult
                         LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         LayoutControlBtnDiscard.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         _currentControl.Dock = DockStyle.Fill
@@ -317,6 +318,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     If String.IsNullOrEmpty(_firmwareVersion) Then
                         Dim sf As New SelectFimware(selNode.PlantId)
                         _currentControl = sf
+                        AddHandler sf.OnFirmwareSelectedResult, AddressOf OnFirmwareSelectedResult
                         LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         LayoutControlBtnDiscard.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         _currentControl.Dock = DockStyle.Fill
@@ -382,6 +384,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     If String.IsNullOrEmpty(_firmwareVersion) Then
                         Dim sf As New SelectFimware(selNode.PlantId)
                         _currentControl = sf
+                        AddHandler sf.OnFirmwareSelectedResult, AddressOf OnFirmwareSelectedResult
                         LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         LayoutControlBtnDiscard.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         _currentControl.Dock = DockStyle.Fill
@@ -417,6 +420,7 @@ Partial Public Class MainPage : Inherits DevExpress.XtraBars.FluentDesignSystem.
                     If String.IsNullOrEmpty(_firmwareVersion) Then
                         Dim sf As New SelectFimware(selNode.PlantId)
                         _currentControl = sf
+                        AddHandler sf.OnFirmwareSelectedResult, AddressOf OnFirmwareSelectedResult
                         LayoutControlBtnSave.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         LayoutControlBtnDiscard.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         _currentControl.Dock = DockStyle.Fill
