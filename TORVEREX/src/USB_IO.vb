@@ -213,9 +213,9 @@ Public Class USB_IO
         USB.USB_SEND(USB_COMMAND, tmpbuf)
     End Sub
 
-    Public Sub send_to_usb_dorrelix(ByVal USB_COMMAND As Short, Optional ByVal tmpbuf() As Byte = Nothing)
-        USB.USB_SEND(USB_COMMAND, tmpbuf)
-    End Sub
+    Public Function send_to_usb_dorrelix(ByVal USB_COMMAND As Short, Optional ByVal tmpbuf() As Byte = Nothing) As USB_LIB.USB_CTL.USB_RX_STATE
+        Return USB.USB_SEND(USB_COMMAND, tmpbuf)
+    End Function
 
     Public Sub init(ByVal vid As String, ByVal pid As String, ByVal timeout As Integer)
         USB.USB_INIT(vid, pid, timeout)

@@ -125,6 +125,7 @@ Public Module UsbHelper
         bytes_spediti = 0
         bytes_totali = 0
         percentuale = 0
+        usb_warning = False
         If timeout_usb = 1000 Then
             timeout_usb = 1
             InitUsb(UsbManager, ProjectInfoModule.ProjectType.EV1000)
@@ -179,9 +180,22 @@ Public Module UsbHelper
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Sends one SD card command. An answer other than _EOK sets usb_warning, with the answer's
+    ''' name as usb_warning_description, so WriteRemoteSD ends with the error message.
+    ''' </summary>
+    Private Sub send_sd(cmd As UsbCommand, Optional buf() As Byte = Nothing)
+        Dim state = UsbManager.send_to_usb_dorrelix(cmd, buf)
+        If state <> USB_CTL.USB_RX_STATE._EOK Then
+            usb_warning = True
+            usb_warning_description = state.ToString()
+        End If
+    End Sub
+
     Public Function erase_sd() As Integer
-        ' Sends the erase command with no payload and returns 1 without reading the reply.
-        UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_ERASEDISK_CMD_DORRELIXS, Nothing)
+        ' Sends the erase command with no payload and returns 1 whatever the reply; a failed reply
+        ' only sets usb_warning.
+        send_sd(UsbCommand.NEW_ERASEDISK_CMD_DORRELIXS, Nothing)
         Return 1
     End Function
 
@@ -196,7 +210,7 @@ Public Module UsbHelper
 
             ' Resets the flag so the next long name sends its own length header.
             temp_index = 0
-            UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_MAKEDIR_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(nome_directory))
+            send_sd(UsbCommand.NEW_MAKEDIR_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(nome_directory))
             bytes_spediti = bytes_spediti + Len(nome_directory)
             Return 1
         Else
@@ -211,7 +225,7 @@ Public Module UsbHelper
                 For i = 0 To Len(lunghezza) - 1
                     vettore_pacchetto(i) = Convert.ToByte(lunghezza(i))
                 Next
-                UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_MAKEDIR_NACK_CMD_DORRELIXS, vettore_pacchetto)
+                send_sd(UsbCommand.NEW_MAKEDIR_NACK_CMD_DORRELIXS, vettore_pacchetto)
                 temp_index = 1
             End If
             If temp_index = 1 Then
@@ -219,7 +233,7 @@ Public Module UsbHelper
                 sottostringa = nome_directory.Substring(0, PACKET_SIZE)
                 Dim rimanenza As String
                 rimanenza = nome_directory.Substring(PACKET_SIZE, Len(nome_directory) - PACKET_SIZE)
-                UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_MAKEDIR_CONT_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(sottostringa))
+                send_sd(UsbCommand.NEW_MAKEDIR_CONT_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(sottostringa))
 
                 bytes_spediti = bytes_spediti + PACKET_SIZE
                 ' Recursion ends when the remainder fits in one packet. The flag stays 1 in
@@ -238,7 +252,7 @@ Public Module UsbHelper
         If Len(nome_file) <= PACKET_SIZE Then
 
             temp_index_file = 0
-            UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_MAKEFILE_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(nome_file))
+            send_sd(UsbCommand.NEW_MAKEFILE_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(nome_file))
             bytes_spediti = bytes_spediti + Len(nome_file)
             Return 1
         Else
@@ -251,7 +265,7 @@ Public Module UsbHelper
                 For i = 0 To Len(lunghezza) - 1
                     vettore_pacchetto(i) = Convert.ToByte(lunghezza(i))
                 Next
-                UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_MAKEFILE_NACK_CMD_DORRELIXS, vettore_pacchetto)
+                send_sd(UsbCommand.NEW_MAKEFILE_NACK_CMD_DORRELIXS, vettore_pacchetto)
                 temp_index_file = 1
             End If
             If temp_index_file = 1 Then
@@ -259,7 +273,7 @@ Public Module UsbHelper
                 sottostringa = nome_file.Substring(0, PACKET_SIZE)
                 Dim rimanenza As String
                 rimanenza = nome_file.Substring(PACKET_SIZE, Len(nome_file) - PACKET_SIZE)
-                UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_MAKEFILE_CONT_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(sottostringa))
+                send_sd(UsbCommand.NEW_MAKEFILE_CONT_CMD_DORRELIXS, Text.Encoding.ASCII.GetBytes(sottostringa))
 
                 bytes_spediti = bytes_spediti + PACKET_SIZE
                 create_file_sd(rimanenza)
@@ -323,7 +337,7 @@ Public Module UsbHelper
             For i = 0 To PACKET_SIZE - 1
                 vettore_pacchetto(i) = contenuto(i + indice)
             Next
-            UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_WRITEFILE_CMD_DORRELIXS, vettore_pacchetto)
+            send_sd(UsbCommand.NEW_WRITEFILE_CMD_DORRELIXS, vettore_pacchetto)
             bytes_spediti = bytes_spediti + PACKET_SIZE
             ' Computed before the remaining count drops, so for a 150-byte file the first chunk
             ' reports 0 and the second 41.
@@ -344,7 +358,7 @@ Public Module UsbHelper
         For i = 0 To lunghezza - 1
             vettore_pacchetto_ridotto(i) = contenuto(i + indice)
         Next
-        UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_WRITEFILE_CMD_DORRELIXS, vettore_pacchetto_ridotto)
+        send_sd(UsbCommand.NEW_WRITEFILE_CMD_DORRELIXS, vettore_pacchetto_ridotto)
         bytes_spediti = bytes_spediti + lunghezza
 
         free_filename()
@@ -353,7 +367,7 @@ Public Module UsbHelper
 
 
     Public Function free_filename() As Integer
-        UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_FREEFILE_CMD_DORRELIXS, Nothing)
+        send_sd(UsbCommand.NEW_FREEFILE_CMD_DORRELIXS, Nothing)
         Return 1
     End Function
 
@@ -371,7 +385,7 @@ Public Module UsbHelper
         For i = 0 To Len(lunghezza) - 1
             vettore_pacchetto(i) = Convert.ToByte(lunghezza(i))
         Next
-        UsbManager.send_to_usb_dorrelix(UsbCommand.NEW_SETSIZE_CMD_DORRELIXS, vettore_pacchetto)
+        send_sd(UsbCommand.NEW_SETSIZE_CMD_DORRELIXS, vettore_pacchetto)
 
         Return 1
     End Function
