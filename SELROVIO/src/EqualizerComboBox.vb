@@ -144,7 +144,8 @@ Public Class EqualizerComboBox
         End If
 
         ' The caption is set after Localize has run in the constructor. A later culture change
-        ' calls Localize again, which puts the localized "Equalizer" text back in its place.
+        ' calls Localize again, which shows this caption localized.
+        caption = text
         lblName.Text = text
         lblName.TextAlign = HorizontalAlignment.Left
         lblName.Font = New Font(lblName.Font.FontFamily, 8.75, FontStyle.Bold)
@@ -184,6 +185,10 @@ Public Class EqualizerComboBox
     ''' </summary>
     Private eq As Types.audioBUS
     ''' <summary>
+    ''' Caption of the name box: "Equalizer" until Setup gives the control its own.
+    ''' </summary>
+    Private caption As String = "Equalizer"
+    ''' <summary>
     ''' Reads the four properties, so MUTE comes back as -72 and hidden bands come back as the 0
     ''' that Setup wrote.
     ''' </summary>
@@ -203,7 +208,7 @@ Public Class EqualizerComboBox
         layBass.Text = "bass".Localize()
         layMid.Text = "mid".Localize()
         layTreble.Text = "treble".Localize()
-        lblName.Text = "Equalizer".Localize()
+        lblName.Text = caption.Localize()
     End Sub
 
     Private Sub EqualizerComboBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load

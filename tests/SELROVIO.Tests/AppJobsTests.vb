@@ -29,15 +29,20 @@ Public Class AppJobsTests
     Public Sub ChoosingItalianTranslatesTheMenus()
         Dim main = TestApp.Start()
         Dim languages = TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(main, "languageCmb")
+        ' The EV6Z page's AUX 1 equaliser keeps its own name.
+        Assert.Empty(TestApp.NewProject(main, "Hall"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        Dim aux = TestApp.Field(Of EqualizerComboBox)(TestApp.Field(Of InputEquilizer)(TestApp.Field(Of Control)(main, "_currentControl"), "InputEquilizer1"), "EqualizerAux1")
         Try
             Dialogs.Run(Sub() languages.SelectedItem = New Globalization.CultureInfo("it-IT").DisplayName)
             Assert.Equal("Apri", TestApp.Field(Of DevExpress.XtraBars.Navigation.AccordionControlElement)(main, "btnOpen").Text)
             Assert.Equal("Strumenti", TestApp.Field(Of DevExpress.XtraBars.Navigation.AccordionControlElement)(main, "Tool").Text)
+            Assert.Equal("AUX 1", TestApp.Field(Of Control)(aux, "lblName").Text)
         Finally
             Dialogs.Run(Sub() languages.SelectedItem = New Globalization.CultureInfo("en-US").DisplayName)
         End Try
         Assert.Equal("Open", TestApp.Field(Of DevExpress.XtraBars.Navigation.AccordionControlElement)(main, "btnOpen").Text)
-        main.Close()
+        Dialogs.Run(Sub() main.Close(), DialogResult.No)
     End Sub
 
     <Fact>
