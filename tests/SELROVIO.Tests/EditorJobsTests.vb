@@ -28,6 +28,15 @@ Public Class EditorJobsTests
         TestApp.Reopen(main)
         Assert.Equal(chosen, Rack().GetInfo.FirmwareVersion)
         Assert.Equal(chosen, Funzioni.ProjMan.get_project_info().FirmwareVersion)
+        ' A module of a new rack, which has no firmware yet, opens on the picker, then on its editor.
+        Assert.Empty(TestApp.Menu(main, "ToolStripMenuItem5"))
+        TestApp.Focus(main, Function(n) n.Name = "Rack 2")
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddEV8Z"))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
+        Dim picker = Shown(Of SelectFimware)(main)
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(picker, "FirmwareVersion").SelectedItem = "1.3.X"
+        Assert.Empty(Dialogs.Run(Sub() TestApp.Raise(picker, "OK_Click")))
+        Shown(Of Ev8zControl)(main)
         Close(main)
     End Sub
 
