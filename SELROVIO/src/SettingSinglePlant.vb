@@ -144,6 +144,9 @@ Public Class SettingSinglePlant
         InitialProj.Notes = MeProj.Notes
         InitialProj.clientSoftware = MeProj.clientSoftware
         InitialProj.FirmwareVersion = MeProj.FirmwareVersion
+        ' The author shown, which may be the user name fallback above, so an untouched panel
+        ' compares equal.
+        InitialProj.projauth = txtAuthor.Text
         Me.IsInitialize = False
         firmwareVersion.EditValue = MeProj.FirmwareVersion
         ' UniPLC racks are limited to the two newest firmware entries here, before
@@ -526,7 +529,7 @@ Public Class SettingSinglePlant
                 Return True
             ElseIf TextBoxSystem.Text.Trim() <> InitialProj.clientSystem.Trim() Then
                 Return True
-            ElseIf firmwareVersion.EditValue.Trim() <> InitialProj.FirmwareVersion.Trim() Then
+            ElseIf If(firmwareVersion.EditValue, "").Trim() <> If(InitialProj.FirmwareVersion, "").Trim() Then
                 Return True
             End If
             ' Mirrors the constructor fallback. For example, with no recorded software the box

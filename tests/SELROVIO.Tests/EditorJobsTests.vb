@@ -43,6 +43,14 @@ Public Class EditorJobsTests
     <Fact>
     Public Sub RackSettingsAreKeptAndRenameMovesTheFolder()
         Dim main = StartProject()
+        ' With no author the page shows the user's name, and leaving it untouched asks nothing.
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        TestApp.Field(Of Control)(Shown(Of SettingSinglePlant)(main), "txtAuthor").Text = ""
+        Assert.Empty(Apply(main))
+        TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Equal(Environment.UserName, TestApp.Field(Of Control)(Shown(Of SettingSinglePlant)(main), "txtAuthor").Text)
+        Assert.Empty(TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z))
         TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
         Dim editor = Shown(Of SettingSinglePlant)(main)
         For Each f In {"txtName=Stage", "txtAuthor=Ann", "TextBoxUser=Bob", "TextBoxSystem=PA", "TextBoxPlant=North", "txtPassword=54321"}
