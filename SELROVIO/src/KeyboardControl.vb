@@ -245,6 +245,7 @@ Public Class KeyboardControl
         destination.checkMIC = source.checkMIC
         destination.allChime = source.allChime
         destination.allChimeName = source.allChimeName
+        destination.set_busid(source.get_busid())
         destination.xPOS = source.xPOS
         destination.yPOS = source.yPOS
         destination.uniqueID = source.uniqueID

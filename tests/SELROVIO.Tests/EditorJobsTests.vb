@@ -196,6 +196,12 @@ Public Class EditorJobsTests
             box.SelectedText = key
         Next
         Assert.Empty(Apply(main))
+        ' Renamed again and left with No: the keyboard goes back to what was applied, on its bus.
+        Dim bus = Rack().tastiere.Single().get_busid()
+        box.SelectAll()
+        box.SelectedText = "X"
+        Assert.NotEmpty(TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack, DialogResult.Cancel))
+        Assert.Equal(bus, Rack().tastiere.Single().get_busid())
 
         TestApp.Reopen(main)
         ' The editor puts the keyboard's address after its name.
