@@ -115,7 +115,7 @@ Public Class KeyboardControl
     ''' equalizer editor is seeded from the mean values the keyboard reports before meKBD is
     ''' assigned.
     ''' </summary>
-    Public Sub New(cfgKBD As Keyboards.Keyboard, ByVal imp As plant.tPLANT, Optional node As FocusedNodeInfo = Nothing)
+    Public Sub New(cfgKBD As Keyboards.Keyboard, ByVal imp As plant.tPLANT, node As FocusedNodeInfo)
         InitializeComponent()
         If node IsNot Nothing Then _node = node
         Dim EQ_Volume, EQ_Bass, EQ_Mid, EQ_Treble As Integer
@@ -140,8 +140,7 @@ Public Class KeyboardControl
         End If
 
         EnableEqualizer()
-        ' Precondition: a node must be passed; its Type is read here without a null check, even
-        ' though the parameter is optional.
+        ' The node's Type picks the key rules, and Result hands the node back to the host.
         update_buttons(node.Type)
         'Init keyboard settings control 
         'pass KBD TO KeyboardGeneralSettings
@@ -245,8 +244,8 @@ Public Class KeyboardControl
         destination.checkMIC = source.checkMIC
         destination.allChime = source.allChime
         destination.allChimeName = source.allChimeName
-        destination.set_busid(source.get_busid())
         destination.xPOS = source.xPOS
+        destination.set_busid(source.get_busid())
         destination.yPOS = source.yPOS
         destination.uniqueID = source.uniqueID
         destination.checkMusic = source.checkMusic
