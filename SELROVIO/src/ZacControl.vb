@@ -445,9 +445,13 @@ Partial Public Class ZacControl
 		zac_settings.delta_load = HardwareSetup.DeltaFail
 		zac_settings.delta_v = HardwareSetup.AmpliFail
 		zac_settings.line_fail_threshold = HardwareSetup.NumberError
-		' The test window is taken from the HardwareSetup voltage field. This replaces any value
-		' set by the MZv2 toggle.
-		zac_settings.line_test_window = HardwareSetup.Voltage
+		' The voltage field goes back where the constructor took it from: the test window on a V2
+		' amplifier (129), the line voltage on the others.
+		If meZAC.tipo_zac = "V2" Then
+			zac_settings.line_test_window = HardwareSetup.Voltage
+		Else
+			zac_settings.line_v = HardwareSetup.Voltage
+		End If
 
 		meZAC.settings = zac_settings
 
@@ -853,7 +857,11 @@ Partial Public Class ZacControl
 			zac_settings.delta_load = HardwareSetup.DeltaFail
 			zac_settings.delta_v = HardwareSetup.AmpliFail
 			zac_settings.line_fail_threshold = HardwareSetup.NumberError
-			zac_settings.line_test_window = HardwareSetup.Voltage
+			If meZAC.tipo_zac = "V2" Then
+				zac_settings.line_test_window = HardwareSetup.Voltage
+			Else
+				zac_settings.line_v = HardwareSetup.Voltage
+			End If
 
 			tmpZac.settings = zac_settings
 

@@ -270,6 +270,9 @@ Public Class EditorJobsTests
 
         TestApp.Reopen(main)
         Assert.Equal({"Lobby"}, Rack().get_all_zacs().Select(Function(z) z.name))
+        ' The voltage field is kept as the line voltage; the test window keeps its own value.
+        Dim settings = Rack().get_all_zacs().Single().settings
+        Assert.Equal(If(type = TypeComponent.MZV2, {129, 0}, {10, 100}), {settings.line_test_window, settings.line_v})
         Close(main)
     End Sub
 
