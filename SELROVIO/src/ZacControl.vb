@@ -106,9 +106,9 @@ Partial Public Class ZacControl
 		meMML = cfgMML
 
 		' Takes the third colon-separated part of the bus and adds one. For example, bus "1:2:3"
-		' gives 4, and replacing the last character gives fakeBus "1:2:4".
+		' gives 4, and replacing the part after the last colon gives fakeBus "1:2:4".
 		Dim fakeBus As Integer = CInt(meZAC.bus.Split(":"c)(2) + 1)
-		meMML.fakeBus = meZAC.bus.Remove(meZAC.bus?.Length - 1, 1) + fakeBus.ToString
+		meMML.fakeBus = meZAC.bus.Remove(meZAC.bus.LastIndexOf(":") + 1) + fakeBus.ToString
 		' When MML is not enabled on this ZAC, the MML gets a generated name such as
 		' "MCM-VA_1_2_4", with monitoring and MVL off and all equalizer and output levels at 0.
 		If Not meZAC.en_mml Then
