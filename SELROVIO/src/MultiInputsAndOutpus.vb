@@ -467,9 +467,10 @@ Public Class MultiInputsAndOutpus
         Next
         Dim item = cklOutput.Items(editingIndex)
         item.Description = newName
-        Dim outputIndex As Integer = 0
-        ' Maps the designer values "1", "2", "4" and "8" (the out_mask bits) to outputs 1–4. A
-        ' value that matches no case leaves outputIndex at 0.
+        Dim outputIndex As Integer = editingIndex + 1
+        ' Maps the designer values "1", "2", "4" and "8" (the out_mask bits) to outputs 1–4. An
+        ' item renamed before holds its name as its value and matches no case, so it keeps the
+        ' output of its position.
         Select Case item.Value.ToString()
             Case "1"
                 outputIndex = 1

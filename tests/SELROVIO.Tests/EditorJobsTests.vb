@@ -284,11 +284,19 @@ Public Class EditorJobsTests
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV8Z)
         Assert.Empty(TestApp.Menu(main, "TsmItemAddMIU"))
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.MIU)
-        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(Shown(Of MultiInputsAndOutpus)(main), "cklOutput").Items(1).CheckState = CheckState.Checked
+        Dim editor = Shown(Of MultiInputsAndOutpus)(main)
+        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(editor, "cklOutput").Items(1).CheckState = CheckState.Checked
+        ' Output 2 renamed twice in its cell's editor.
+        For Each name In {"PUMP", "FAN"}
+            GetType(MultiInputsAndOutpus).GetMethod("BeginEditItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor, {1})
+            TestApp.Field(Of Control)(editor, "editBox").Text = name
+            TestApp.Raise(editor, "EndEditDescription")
+        Next
         Assert.Empty(Apply(main))
 
         TestApp.Reopen(main)
         Assert.Equal(&H2, Funzioni.ProjMan.get_all_mius(1).Single().out_mask)
+        Assert.Equal("FAN", Funzioni.ProjMan.get_all_mius(1).Single().GetEditableOutputName(2))
         Close(main)
     End Sub
 
