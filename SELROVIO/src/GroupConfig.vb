@@ -692,9 +692,9 @@ Public Class GroupConfig
                                 Dim UsedDest As New Types.UsedDestinations
                                 UsedDest.new_analysis()
                                 ' Uses the number before the first ':' of the second-to-last
-                                ' member, so the group needs at least two members; fewer make the
-                                ' index throw.
-                                Dim oid_to_check_forGroup = CInt(group.members(group.members.Count - 2).Split(":")(0))
+                                ' member, or of the only one; a group with no members is checked
+                                ' on the master plant, where a plain group's members are.
+                                Dim oid_to_check_forGroup = If(group.members.Count = 0, master.Id, CInt(group.members(Math.Max(group.members.Count - 2, 0)).Split(":")(0)))
                                 Dim fake_bus As String = node.Tag
                                 UsedDest = Funzioni.CheckUsedDestination(oid_to_check_forGroup, fake_bus, False)
                                 If UsedDest.isUsed Then

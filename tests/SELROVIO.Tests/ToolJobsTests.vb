@@ -30,6 +30,12 @@ Public Class ToolJobsTests
         DeleteGroup(page, "GROUP 1")
         Apply(main)
         Assert.DoesNotContain(Funzioni.ProjMan.get_user_groups(), Function(g) g.name = "GROUP 1")
+        ' A group with no zone is deleted too.
+        Press(page, "NEW_GRP_BUT")
+        Apply(main)
+        DeleteGroup(page, "GROUP 1")
+        Apply(main)
+        Assert.DoesNotContain(Funzioni.ProjMan.get_user_groups(), Function(g) g.name = "GROUP 1")
         Close(main)
     End Sub
 
