@@ -130,8 +130,7 @@ Public Class KeyboardGeneralSettings
 
     End Sub
     ''' <summary>
-    ''' An empty name leaves the stored name unchanged. The switch can only set checkMIC to True; an
-    ''' unchecked switch leaves it as it was.
+    ''' An empty name leaves the stored name unchanged. checkMIC follows the switch.
     ''' </summary>
     Public Sub SaveState()
         If Not KBD_NAME.Text = "" Then
@@ -140,6 +139,8 @@ Public Class KeyboardGeneralSettings
         meKBD.set_id(KBD_BUS_ID.SelectedItem.ToString)
         If MIC_CHECK.EditValue Then
             meKBD.checkMIC = True
+        Else
+            meKBD.checkMIC = False
         End If
     End Sub
 
