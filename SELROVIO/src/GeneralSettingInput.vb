@@ -20,6 +20,11 @@ Public Class GeneralSettingInput
     ''' cmbDefaultDestination_EditValueChanged compares it with 1.
     ''' </summary>
     Private _plantId As Integer
+    ''' <summary>
+    ''' Loop flag worked out by cmbDefaultDestination_EditValueChanged for the selected destination;
+    ''' txtName_TextChanged reports the same flag.
+    ''' </summary>
+    Private _loopDestination As Boolean
 
     Sub New()
         InitializeComponent()
@@ -333,6 +338,7 @@ Public Class GeneralSettingInput
                                                 OrElse (destinationCode.Length > 0 AndAlso Char.IsDigit(destinationCode(0)) AndAlso Not destinationCode.StartsWith("1") AndAlso _plantId = 1)
             ' Listeners get the full item text here, while ValuesChanged gets only the name part
             ' and the flag.
+            _loopDestination = diff_supp_group
             RaiseEvent NofityDestinationChanged(cmbDefaultDestination.EditValue.ToString())
             Dim destinationText = GetDestinationText(selectedItem)
             RaiseEvent ValuesChanged(txtName.Text, destinationText, diff_supp_group)
@@ -343,9 +349,8 @@ Public Class GeneralSettingInput
     Private Sub txtName_TextChanged(sender As Object, e As EventArgs) Handles txtName.TextChanged
         Dim nameText As String = If(String.IsNullOrEmpty(txtName.Text), "", txtName.Text)
         Dim destinationText As String = If(cmbDefaultDestination.EditValue Is Nothing, "", GetDestinationText(cmbDefaultDestination.EditValue.ToString()))
-        ' Here the flag only tests whether the selected text starts with "GL"; the plant and digit
-        ' rules of the destination handler are not applied.
-        Dim diff_supp_group As Boolean = If(cmbDefaultDestination.EditValue Is Nothing, False, cmbDefaultDestination.EditValue.ToString().StartsWith("GL"))
+        ' The flag is the one the destination handler worked out for the selected destination.
+        Dim diff_supp_group As Boolean = If(cmbDefaultDestination.EditValue Is Nothing, False, _loopDestination)
         RaiseEvent ValuesChanged(nameText, destinationText, diff_supp_group)
     End Sub
 

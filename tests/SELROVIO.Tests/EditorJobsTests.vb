@@ -210,6 +210,21 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
+    Public Sub KeyAimedAtAnotherRacksZoneStaysALoopKeyWhenNamed()
+        Dim main = UsbJobs.NewHall(2)
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Keyboard AndAlso n.TypeComponent <> TypeComponent.NONE)
+        Dim key = TestApp.Field(Of List(Of SettingSingleKey))(Shown(Of KeyboardControl)(main), "keyControls")(0)
+        Dim loops As New List(Of Boolean)
+        AddHandler key.DestinationChanged, Sub(id, destination, name, audio, isLoop) loops.Add(isLoop)
+        Dim general = TestApp.Field(Of GeneralSettingInput)(key, "GeneralSettingInput")
+        Dim destinations = TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(general, "cmbDefaultDestination")
+        destinations.EditValue = destinations.Properties.Items.Cast(Of Object).First(Function(d) CStr(d).StartsWith("2"))
+        TestApp.Field(Of Control)(general, "txtName").Text = "Bell"
+        Assert.Equal({True, True}, loops)
+        Close(main)
+    End Sub
+
+    <Fact>
     Public Sub BaseMatrixRenamedInItsEditorIsKept()
         Dim main = StartProject()
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
