@@ -295,7 +295,7 @@ Public Class AddressBookConfig
         For Each Node As DevExpress.XtraTreeList.Nodes.TreeListNode In AddressTreeList.Nodes
             ' Each search box sets the visibility of every row on its own, so the box typed in
             ' last decides what is shown and the other box's filter is not combined with it.
-            If String.IsNullOrEmpty(filterText) OrElse Node.GetValue(0).ToString().Contains(filterText) Then
+            If String.IsNullOrEmpty(filterText) OrElse Convert.ToString(Node.GetValue(0)).Contains(filterText) Then
                 Node.Visible = True
             Else
                 Node.Visible = False
@@ -309,7 +309,7 @@ Public Class AddressBookConfig
         Dim filterText As String = TextBoxSearchDest.Text
 
         For Each Node As DevExpress.XtraTreeList.Nodes.TreeListNode In AddressTreeList.Nodes
-            If String.IsNullOrEmpty(filterText) OrElse Node.GetValue(1).ToString().ToLower().Contains(filterText.ToLower()) Then
+            If String.IsNullOrEmpty(filterText) OrElse Convert.ToString(Node.GetValue(1)).ToLower().Contains(filterText.ToLower()) Then
                 Node.Visible = True
             Else
                 Node.Visible = False

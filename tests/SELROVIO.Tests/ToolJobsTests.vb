@@ -50,7 +50,15 @@ Public Class ToolJobsTests
                                      Press(page, "AddBtn")
                                  End Sub))
         ' The rows after the three automatic ones.
-        Dim added = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList").Nodes.Cast(Of TreeListNode).Skip(3).ToList()
+        Dim rows = TestApp.Field(Of DevExpress.XtraTreeList.TreeList)(page, "AddressTreeList").Nodes.Cast(Of TreeListNode).ToList()
+        ' Searching by number and by destination while the new rows are still empty.
+        For Each search In {"TextBoxSearchNumber=1=1", "TextBoxSearchDest=zone=2"}
+            Dim box = TestApp.Field(Of Control)(page, search.Split("="c)(0))
+            box.Text = search.Split("="c)(1)
+            Assert.Equal(CInt(search.Split("="c)(2)), rows.Where(Function(n) n.Visible).Count())
+            box.Text = ""
+        Next
+        Dim added = rows.Skip(3).ToList()
         For i = 0 To 1
             added(i).SetValue(0, 8 + i)
             added(i).SetValue(1, "1:1:2 - Zone 1")
