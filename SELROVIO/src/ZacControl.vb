@@ -377,14 +377,14 @@ Partial Public Class ZacControl
 	End Sub
 	''' <summary>
 	''' Runs only while the list is enabled, that is while the second line is on. It parses the
-	''' checked item's value, so "+9 dB" stores 9. Enabling the second line checks 0 dB when nothing
-	''' is checked, so an item is normally selected here.
+	''' checked item's value, so "+9 dB" stores 9. With every item unchecked the first item's value
+	''' (0 dB) is stored, the one that enabling the second line checks when nothing is checked.
 	''' </summary>
 	Sub SaveutoVolRadioBut()
 		Dim checkedItems = Me.ckAdjustVolume.Items
 		Dim value_ As Object
 		If Me.ckAdjustVolume.Enabled Then
-			value_ = checkedItems.FirstOrDefault(Function(x) x.CheckState = CheckState.Checked).Value
+			value_ = If(checkedItems.FirstOrDefault(Function(x) x.CheckState = CheckState.Checked), checkedItems(0)).Value
 			meZAC.auto_vol = Integer.Parse(value_)
 		End If
 	End Sub
@@ -893,7 +893,7 @@ Partial Public Class ZacControl
 			' enabled.
 			If tmpZac.tipo_zac = "AB" AndAlso Me.ckAdjustVolume.Enabled Then
 				Dim checkedItems = Me.ckAdjustVolume.Items
-				Dim value_ = checkedItems.FirstOrDefault(Function(x) x.CheckState = CheckState.Checked).Value
+				Dim value_ = If(checkedItems.FirstOrDefault(Function(x) x.CheckState = CheckState.Checked), checkedItems(0)).Value
 				tmpZac.auto_vol = Integer.Parse(value_)
 			End If
 

@@ -281,10 +281,14 @@ Public Class EditorJobsTests
         Assert.Empty(TestApp.Menu(main, item))
         TestApp.Focus(main, Function(n) n.TypeComponent = type)
         TestApp.Field(Of ZacInfo)(Shown(Of ZacControl)(main), "ZacInfo1").Description = "Lobby"
+        ' The second line on, and the auto volume it ticks (0 dB) unticked again.
+        TestApp.Field(Of DevExpress.XtraEditors.CheckEdit)(Shown(Of ZacControl)(main), "ckEnableSecondLine").Checked = True
+        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(Shown(Of ZacControl)(main), "ckAdjustVolume").Items(0).CheckState = CheckState.Unchecked
         Assert.Empty(Apply(main))
 
         TestApp.Reopen(main)
         Assert.Equal({"Lobby"}, Rack().get_all_zacs().Select(Function(z) z.name))
+        Assert.Equal({True, 0}, {Rack().get_all_zacs().Single().en_seconda_linea, Rack().get_all_zacs().Single().auto_vol})
         ' The voltage field is kept as the line voltage; the test window keeps its own value.
         Dim settings = Rack().get_all_zacs().Single().settings
         Assert.Equal(If(type = TypeComponent.MZV2, {129, 0}, {10, 100}), {settings.line_test_window, settings.line_v})
