@@ -260,6 +260,11 @@ Public Class SettingSinglePlant
         For Each singlechar As Char In proibiti
             m_newstring = m_newstring.Replace(singlechar, "_")
         Next
+        If m_newstring <> txtName.Text Then
+            Dim caret As Integer = txtName.SelectionStart
+            txtName.Text = m_newstring
+            txtName.SelectionStart = caret
+        End If
     End Sub
 
     ''' <summary>

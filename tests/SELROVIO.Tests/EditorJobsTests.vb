@@ -53,17 +53,18 @@ Public Class EditorJobsTests
         Assert.Empty(TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z))
         TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
         Dim editor = Shown(Of SettingSinglePlant)(main)
-        For Each f In {"txtName=Stage", "txtAuthor=Ann", "TextBoxUser=Bob", "TextBoxSystem=PA", "TextBoxPlant=North", "txtPassword=54321"}
+        ' The slash typed in the name becomes "_".
+        For Each f In {"txtName=St/age", "txtAuthor=Ann", "TextBoxUser=Bob", "TextBoxSystem=PA", "TextBoxPlant=North", "txtPassword=54321"}
             TestApp.Field(Of Control)(editor, f.Split("="c)(0)).Text = f.Split("="c)(1)
         Next
         Assert.Empty(Apply(main))
         Dim hall = Path.Combine(SettingsManager.getDEFAULT_STORE_PATH(), "Hall")
-        Assert.True(Directory.Exists(Path.Combine(hall, "Stage")))
+        Assert.True(Directory.Exists(Path.Combine(hall, "St_age")))
         Assert.False(Directory.Exists(Path.Combine(hall, "Rack 1")))
 
         TestApp.Reopen(main)
         Dim info = Rack().GetInfo
-        Assert.Equal({"Stage", "Ann", "Bob", "PA", "North", "54321"}, {Rack().GetName, info.projauth, info.clientUser, info.clientSystem, info.clientPlant, Funzioni.decPWD(info.Password)})
+        Assert.Equal({"St_age", "Ann", "Bob", "PA", "North", "54321"}, {Rack().GetName, info.projauth, info.clientUser, info.clientSystem, info.clientPlant, Funzioni.decPWD(info.Password)})
         Close(main)
     End Sub
 
