@@ -313,10 +313,11 @@ Public Class Ev6zControl
 
     ''' <summary>
     ''' Handles both check and selection changes, so the number box follows whichever entry ends up
-    ''' checked.
+    ''' checked. A number box shown with no number chosen takes the first one, which is stored.
     ''' </summary>
     Private Sub clbTermianlSettings_CheckMemberChanged(sender As Object, e As EventArgs) Handles clbTermianlSettings.ItemCheck, clbTermianlSettings.SelectedIndexChanged
         layPMS544.Visibility = If(clbTermianlSettings.CheckedIndices.Count > 0 AndAlso clbTermianlSettings.CheckedIndices(0) > 1, LayoutVisibility.Always, LayoutVisibility.Never)
+        If layPMS544.Visibility = LayoutVisibility.Always AndAlso cmbPMS544.SelectedIndex < 0 Then cmbPMS544.SelectedIndex = 0
     End Sub
 
     ''' <summary>

@@ -230,10 +230,13 @@ Public Class EditorJobsTests
         Dim main = StartProject()
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
         TestApp.Field(Of Control)(Shown(Of Ev6zControl)(main), "lblName").Text = "Foyer"
+        ' The third terminal entry ticked with no PMS544 number picked stores number 1.
+        TestApp.Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(Shown(Of Ev6zControl)(main), "clbTermianlSettings").Items(2).CheckState = CheckState.Checked
         Assert.Empty(Apply(main))
 
         TestApp.Reopen(main)
         Assert.Equal("Foyer", Rack().plant_slu.name)
+        Assert.Equal((1 << 3) + 2, CInt(Rack().plant_slu.terminal_mode))
         Close(main)
     End Sub
 
