@@ -64,9 +64,8 @@ Public Class KeyboardControl
     Dim _isDestinationSet As Boolean = False
     Dim _isFirstAudioSet As Boolean = False
     ''' <summary>
-    ''' Values from the most recent destination or header event. UpdateHeader takes the name part of
-    ''' a caption from _currentName, which only OnDestinationValuesChanged sets, so that name
-    ''' belongs to the last destination event received.
+    ''' Values from the most recent destination or header event. UpdateHeader first sets
+    ''' _currentName from the key's own editor, so a caption never takes another key's name.
     ''' </summary>
     Dim _currentKeyId As Integer
     Dim _currentDefaultDestination As String
@@ -719,7 +718,7 @@ Public Class KeyboardControl
 
     ''' <summary>
     ''' Uses the same caption rules as OnDestinationValuesChanged, but can also run with an empty
-    ''' destination. Key index 2 with no destination and _currentName "Ring" gives "Key 3 - Ring -
+    ''' destination. Key index 2 with no destination and the key name "Ring" gives "Key 3 - Ring -
     ''' &lt;type&gt;". With both empty it gives "Key 3 - &lt;type&gt;". A key with no group is left
     ''' untouched.
     ''' </summary>
@@ -730,6 +729,8 @@ Public Class KeyboardControl
         _isLoop = loopCondition
 
         If keyGroups.ContainsKey(_currentKeyId) Then
+            Dim keyEditor = TryCast(keyGroups(_currentKeyId).Items.OfType(Of LayoutControlItem).FirstOrDefault()?.Control, SettingSingleKey)
+            If keyEditor IsNot Nothing Then _currentName = keyEditor.GeneralSettingInput.InputName
             currentText = keyGroups(_currentKeyId).Text
             Dim currentKeyText As String = currentText.Split("-")(0).Trim()
 

@@ -226,6 +226,25 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
+    Public Sub KeyCaptionKeepsItsOwnName()
+        Dim main = StartProject()
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Rack)
+        Assert.Empty(TestApp.Menu(main, "TsmItemAddBM7T"))
+        TestApp.Focus(main, Function(n) n.Level = TreeNodeLevel.Keyboard AndAlso n.TypeComponent <> TypeComponent.NONE)
+        Dim editor = Shown(Of KeyboardControl)(main)
+        Dim keys = TestApp.Field(Of List(Of SettingSingleKey))(editor, "keyControls")
+        Dim general = keys.Select(Function(k) TestApp.Field(Of GeneralSettingInput)(k, "GeneralSettingInput")).ToList()
+        ' Key 2 given a destination and a message, then key 1 named: switching key 2's alarm keeps key 2's caption.
+        TestApp.Field(Of DevExpress.XtraEditors.ComboBoxEdit)(general(1), "cmbDefaultDestination").SelectedIndex = 0
+        TestApp.Field(Of DevExpress.XtraEditors.LookUpEdit)(TestApp.Field(Of SelectMessageAudio)(keys(1), "SelectMessageAudio"), "luFirstMessage").ItemIndex = 0
+        TestApp.Field(Of Control)(general(0), "txtName").Text = "Gong"
+        Dim alarm = TestApp.Field(Of DevExpress.XtraEditors.CheckEdit)(general(1), "ckAlarmMessage")
+        alarm.Checked = Not alarm.Checked
+        Assert.DoesNotContain("Gong", TestApp.Field(Of Dictionary(Of Integer, DevExpress.XtraLayout.LayoutControlGroup))(editor, "keyGroups")(1).Text)
+        Close(main)
+    End Sub
+
+    <Fact>
     Public Sub BaseMatrixRenamedInItsEditorIsKept()
         Dim main = StartProject()
         TestApp.Focus(main, Function(n) n.TypeComponent = TypeComponent.EV6Z)
