@@ -21,9 +21,9 @@ Public Class MusicControl
     End Sub
     ''' <summary>
     ''' InitializeComponent must run before Setup, which reads and writes the designer controls;
-    ''' _node is kept only when a node is passed.
+    ''' the node is kept, and a save stores the module under its plant id.
     ''' </summary>
-    Sub New(ByVal configMML As tMML, ByVal configZAC As tZAC, Optional node As FocusedNodeInfo = Nothing)
+    Sub New(ByVal configMML As tMML, ByVal configZAC As tZAC, node As FocusedNodeInfo)
 
         ' This call is required by the designer.
         InitializeComponent()
